@@ -1,0 +1,879 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class dlg_IRRPondDrift_st
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim DataGridViewCellStyle47 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle51 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle52 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle53 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle54 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle48 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle49 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle50 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(dlg_IRRPondDrift_st))
+        Dim DataGridViewCellStyle58 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle60 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle59 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle56 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle57 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle55 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle61 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle62 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.OK_Button = New System.Windows.Forms.Button()
+        Me.Cancel_Button = New System.Windows.Forms.Button()
+        Me.cb_y = New System.Windows.Forms.ComboBox()
+        Me.cb_pondID = New System.Windows.Forms.ComboBox()
+        Me.cb_drift = New System.Windows.Forms.ComboBox()
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
+        Me.SplitContainer2 = New System.Windows.Forms.SplitContainer()
+        Me.Label15 = New System.Windows.Forms.Label()
+        Me.Button2 = New System.Windows.Forms.Button()
+        Me.SplitContainer6 = New System.Windows.Forms.SplitContainer()
+        Me.SplitContainer5 = New System.Windows.Forms.SplitContainer()
+        Me.dgv_well = New System.Windows.Forms.DataGridView()
+        Me.col_selected = New System.Windows.Forms.DataGridViewCheckBoxColumn()
+        Me.Col_X = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_Y = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_pondID = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.col_Strenght = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_Drift = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_Event = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.SplitContainer4 = New System.Windows.Forms.SplitContainer()
+        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox()
+        Me.cb_x = New System.Windows.Forms.ComboBox()
+        Me.cb_strenght = New System.Windows.Forms.ComboBox()
+        Me.cb_event = New System.Windows.Forms.ComboBox()
+        Me.cb_AllEvents = New System.Windows.Forms.CheckBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.SplitContainer3 = New System.Windows.Forms.SplitContainer()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.GroupBox7 = New System.Windows.Forms.GroupBox()
+        Me.datafl_But = New System.Windows.Forms.Button()
+        Me.datafl_box = New System.Windows.Forms.TextBox()
+        Me.rb_noheader = New System.Windows.Forms.RadioButton()
+        Me.rb_header = New System.Windows.Forms.RadioButton()
+        Me.DGV_excel = New System.Windows.Forms.DataGridView()
+        Me.DataGridViewButtonColumn1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.ErrorProvider1 = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.DataGridViewTextBoxColumn1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DataGridViewTextBoxColumn2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DataGridViewTextBoxColumn3 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DataGridViewTextBoxColumn4 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DataGridViewTextBoxColumn5 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DataGridViewTextBoxColumn6 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DataGridViewTextBoxColumn7 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.SplitContainer1.Panel1.SuspendLayout()
+        Me.SplitContainer1.Panel2.SuspendLayout()
+        Me.SplitContainer1.SuspendLayout()
+        Me.SplitContainer2.Panel1.SuspendLayout()
+        Me.SplitContainer2.Panel2.SuspendLayout()
+        Me.SplitContainer2.SuspendLayout()
+        Me.SplitContainer6.Panel1.SuspendLayout()
+        Me.SplitContainer6.Panel2.SuspendLayout()
+        Me.SplitContainer6.SuspendLayout()
+        Me.SplitContainer5.Panel1.SuspendLayout()
+        Me.SplitContainer5.Panel2.SuspendLayout()
+        Me.SplitContainer5.SuspendLayout()
+        CType(Me.dgv_well, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer4.Panel1.SuspendLayout()
+        Me.SplitContainer4.Panel2.SuspendLayout()
+        Me.SplitContainer4.SuspendLayout()
+        Me.TableLayoutPanel1.SuspendLayout()
+        Me.SplitContainer3.Panel1.SuspendLayout()
+        Me.SplitContainer3.Panel2.SuspendLayout()
+        Me.SplitContainer3.SuspendLayout()
+        Me.Panel1.SuspendLayout()
+        Me.GroupBox7.SuspendLayout()
+        CType(Me.DGV_excel, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.ErrorProvider1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'OK_Button
+        '
+        Me.OK_Button.BackColor = System.Drawing.Color.Transparent
+        Me.OK_Button.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.OK_Button.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.OK_Button.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.OK_Button.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.OK_Button.ForeColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.OK_Button.Location = New System.Drawing.Point(45, 10)
+        Me.OK_Button.Name = "OK_Button"
+        Me.OK_Button.Size = New System.Drawing.Size(63, 23)
+        Me.OK_Button.TabIndex = 0
+        Me.OK_Button.Text = "OK"
+        Me.OK_Button.UseVisualStyleBackColor = False
+        '
+        'Cancel_Button
+        '
+        Me.Cancel_Button.BackColor = System.Drawing.Color.Transparent
+        Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Cancel_Button.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.Cancel_Button.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.Cancel_Button.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.Cancel_Button.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Cancel_Button.ForeColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.Cancel_Button.Location = New System.Drawing.Point(141, 10)
+        Me.Cancel_Button.Name = "Cancel_Button"
+        Me.Cancel_Button.Size = New System.Drawing.Size(63, 23)
+        Me.Cancel_Button.TabIndex = 1
+        Me.Cancel_Button.Text = "Cancel"
+        Me.Cancel_Button.UseVisualStyleBackColor = False
+        '
+        'cb_y
+        '
+        Me.cb_y.BackColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.cb_y.DropDownWidth = 200
+        Me.cb_y.ForeColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.cb_y.FormattingEnabled = True
+        Me.cb_y.Location = New System.Drawing.Point(160, 0)
+        Me.cb_y.Margin = New System.Windows.Forms.Padding(0)
+        Me.cb_y.Name = "cb_y"
+        Me.cb_y.Size = New System.Drawing.Size(95, 21)
+        Me.cb_y.TabIndex = 2
+        '
+        'cb_pondID
+        '
+        Me.cb_pondID.BackColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.cb_pondID.DropDownWidth = 200
+        Me.cb_pondID.ForeColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.cb_pondID.FormattingEnabled = True
+        Me.cb_pondID.Location = New System.Drawing.Point(255, 0)
+        Me.cb_pondID.Margin = New System.Windows.Forms.Padding(0)
+        Me.cb_pondID.Name = "cb_pondID"
+        Me.cb_pondID.Size = New System.Drawing.Size(70, 21)
+        Me.cb_pondID.TabIndex = 2
+        '
+        'cb_drift
+        '
+        Me.cb_drift.BackColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.cb_drift.DropDownWidth = 200
+        Me.cb_drift.ForeColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.cb_drift.FormattingEnabled = True
+        Me.cb_drift.Location = New System.Drawing.Point(325, 0)
+        Me.cb_drift.Margin = New System.Windows.Forms.Padding(0)
+        Me.cb_drift.Name = "cb_drift"
+        Me.cb_drift.Size = New System.Drawing.Size(80, 21)
+        Me.cb_drift.TabIndex = 2
+        '
+        'SplitContainer1
+        '
+        Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer1.IsSplitterFixed = True
+        Me.SplitContainer1.Location = New System.Drawing.Point(1, 1)
+        Me.SplitContainer1.Name = "SplitContainer1"
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer1.Panel1
+        '
+        Me.SplitContainer1.Panel1.BackColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.SplitContainer1.Panel1.Controls.Add(Me.SplitContainer2)
+        Me.SplitContainer1.Panel1MinSize = 15
+        '
+        'SplitContainer1.Panel2
+        '
+        Me.SplitContainer1.Panel2.BackColor = System.Drawing.Color.FromArgb(CType(CType(102, Byte), Integer), CType(CType(116, Byte), Integer), CType(CType(163, Byte), Integer))
+        Me.SplitContainer1.Panel2.Controls.Add(Me.SplitContainer6)
+        Me.SplitContainer1.Size = New System.Drawing.Size(847, 306)
+        Me.SplitContainer1.SplitterDistance = 15
+        Me.SplitContainer1.SplitterWidth = 1
+        Me.SplitContainer1.TabIndex = 156
+        '
+        'SplitContainer2
+        '
+        Me.SplitContainer2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer2.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer2.IsSplitterFixed = True
+        Me.SplitContainer2.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer2.Name = "SplitContainer2"
+        '
+        'SplitContainer2.Panel1
+        '
+        Me.SplitContainer2.Panel1.Controls.Add(Me.Label15)
+        Me.SplitContainer2.Panel1MinSize = 95
+        '
+        'SplitContainer2.Panel2
+        '
+        Me.SplitContainer2.Panel2.Controls.Add(Me.Button2)
+        Me.SplitContainer2.Size = New System.Drawing.Size(847, 15)
+        Me.SplitContainer2.SplitterDistance = 135
+        Me.SplitContainer2.SplitterWidth = 1
+        Me.SplitContainer2.TabIndex = 0
+        '
+        'Label15
+        '
+        Me.Label15.AutoSize = True
+        Me.Label15.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Label15.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label15.ForeColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.Label15.Location = New System.Drawing.Point(0, 0)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(136, 13)
+        Me.Label15.TabIndex = 2
+        Me.Label15.Text = "Irregular Leaking Pond Drift"
+        '
+        'Button2
+        '
+        Me.Button2.BackColor = System.Drawing.Color.Maroon
+        Me.Button2.Dock = System.Windows.Forms.DockStyle.Right
+        Me.Button2.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Button2.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Button2.ForeColor = System.Drawing.SystemColors.ControlLightLight
+        Me.Button2.Location = New System.Drawing.Point(692, 0)
+        Me.Button2.Name = "Button2"
+        Me.Button2.Size = New System.Drawing.Size(19, 15)
+        Me.Button2.TabIndex = 205
+        Me.Button2.Text = "X"
+        Me.Button2.UseVisualStyleBackColor = False
+        '
+        'SplitContainer6
+        '
+        Me.SplitContainer6.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer6.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer6.IsSplitterFixed = True
+        Me.SplitContainer6.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer6.Name = "SplitContainer6"
+        '
+        'SplitContainer6.Panel1
+        '
+        Me.SplitContainer6.Panel1.Controls.Add(Me.SplitContainer5)
+        '
+        'SplitContainer6.Panel2
+        '
+        Me.SplitContainer6.Panel2.Controls.Add(Me.SplitContainer3)
+        Me.SplitContainer6.Size = New System.Drawing.Size(847, 290)
+        Me.SplitContainer6.SplitterDistance = 562
+        Me.SplitContainer6.SplitterWidth = 1
+        Me.SplitContainer6.TabIndex = 180
+        '
+        'SplitContainer5
+        '
+        Me.SplitContainer5.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer5.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer5.IsSplitterFixed = True
+        Me.SplitContainer5.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer5.Name = "SplitContainer5"
+        Me.SplitContainer5.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer5.Panel1
+        '
+        Me.SplitContainer5.Panel1.Controls.Add(Me.dgv_well)
+        '
+        'SplitContainer5.Panel2
+        '
+        Me.SplitContainer5.Panel2.Controls.Add(Me.SplitContainer4)
+        Me.SplitContainer5.Size = New System.Drawing.Size(562, 290)
+        Me.SplitContainer5.SplitterDistance = 220
+        Me.SplitContainer5.SplitterWidth = 1
+        Me.SplitContainer5.TabIndex = 179
+        '
+        'dgv_well
+        '
+        Me.dgv_well.AllowDrop = True
+        Me.dgv_well.AllowUserToResizeRows = False
+        Me.dgv_well.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(102, Byte), Integer), CType(CType(116, Byte), Integer), CType(CType(163, Byte), Integer))
+        Me.dgv_well.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.dgv_well.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.None
+        DataGridViewCellStyle47.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle47.BackColor = System.Drawing.Color.FromArgb(CType(CType(102, Byte), Integer), CType(CType(116, Byte), Integer), CType(CType(163, Byte), Integer))
+        DataGridViewCellStyle47.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle47.ForeColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        DataGridViewCellStyle47.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        DataGridViewCellStyle47.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle47.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgv_well.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle47
+        Me.dgv_well.ColumnHeadersHeight = 20
+        Me.dgv_well.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        Me.dgv_well.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.col_selected, Me.Col_X, Me.Col_Y, Me.Col_pondID, Me.col_Strenght, Me.Col_Drift, Me.Col_Event})
+        DataGridViewCellStyle51.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle51.BackColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        DataGridViewCellStyle51.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle51.ForeColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        DataGridViewCellStyle51.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        DataGridViewCellStyle51.SelectionForeColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        DataGridViewCellStyle51.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.dgv_well.DefaultCellStyle = DataGridViewCellStyle51
+        Me.dgv_well.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgv_well.EnableHeadersVisualStyles = False
+        Me.dgv_well.GridColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.dgv_well.Location = New System.Drawing.Point(0, 0)
+        Me.dgv_well.Margin = New System.Windows.Forms.Padding(0)
+        Me.dgv_well.Name = "dgv_well"
+        Me.dgv_well.RowHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.None
+        DataGridViewCellStyle52.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
+        DataGridViewCellStyle52.BackColor = System.Drawing.Color.FromArgb(CType(CType(102, Byte), Integer), CType(CType(116, Byte), Integer), CType(CType(163, Byte), Integer))
+        DataGridViewCellStyle52.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle52.ForeColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        DataGridViewCellStyle52.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        DataGridViewCellStyle52.SelectionForeColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        DataGridViewCellStyle52.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgv_well.RowHeadersDefaultCellStyle = DataGridViewCellStyle52
+        Me.dgv_well.RowHeadersWidth = 45
+        Me.dgv_well.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.dgv_well.RowTemplate.Height = 20
+        Me.dgv_well.ShowCellErrors = False
+        Me.dgv_well.ShowEditingIcon = False
+        Me.dgv_well.Size = New System.Drawing.Size(562, 220)
+        Me.dgv_well.TabIndex = 176
+        '
+        'col_selected
+        '
+        Me.col_selected.Frozen = True
+        Me.col_selected.HeaderText = ""
+        Me.col_selected.MinimumWidth = 20
+        Me.col_selected.Name = "col_selected"
+        Me.col_selected.Width = 20
+        '
+        'Col_X
+        '
+        DataGridViewCellStyle53.NullValue = Nothing
+        Me.Col_X.DefaultCellStyle = DataGridViewCellStyle53
+        Me.Col_X.Frozen = True
+        Me.Col_X.HeaderText = "X Coord."
+        Me.Col_X.MinimumWidth = 95
+        Me.Col_X.Name = "Col_X"
+        Me.Col_X.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.Col_X.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.Col_X.ToolTipText = "Well X Coordinate"
+        Me.Col_X.Width = 95
+        '
+        'Col_Y
+        '
+        DataGridViewCellStyle54.NullValue = Nothing
+        Me.Col_Y.DefaultCellStyle = DataGridViewCellStyle54
+        Me.Col_Y.HeaderText = "Y Coord."
+        Me.Col_Y.MinimumWidth = 95
+        Me.Col_Y.Name = "Col_Y"
+        Me.Col_Y.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.Col_Y.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.Col_Y.ToolTipText = "Well Y Coordinate"
+        Me.Col_Y.Width = 95
+        '
+        'Col_pondID
+        '
+        DataGridViewCellStyle48.NullValue = Nothing
+        Me.Col_pondID.DefaultCellStyle = DataGridViewCellStyle48
+        Me.Col_pondID.HeaderText = "PondID"
+        Me.Col_pondID.MinimumWidth = 70
+        Me.Col_pondID.Name = "Col_pondID"
+        Me.Col_pondID.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.Col_pondID.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.Col_pondID.ToolTipText = "PondID"
+        Me.Col_pondID.Width = 70
+        '
+        'col_Strenght
+        '
+        Me.col_Strenght.HeaderText = "Drift Term"
+        Me.col_Strenght.MinimumWidth = 80
+        Me.col_Strenght.Name = "col_Strenght"
+        Me.col_Strenght.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.col_Strenght.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.col_Strenght.ToolTipText = "Drift Number"
+        Me.col_Strenght.Width = 80
+        '
+        'Col_Drift
+        '
+        DataGridViewCellStyle49.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle49.Format = "N6"
+        DataGridViewCellStyle49.NullValue = Nothing
+        Me.Col_Drift.DefaultCellStyle = DataGridViewCellStyle49
+        Me.Col_Drift.HeaderText = "Strength"
+        Me.Col_Drift.MinimumWidth = 60
+        Me.Col_Drift.Name = "Col_Drift"
+        Me.Col_Drift.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.Col_Drift.ToolTipText = "Pond Strength"
+        Me.Col_Drift.Width = 60
+        '
+        'Col_Event
+        '
+        DataGridViewCellStyle50.NullValue = Nothing
+        Me.Col_Event.DefaultCellStyle = DataGridViewCellStyle50
+        Me.Col_Event.HeaderText = "Event"
+        Me.Col_Event.MinimumWidth = 80
+        Me.Col_Event.Name = "Col_Event"
+        Me.Col_Event.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.Col_Event.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.Col_Event.ToolTipText = "Event"
+        Me.Col_Event.Width = 80
+        '
+        'SplitContainer4
+        '
+        Me.SplitContainer4.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer4.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer4.IsSplitterFixed = True
+        Me.SplitContainer4.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer4.Name = "SplitContainer4"
+        Me.SplitContainer4.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer4.Panel1
+        '
+        Me.SplitContainer4.Panel1.Controls.Add(Me.TableLayoutPanel1)
+        Me.SplitContainer4.Panel1MinSize = 21
+        '
+        'SplitContainer4.Panel2
+        '
+        Me.SplitContainer4.Panel2.Controls.Add(Me.cb_AllEvents)
+        Me.SplitContainer4.Panel2.Controls.Add(Me.Label1)
+        Me.SplitContainer4.Panel2.Controls.Add(Me.OK_Button)
+        Me.SplitContainer4.Panel2.Controls.Add(Me.Label7)
+        Me.SplitContainer4.Panel2.Controls.Add(Me.Cancel_Button)
+        Me.SplitContainer4.Size = New System.Drawing.Size(562, 69)
+        Me.SplitContainer4.SplitterDistance = 21
+        Me.SplitContainer4.SplitterWidth = 1
+        Me.SplitContainer4.TabIndex = 178
+        '
+        'TableLayoutPanel1
+        '
+        Me.TableLayoutPanel1.ColumnCount = 9
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 45.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 70.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 80.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 60.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 80.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 117.0!))
+        Me.TableLayoutPanel1.Controls.Add(Me.CheckBox1, 1, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.cb_x, 2, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.cb_y, 3, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.cb_pondID, 4, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.cb_drift, 5, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.cb_strenght, 6, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.cb_event, 7, 0)
+        Me.TableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TableLayoutPanel1.Location = New System.Drawing.Point(0, 0)
+        Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
+        Me.TableLayoutPanel1.RowCount = 1
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.TableLayoutPanel1.Size = New System.Drawing.Size(562, 21)
+        Me.TableLayoutPanel1.TabIndex = 0
+        '
+        'CheckBox1
+        '
+        Me.CheckBox1.AutoSize = True
+        Me.CheckBox1.Location = New System.Drawing.Point(48, 3)
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.Size = New System.Drawing.Size(14, 15)
+        Me.CheckBox1.TabIndex = 179
+        Me.CheckBox1.Text = "C"
+        Me.CheckBox1.UseVisualStyleBackColor = True
+        '
+        'cb_x
+        '
+        Me.cb_x.BackColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.cb_x.DropDownWidth = 200
+        Me.cb_x.ForeColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.cb_x.FormattingEnabled = True
+        Me.cb_x.Location = New System.Drawing.Point(65, 0)
+        Me.cb_x.Margin = New System.Windows.Forms.Padding(0)
+        Me.cb_x.Name = "cb_x"
+        Me.cb_x.Size = New System.Drawing.Size(95, 21)
+        Me.cb_x.TabIndex = 2
+        '
+        'cb_strenght
+        '
+        Me.cb_strenght.BackColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.cb_strenght.DropDownWidth = 200
+        Me.cb_strenght.ForeColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.cb_strenght.FormattingEnabled = True
+        Me.cb_strenght.Location = New System.Drawing.Point(405, 0)
+        Me.cb_strenght.Margin = New System.Windows.Forms.Padding(0)
+        Me.cb_strenght.Name = "cb_strenght"
+        Me.cb_strenght.Size = New System.Drawing.Size(60, 21)
+        Me.cb_strenght.TabIndex = 2
+        '
+        'cb_event
+        '
+        Me.cb_event.BackColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.cb_event.DropDownWidth = 200
+        Me.cb_event.ForeColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.cb_event.FormattingEnabled = True
+        Me.cb_event.IntegralHeight = False
+        Me.cb_event.Location = New System.Drawing.Point(465, 0)
+        Me.cb_event.Margin = New System.Windows.Forms.Padding(0)
+        Me.cb_event.Name = "cb_event"
+        Me.cb_event.Size = New System.Drawing.Size(80, 21)
+        Me.cb_event.TabIndex = 2
+        '
+        'cb_AllEvents
+        '
+        Me.cb_AllEvents.AutoSize = True
+        Me.cb_AllEvents.ForeColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.cb_AllEvents.Location = New System.Drawing.Point(286, 14)
+        Me.cb_AllEvents.Name = "cb_AllEvents"
+        Me.cb_AllEvents.Size = New System.Drawing.Size(132, 17)
+        Me.cb_AllEvents.TabIndex = 178
+        Me.cb_AllEvents.Text = "Use data for all events"
+        Me.cb_AllEvents.UseVisualStyleBackColor = True
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.Label1.Location = New System.Drawing.Point(445, 14)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(60, 13)
+        Me.Label1.TabIndex = 176
+        Me.Label1.Text = "Show Data"
+        '
+        'Label7
+        '
+        Me.Label7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Label7.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.Label7.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label7.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label7.ImageAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.Label7.Location = New System.Drawing.Point(509, 14)
+        Me.Label7.Margin = New System.Windows.Forms.Padding(0)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(16, 16)
+        Me.Label7.TabIndex = 175
+        Me.Label7.Text = ">>"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label7.UseCompatibleTextRendering = True
+        Me.Label7.UseMnemonic = False
+        '
+        'SplitContainer3
+        '
+        Me.SplitContainer3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer3.IsSplitterFixed = True
+        Me.SplitContainer3.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer3.Name = "SplitContainer3"
+        Me.SplitContainer3.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer3.Panel1
+        '
+        Me.SplitContainer3.Panel1.Controls.Add(Me.Panel1)
+        '
+        'SplitContainer3.Panel2
+        '
+        Me.SplitContainer3.Panel2.Controls.Add(Me.DGV_excel)
+        Me.SplitContainer3.Size = New System.Drawing.Size(284, 290)
+        Me.SplitContainer3.SplitterDistance = 68
+        Me.SplitContainer3.TabIndex = 177
+        '
+        'Panel1
+        '
+        Me.Panel1.BackColor = System.Drawing.Color.FromArgb(CType(CType(102, Byte), Integer), CType(CType(116, Byte), Integer), CType(CType(163, Byte), Integer))
+        Me.Panel1.Controls.Add(Me.GroupBox7)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel1.Location = New System.Drawing.Point(0, 0)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Padding = New System.Windows.Forms.Padding(3, 0, 3, 0)
+        Me.Panel1.Size = New System.Drawing.Size(284, 68)
+        Me.Panel1.TabIndex = 155
+        '
+        'GroupBox7
+        '
+        Me.GroupBox7.Controls.Add(Me.datafl_But)
+        Me.GroupBox7.Controls.Add(Me.datafl_box)
+        Me.GroupBox7.Controls.Add(Me.rb_noheader)
+        Me.GroupBox7.Controls.Add(Me.rb_header)
+        Me.GroupBox7.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.GroupBox7.ForeColor = System.Drawing.SystemColors.ButtonHighlight
+        Me.GroupBox7.Location = New System.Drawing.Point(3, 0)
+        Me.GroupBox7.Name = "GroupBox7"
+        Me.GroupBox7.Size = New System.Drawing.Size(278, 68)
+        Me.GroupBox7.TabIndex = 150
+        Me.GroupBox7.TabStop = False
+        Me.GroupBox7.Text = "Imported Data has"
+        '
+        'datafl_But
+        '
+        Me.datafl_But.BackColor = System.Drawing.Color.Transparent
+        Me.datafl_But.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        Me.datafl_But.Image = CType(resources.GetObject("datafl_But.Image"), System.Drawing.Image)
+        Me.datafl_But.Location = New System.Drawing.Point(220, 36)
+        Me.datafl_But.Name = "datafl_But"
+        Me.datafl_But.Size = New System.Drawing.Size(25, 20)
+        Me.datafl_But.TabIndex = 146
+        Me.datafl_But.TabStop = False
+        Me.datafl_But.UseVisualStyleBackColor = False
+        '
+        'datafl_box
+        '
+        Me.datafl_box.BackColor = System.Drawing.Color.FromArgb(CType(CType(216, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.datafl_box.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.datafl_box.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        Me.datafl_box.ForeColor = System.Drawing.Color.FromArgb(CType(CType(102, Byte), Integer), CType(CType(116, Byte), Integer), CType(CType(163, Byte), Integer))
+        Me.datafl_box.Location = New System.Drawing.Point(5, 37)
+        Me.datafl_box.Margin = New System.Windows.Forms.Padding(5, 0, 0, 0)
+        Me.datafl_box.MinimumSize = New System.Drawing.Size(214, 20)
+        Me.datafl_box.Name = "datafl_box"
+        Me.datafl_box.ReadOnly = True
+        Me.datafl_box.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.datafl_box.Size = New System.Drawing.Size(214, 20)
+        Me.datafl_box.TabIndex = 145
+        Me.datafl_box.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'rb_noheader
+        '
+        Me.rb_noheader.AutoSize = True
+        Me.rb_noheader.Location = New System.Drawing.Point(117, 15)
+        Me.rb_noheader.Name = "rb_noheader"
+        Me.rb_noheader.Size = New System.Drawing.Size(102, 17)
+        Me.rb_noheader.TabIndex = 0
+        Me.rb_noheader.Text = "No Header Row"
+        Me.rb_noheader.UseVisualStyleBackColor = True
+        '
+        'rb_header
+        '
+        Me.rb_header.AutoSize = True
+        Me.rb_header.Checked = True
+        Me.rb_header.Location = New System.Drawing.Point(10, 14)
+        Me.rb_header.Name = "rb_header"
+        Me.rb_header.Size = New System.Drawing.Size(80, 17)
+        Me.rb_header.TabIndex = 0
+        Me.rb_header.TabStop = True
+        Me.rb_header.Text = "Header row"
+        Me.rb_header.UseVisualStyleBackColor = True
+        '
+        'DGV_excel
+        '
+        Me.DGV_excel.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(102, Byte), Integer), CType(CType(116, Byte), Integer), CType(CType(163, Byte), Integer))
+        Me.DGV_excel.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.DGV_excel.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.[Single]
+        DataGridViewCellStyle58.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle58.BackColor = System.Drawing.SystemColors.Control
+        DataGridViewCellStyle58.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        DataGridViewCellStyle58.ForeColor = System.Drawing.SystemColors.WindowText
+        DataGridViewCellStyle58.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle58.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle58.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DGV_excel.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle58
+        Me.DGV_excel.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DGV_excel.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewButtonColumn1})
+        DataGridViewCellStyle60.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle60.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle60.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        DataGridViewCellStyle60.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle60.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle60.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle60.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DGV_excel.DefaultCellStyle = DataGridViewCellStyle60
+        Me.DGV_excel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DGV_excel.GridColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.DGV_excel.Location = New System.Drawing.Point(0, 0)
+        Me.DGV_excel.Margin = New System.Windows.Forms.Padding(0)
+        Me.DGV_excel.Name = "DGV_excel"
+        DataGridViewCellStyle59.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle59.BackColor = System.Drawing.SystemColors.Control
+        DataGridViewCellStyle59.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        DataGridViewCellStyle59.ForeColor = System.Drawing.SystemColors.WindowText
+        DataGridViewCellStyle59.Format = "N0"
+        DataGridViewCellStyle59.NullValue = Nothing
+        DataGridViewCellStyle59.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle59.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle59.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DGV_excel.RowHeadersDefaultCellStyle = DataGridViewCellStyle59
+        Me.DGV_excel.Size = New System.Drawing.Size(284, 218)
+        Me.DGV_excel.TabIndex = 148
+        '
+        'DataGridViewButtonColumn1
+        '
+        Me.DataGridViewButtonColumn1.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
+        Me.DataGridViewButtonColumn1.Frozen = True
+        Me.DataGridViewButtonColumn1.HeaderText = ""
+        Me.DataGridViewButtonColumn1.Name = "DataGridViewButtonColumn1"
+        Me.DataGridViewButtonColumn1.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DataGridViewButtonColumn1.Width = 21
+        '
+        'ErrorProvider1
+        '
+        Me.ErrorProvider1.ContainerControl = Me
+        '
+        'DataGridViewTextBoxColumn1
+        '
+        DataGridViewCellStyle56.NullValue = Nothing
+        Me.DataGridViewTextBoxColumn1.DefaultCellStyle = DataGridViewCellStyle56
+        Me.DataGridViewTextBoxColumn1.Frozen = True
+        Me.DataGridViewTextBoxColumn1.HeaderText = "X Coord."
+        Me.DataGridViewTextBoxColumn1.MinimumWidth = 95
+        Me.DataGridViewTextBoxColumn1.Name = "DataGridViewTextBoxColumn1"
+        Me.DataGridViewTextBoxColumn1.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridViewTextBoxColumn1.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DataGridViewTextBoxColumn1.ToolTipText = "Well X Coordinate"
+        Me.DataGridViewTextBoxColumn1.Width = 95
+        '
+        'DataGridViewTextBoxColumn2
+        '
+        DataGridViewCellStyle57.NullValue = Nothing
+        Me.DataGridViewTextBoxColumn2.DefaultCellStyle = DataGridViewCellStyle57
+        Me.DataGridViewTextBoxColumn2.HeaderText = "Y Coord."
+        Me.DataGridViewTextBoxColumn2.MinimumWidth = 95
+        Me.DataGridViewTextBoxColumn2.Name = "DataGridViewTextBoxColumn2"
+        Me.DataGridViewTextBoxColumn2.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridViewTextBoxColumn2.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DataGridViewTextBoxColumn2.ToolTipText = "Well Y Coordinate"
+        Me.DataGridViewTextBoxColumn2.Width = 95
+        '
+        'DataGridViewTextBoxColumn3
+        '
+        DataGridViewCellStyle55.NullValue = Nothing
+        Me.DataGridViewTextBoxColumn3.DefaultCellStyle = DataGridViewCellStyle55
+        Me.DataGridViewTextBoxColumn3.HeaderText = "PondID"
+        Me.DataGridViewTextBoxColumn3.MinimumWidth = 70
+        Me.DataGridViewTextBoxColumn3.Name = "DataGridViewTextBoxColumn3"
+        Me.DataGridViewTextBoxColumn3.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridViewTextBoxColumn3.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DataGridViewTextBoxColumn3.ToolTipText = "PondID"
+        Me.DataGridViewTextBoxColumn3.Width = 70
+        '
+        'DataGridViewTextBoxColumn4
+        '
+        Me.DataGridViewTextBoxColumn4.HeaderText = "Drift Term"
+        Me.DataGridViewTextBoxColumn4.MinimumWidth = 80
+        Me.DataGridViewTextBoxColumn4.Name = "DataGridViewTextBoxColumn4"
+        Me.DataGridViewTextBoxColumn4.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridViewTextBoxColumn4.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DataGridViewTextBoxColumn4.ToolTipText = "Drift Number"
+        Me.DataGridViewTextBoxColumn4.Width = 80
+        '
+        'DataGridViewTextBoxColumn5
+        '
+        DataGridViewCellStyle61.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle61.Format = "N6"
+        DataGridViewCellStyle61.NullValue = Nothing
+        Me.DataGridViewTextBoxColumn5.DefaultCellStyle = DataGridViewCellStyle61
+        Me.DataGridViewTextBoxColumn5.HeaderText = "Strenght"
+        Me.DataGridViewTextBoxColumn5.MinimumWidth = 60
+        Me.DataGridViewTextBoxColumn5.Name = "DataGridViewTextBoxColumn5"
+        Me.DataGridViewTextBoxColumn5.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridViewTextBoxColumn5.ToolTipText = "Pond Strenght"
+        Me.DataGridViewTextBoxColumn5.Width = 60
+        '
+        'DataGridViewTextBoxColumn6
+        '
+        DataGridViewCellStyle62.NullValue = Nothing
+        Me.DataGridViewTextBoxColumn6.DefaultCellStyle = DataGridViewCellStyle62
+        Me.DataGridViewTextBoxColumn6.HeaderText = "Event"
+        Me.DataGridViewTextBoxColumn6.MinimumWidth = 80
+        Me.DataGridViewTextBoxColumn6.Name = "DataGridViewTextBoxColumn6"
+        Me.DataGridViewTextBoxColumn6.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridViewTextBoxColumn6.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DataGridViewTextBoxColumn6.ToolTipText = "Event"
+        Me.DataGridViewTextBoxColumn6.Width = 80
+        '
+        'DataGridViewTextBoxColumn7
+        '
+        Me.DataGridViewTextBoxColumn7.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
+        Me.DataGridViewTextBoxColumn7.Frozen = True
+        Me.DataGridViewTextBoxColumn7.HeaderText = ""
+        Me.DataGridViewTextBoxColumn7.Name = "DataGridViewTextBoxColumn7"
+        Me.DataGridViewTextBoxColumn7.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
+        '
+        'dlg_IRRPondDrift_st
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(69, Byte), Integer), CType(CType(75, Byte), Integer), CType(CType(116, Byte), Integer))
+        Me.ClientSize = New System.Drawing.Size(849, 308)
+        Me.Controls.Add(Me.SplitContainer1)
+        Me.DoubleBuffered = True
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "dlg_IRRPondDrift_st"
+        Me.Padding = New System.Windows.Forms.Padding(1)
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Creating 2D Wel lDrift"
+        Me.SplitContainer1.Panel1.ResumeLayout(False)
+        Me.SplitContainer1.Panel2.ResumeLayout(False)
+        Me.SplitContainer1.ResumeLayout(False)
+        Me.SplitContainer2.Panel1.ResumeLayout(False)
+        Me.SplitContainer2.Panel1.PerformLayout()
+        Me.SplitContainer2.Panel2.ResumeLayout(False)
+        Me.SplitContainer2.ResumeLayout(False)
+        Me.SplitContainer6.Panel1.ResumeLayout(False)
+        Me.SplitContainer6.Panel2.ResumeLayout(False)
+        Me.SplitContainer6.ResumeLayout(False)
+        Me.SplitContainer5.Panel1.ResumeLayout(False)
+        Me.SplitContainer5.Panel2.ResumeLayout(False)
+        Me.SplitContainer5.ResumeLayout(False)
+        CType(Me.dgv_well, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer4.Panel1.ResumeLayout(False)
+        Me.SplitContainer4.Panel2.ResumeLayout(False)
+        Me.SplitContainer4.Panel2.PerformLayout()
+        Me.SplitContainer4.ResumeLayout(False)
+        Me.TableLayoutPanel1.ResumeLayout(False)
+        Me.TableLayoutPanel1.PerformLayout()
+        Me.SplitContainer3.Panel1.ResumeLayout(False)
+        Me.SplitContainer3.Panel2.ResumeLayout(False)
+        Me.SplitContainer3.ResumeLayout(False)
+        Me.Panel1.ResumeLayout(False)
+        Me.GroupBox7.ResumeLayout(False)
+        Me.GroupBox7.PerformLayout()
+        CType(Me.DGV_excel, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.ErrorProvider1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Friend WithEvents dgv_well As System.Windows.Forms.DataGridView
+    Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer6 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer5 As System.Windows.Forms.SplitContainer
+    Friend WithEvents cb_AllEvents As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents col_selected As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents Col_X As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Col_Y As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Col_pondID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents col_Strenght As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Col_Drift As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Col_Event As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn7 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Label1 As Label
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+    Friend WithEvents cb_y As System.Windows.Forms.ComboBox
+    Friend WithEvents cb_pondID As System.Windows.Forms.ComboBox
+    Friend WithEvents cb_drift As System.Windows.Forms.ComboBox
+    Friend WithEvents SplitContainer1 As SplitContainer
+    Friend WithEvents SplitContainer2 As SplitContainer
+    Friend WithEvents Label15 As Label
+    Friend WithEvents Button2 As Button
+    Friend WithEvents cb_x As ComboBox
+    Friend WithEvents cb_event As ComboBox
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents DGV_excel As DataGridView
+    Friend WithEvents DataGridViewButtonColumn1 As DataGridViewTextBoxColumn
+    Friend WithEvents GroupBox7 As GroupBox
+    Friend WithEvents datafl_But As Button
+    Friend WithEvents datafl_box As TextBox
+    Friend WithEvents rb_noheader As RadioButton
+    Friend WithEvents rb_header As RadioButton
+    Friend WithEvents Label7 As Label
+    Friend WithEvents cb_strenght As ComboBox
+    Friend WithEvents ErrorProvider1 As ErrorProvider
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmKT3D
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SplitContainer6 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer7 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents cb_PTType As System.Windows.Forms.ComboBox
+    Friend WithEvents Label102 As System.Windows.Forms.Label
+    Friend WithEvents tb_c0 As System.Windows.Forms.TextBox
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents tb_aa2 As System.Windows.Forms.TextBox
+    Friend WithEvents tb_aa1 As System.Windows.Forms.TextBox
+    Friend WithEvents tb_aa As System.Windows.Forms.TextBox
+    Friend WithEvents tb_cc As System.Windows.Forms.TextBox
+    Friend WithEvents it_box As System.Windows.Forms.TextBox
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents it_combo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents btn_EditVar As System.Windows.Forms.Button
+    Friend WithEvents tb_ang1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label103 As System.Windows.Forms.Label
+    Friend WithEvents tb_ang2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents tb_ang3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nUD_HA As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label104 As System.Windows.Forms.Label
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents piccanvas As System.Windows.Forms.Panel
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents BackW As System.ComponentModel.BackgroundWorker
+    Private WithEvents contextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Private WithEvents toolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents toolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents toolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShowHideDataSheetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btn_updgrd As System.Windows.Forms.Button
+    Friend WithEvents TSM_Plot As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSM_DataPoints As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSM_WellDrif As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSM_ColorFlood As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSM_Contours As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSM_KrigedNod As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSM_GridMesh As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSM_FreqMap As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSM_LineDriftData As System.Windows.Forms.ToolStripMenuItem
+End Class

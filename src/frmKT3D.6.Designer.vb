@@ -1,0 +1,65 @@
+Partial Class frmKT3D
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents cb_itrend As System.Windows.Forms.ComboBox
+    Public WithEvents Label55 As System.Windows.Forms.Label
+    Public WithEvents skmean_box As System.Windows.Forms.TextBox
+    Public WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents cb_q3d As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_ls2d As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_q2d As System.Windows.Forms.CheckBox
+    Public WithEvents q2dfile_box As System.Windows.Forms.TextBox
+    Public WithEvents extfl_box As System.Windows.Forms.TextBox
+    Public WithEvents iextve_Box As System.Windows.Forms.TextBox
+    Public WithEvents ls2dfile_box As System.Windows.Forms.TextBox
+    Public WithEvents q3dfile_box As System.Windows.Forms.TextBox
+    Public WithEvents extfl_but As System.Windows.Forms.Button
+    Public WithEvents q2dfile_but As System.Windows.Forms.Button
+    Public WithEvents q3dfile_but As System.Windows.Forms.Button
+    Public WithEvents ls2dfile_but As System.Windows.Forms.Button
+    Public WithEvents ListViewDrift As System.Windows.Forms.ListView
+    Public WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Public WithEvents idrif6_box As System.Windows.Forms.TextBox
+    Public WithEvents idrif7_box As System.Windows.Forms.TextBox
+    Public WithEvents idrif8_box As System.Windows.Forms.TextBox
+    Public WithEvents Label70 As System.Windows.Forms.Label
+    Public WithEvents idrif9_box As System.Windows.Forms.TextBox
+    Public WithEvents Label69 As System.Windows.Forms.Label
+    Public WithEvents idrif10_box As System.Windows.Forms.TextBox
+    Public WithEvents idrif11_box As System.Windows.Forms.TextBox
+    Public WithEvents idrif12_box As System.Windows.Forms.TextBox
+    Public WithEvents idrif1_box As System.Windows.Forms.TextBox
+    Public WithEvents idrif2_box As System.Windows.Forms.TextBox
+    Public WithEvents idrif3_box As System.Windows.Forms.TextBox
+    Public WithEvents idrif4_box As System.Windows.Forms.TextBox
+    Public WithEvents idrif5_box As System.Windows.Forms.TextBox
+    Public WithEvents Label68 As System.Windows.Forms.Label
+    Public WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents startlocfl_box As System.Windows.Forms.ComboBox
+    Friend WithEvents Label62 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents ptrack_out_but As System.Windows.Forms.Button
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents Label60 As System.Windows.Forms.Label
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents nout_box As System.Windows.Forms.TextBox
+    Friend WithEvents tb_nrads As System.Windows.Forms.TextBox
+    Friend WithEvents tb_xprad As System.Windows.Forms.TextBox
+    Friend WithEvents ptrack_out_box As System.Windows.Forms.TextBox
+    Friend WithEvents vsmall_box As System.Windows.Forms.TextBox
+    Friend WithEvents eps_box As System.Windows.Forms.TextBox
+    Friend WithEvents Safety_box As System.Windows.Forms.TextBox
+    Friend WithEvents Tiny_box As System.Windows.Forms.TextBox
+    Friend WithEvents Roerr_box As System.Windows.Forms.TextBox
+    Friend WithEvents tb_nparticles As System.Windows.Forms.TextBox
+    Friend WithEvents stepsize_box As System.Windows.Forms.TextBox
+
+End Class

@@ -1,0 +1,66 @@
+Partial Class frmKT3D
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSPBar1 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents tb_courant As System.Windows.Forms.TextBox
+    Friend WithEvents tb_maxtime As System.Windows.Forms.TextBox
+    Friend WithEvents XMLDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PM1 As PanelManager.Controls.PanelManager
+    Friend WithEvents pnl_kt3D_data As PanelManager.Controls.ManagedPanel
+    Friend WithEvents pnl_PT As PanelManager.Controls.ManagedPanel
+    Friend WithEvents DGV_excel_PT As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewCheckBoxColumn1 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents tb_infile As System.Windows.Forms.TextBox
+    Friend WithEvents PM_customP As PanelManager.Controls.PanelManager
+    Friend WithEvents pnl_customgrid As PanelManager.Controls.ManagedPanel
+    Friend WithEvents pnl_customWells As PanelManager.Controls.ManagedPanel
+    Friend WithEvents tb_totPart As System.Windows.Forms.TextBox
+    Friend WithEvents tb_rymx As System.Windows.Forms.TextBox
+    Friend WithEvents tb_rymn As System.Windows.Forms.TextBox
+    Friend WithEvents tb_rxmx As System.Windows.Forms.TextBox
+    Friend WithEvents tb_rxmn As System.Windows.Forms.TextBox
+    Friend WithEvents tb_dr As System.Windows.Forms.TextBox
+    Friend WithEvents Label99 As System.Windows.Forms.Label
+    Friend WithEvents Label98 As System.Windows.Forms.Label
+    Friend WithEvents Label97 As System.Windows.Forms.Label
+    Friend WithEvents Label96 As System.Windows.Forms.Label
+    Friend WithEvents Label95 As System.Windows.Forms.Label
+    Friend WithEvents Label100 As System.Windows.Forms.Label
+    Friend WithEvents tb_SinkS As System.Windows.Forms.TextBox
+    Friend WithEvents Label101 As System.Windows.Forms.Label
+    Friend WithEvents CB_boundary1 As System.Windows.Forms.ComboBox
+    Friend WithEvents DataGridViewTextBoxColumn6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn7 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn8 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn9 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn10 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cb_generateshapes As System.Windows.Forms.CheckBox
+    Friend WithEvents PM_PT_opt As PanelManager.Controls.PanelManager
+    Friend WithEvents ManagedPanel1 As PanelManager.Controls.ManagedPanel
+    Friend WithEvents ManagedPanel2 As PanelManager.Controls.ManagedPanel
+    Friend WithEvents cb_srf As System.Windows.Forms.CheckBox
+    Friend WithEvents PM_Tabs As PanelManager.Controls.PanelManager
+    Friend WithEvents pnl_Var As PanelManager.Controls.ManagedPanel
+    Friend WithEvents pnl_drift As PanelManager.Controls.ManagedPanel
+    Friend WithEvents pnl_partrack As PanelManager.Controls.ManagedPanel
+    Friend WithEvents pnl_st As PanelManager.Controls.ManagedPanel
+    Friend WithEvents pnl_grid As PanelManager.Controls.ManagedPanel
+    Friend WithEvents MenuStrip2 As System.Windows.Forms.MenuStrip
+    Friend WithEvents tsm_grid As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsm_sett As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsm_var As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsm_drift As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsm_pt As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsm_st As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer5 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+
+End Class

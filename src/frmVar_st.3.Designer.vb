@@ -1,0 +1,4 @@
+Partial Class frmVar_st
+    Inherits System.Windows.Forms.Form
+
+End Class
