@@ -119,10 +119,11 @@ Public Class KT3DRenderer
         End If
     End Sub
 
+    Private m_inItemText As Boolean
     Private Sub KT3DRenderer_RenderItemText(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs) Handles Me.RenderItemText
         ' Matched by control Name, so renaming MenuStrip2 in the designer drops this text
-        ' styling.
-        If e.ToolStrip.Name = "MenuStrip2" Then
+        ' styling. The base call below raises this event again, which the flag ends.
+        If e.ToolStrip.Name = "MenuStrip2" And Not m_inItemText Then
             If e.Item.Selected And Not e.Item.Pressed Then
                 e.TextColor = mPublics.sbDark
             ElseIf e.Item.Selected And e.Item.Pressed Then
@@ -137,7 +138,9 @@ Public Class KT3DRenderer
                 End If
 
             End If
+            m_inItemText = True
             MyBase.OnRenderItemText(e)
+            m_inItemText = False
         End If
     End Sub
 

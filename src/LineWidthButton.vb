@@ -15,7 +15,7 @@ Imports System.ComponentModel
   Private _addLinenameToToolTip As Boolean
   Private _originalToolTipText As String
   Public createfill As Boolean
-  Private _LineWidthPicker As LineWidthPicker
+  Private _LineWidthPicker As New LineWidthPicker
   Private _colorRectangle As Rectangle
   Private _pictureRectangle As Rectangle
   Private components As IContainer

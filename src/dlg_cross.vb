@@ -81,7 +81,7 @@ Public Class dlg_cross
                 ' row is counted before the "#" lines are skipped, so a comment line never becomes
                 ' an empty record.
                 row += 1
-                Do While Left(ss, 1) = "#"
+                Do While Strings.Left(ss, 1) = "#"
                     ss = LineInput(file_number)
                 Loop
                 For i = 1 To col
@@ -89,7 +89,7 @@ Public Class dlg_cross
                 Next i
                 ' Column 4 comes from Data_array at the same row index, not from the file, so file
                 ' records must be in the same order as Data_array.
-                array(4, row) = Data_array(4, row)
+                If Data_array.GetUpperBound(0) >= 4 Then array(4, row) = Data_array(4, row)
             Loop
             FileClose(file_number)
             ' ReDim Preserve can change only the last dimension, which is why rows are the second

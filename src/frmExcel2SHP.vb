@@ -298,7 +298,7 @@ Public Class frmExcel2SHP
         Dim k As Integer
         Dim m As Integer
         If header_exists Then
-            For i = 1 To marray.GetUpperBound(0) - 1
+            For i = 1 To marray.GetUpperBound(0)
                 cmbX.Items.Add(marray(i, 0))
                 cmbY.Items.Add(marray(i, 0))
 

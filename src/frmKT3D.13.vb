@@ -18,7 +18,7 @@ Partial Public Class frmKT3D
     Sub run_pt()
         ' Wells must pass the uniqueness check before anything else is touched, so a failed check
         ' leaves the progress bar, cursor and busy flag unchanged.
-        If uniquewells() = False Then Exit Sub
+        If get_uniquewells() = False Then Exit Sub
 
         ' This path always tracks exactly one event.
         num_selected_events = 1
@@ -90,7 +90,6 @@ Partial Public Class frmKT3D
         Else
             nx = mPublics.nx
             ny = mPublics.ny
-            ny = Int((rymx - rymn) / dr) + 1
         End If
         ' pirem is indexed row by y and then column by x.
         ReDim pirem(ny - 1, nx - 1)

@@ -157,7 +157,6 @@ Partial Public Class frmKT3D
         Else
             nrx = nx
             nry = ny
-            nry = Int((rymx - rymn) / dr) + 1
         End If
 
         ' One layer of counts per grid cell, sized from the nrx and nry just computed, so it must

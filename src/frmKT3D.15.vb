@@ -76,7 +76,7 @@ Partial Public Class frmKT3D
         c0 = CSng(tb_c0.Text)
         ktype = cb_ktype.SelectedIndex
         itrend = cb_itrend.SelectedIndex
-        skmean = CLng(skmean_box.Text)
+        skmean = CDbl(skmean_box.Text)
         extfl = extfl_box.Text
         iextve = CLng(iextve_Box.Text)
         idrif1 = CLng(idrif1_box.Text)

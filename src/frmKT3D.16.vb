@@ -13,6 +13,7 @@ Partial Public Class frmKT3D
     Dim mrow As Object()
 
     Private b As Object
+    Private a, c As Single
 
 #Region "IO"
     Public Sub open_par()

@@ -208,7 +208,7 @@ label_error:
 			Result = sf.EditCellValue(0, t, Ponddriftdata(3, t))
 			Result = sf.EditCellValue(1, t, Ponddriftdata(4, t))
 			Result = sf.EditCellValue(2, t, Ponddriftdata(5, t))
-			Result = sf.EditCellValue(3, t, Ponddriftdata(5, t))
+			Result = sf.EditCellValue(3, t, Ponddriftdata(6, t))
 			If Result = False Then GoTo label_error
 		Next t
 

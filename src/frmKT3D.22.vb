@@ -464,20 +464,20 @@ Err:
         _MouseDown = False
     End Sub
 
-    Private Sub SplitContainer1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SplitContainer2.MouseDown
+    Private Sub SplitContainer1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SplitContainer1.MouseDown
         _MouseDown = True
         _MouseX = e.X
         _MouseY = e.Y
     End Sub
 
-    Private Sub SplitContainer1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SplitContainer2.MouseMove
+    Private Sub SplitContainer1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SplitContainer1.MouseMove
         If _MouseDown Then
             Me.Left = Me.Left + (e.X - _MouseX)
             Me.Top = Me.Top + (e.Y - _MouseY)
         End If
     End Sub
 
-    Private Sub SplitContainer1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SplitContainer2.MouseUp
+    Private Sub SplitContainer1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SplitContainer1.MouseUp
         _MouseDown = False
     End Sub
 

@@ -491,5 +491,30 @@ Partial Public Class frmKT3D
 
         maxdrift_l = maxdri
     End Function
+    ''' <summary>
+    ''' Sorts the well columns by their drift number (row 5), keeping the order of wells with the
+    ''' same number.
+    ''' </summary>
+    Sub check_welldrift_inout(ByRef wells(,) As Object)
+        If wells Is Nothing Then Exit Sub
+        Dim k As Integer
+        Dim tmp(wells.GetUpperBound(0)) As Object
+        For i = 1 To wells.GetUpperBound(1)
+            For j = 0 To wells.GetUpperBound(0)
+                tmp(j) = wells(j, i)
+            Next
+            k = i - 1
+            Do While k >= 0
+                If CDbl(wells(5, k)) <= CDbl(tmp(5)) Then Exit Do
+                For j = 0 To wells.GetUpperBound(0)
+                    wells(j, k + 1) = wells(j, k)
+                Next
+                k = k - 1
+            Loop
+            For j = 0 To wells.GetUpperBound(0)
+                wells(j, k + 1) = tmp(j)
+            Next
+        Next
+    End Sub
 
 End Class

@@ -188,7 +188,7 @@ Partial Public Class frmKT3D
         open_datafile()
     End Sub
 
-    Private Sub ixl_box_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ixl_box_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_ixl.SelectedIndexChanged
 
         ' This acts only when the combo has focus, so setting SelectedIndex from code does not
         ' recompute the grid.
@@ -227,7 +227,7 @@ Partial Public Class frmKT3D
 
     End Sub
 
-    Private Sub iyl_box_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub iyl_box_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_iyl.SelectedIndexChanged
 
         If cb_iyl.Focused = True Then
             iyl = cb_iyl.SelectedIndex
@@ -263,7 +263,7 @@ Partial Public Class frmKT3D
         izl = cb_wname.SelectedIndex
     End Sub
 
-    Public Sub show_hide()
+    Public Sub show_hide() Handles ShowHideDataSheetToolStripMenuItem.Click
         If showdata = False Then
 
             'Set form at the correct size
@@ -334,9 +334,11 @@ Partial Public Class frmKT3D
             mes = MsgBox("Do you want to save parameter file " + xparfile + "?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation, "Warning")
             If mes = MsgBoxResult.Yes Then
                 If Do_Save() = False Then
+                    e.Cancel = True
                     Exit Sub
                 End If
             ElseIf mes = MsgBoxResult.Cancel Then
+                e.Cancel = True
                 Exit Sub
             End If
         End If
@@ -461,7 +463,7 @@ Partial Public Class frmKT3D
         _3D.MatrixRotateMa(-rot2, rot1, rot3)
     End Sub
 
-    Public Sub redraw()
+    Public Sub redraw() Handles piccanvas.Paint, Panel5.Paint
         ' Anything drawn through CreateGraphics is lost on the next repaint, so every view change
         ' must call redraw.
         Dim gfx As Graphics = piccanvas.CreateGraphics()
@@ -502,6 +504,122 @@ Partial Public Class frmKT3D
         penBlue.Dispose()
         gfx.Dispose()
         Application.DoEvents()
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        ' Drops the dragged rotations and goes back to the start view set in Load.
+        For kk As Integer = 1 To nrot
+            xrtot(kk) = 0
+            yrtot(kk) = 0
+        Next
+        xrtot(1) = 0
+        yrtot(1) = -1.5
+        nrot = 1
+        recalculate()
+    End Sub
+
+    Private Sub piccanvas_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles piccanvas.MouseDown
+        xx = e.X
+        yy = e.Y
+    End Sub
+
+    ''' <summary>
+    ''' A left drag turns the axes about x and y by 1/100 radian per pixel. Each step is kept in
+    ''' xrtot/yrtot, so recalculate replays it.
+    ''' </summary>
+    Private Sub piccanvas_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles piccanvas.MouseMove
+        If e.Button = MouseButtons.Left And nrot < xrtot.GetUpperBound(0) Then
+            nrot = nrot + 1
+            xrtot(nrot) = (xx - e.X) / 100
+            yrtot(nrot) = (yy - e.Y) / 100
+            Dim xc As Single = xrtot(nrot)
+            Dim yc As Single = yrtot(nrot)
+            _3D.MatrixRotate(yc, xc, 0, _3D.cMR)
+            xc = xrtot(nrot)
+            yc = yrtot(nrot)
+            _3D.MatrixRotate(yc, xc, 0, _3D.xMR)
+            xx = e.X
+            yy = e.Y
+            redraw()
+        End If
+    End Sub
+
+    Private Sub piccanvas_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles piccanvas.MouseUp
+        If e.Button = MouseButtons.Left Then recalculate()
+    End Sub
+
+    Private Sub nUD_HA_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nUD_HA.ValueChanged, tb_ang1.ValueChanged
+        ' Only the user's changes redraw; values set while the form fills are drawn when the
+        ' variogram panel is shown.
+        If nUD_HA.ContainsFocus Or tb_ang1.ContainsFocus Then recalculate()
+    End Sub
+
+    Private Sub tb_aa_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_aa.TextChanged
+        ' The view's anisotropy is the ratio of the two horizontal ranges; for the power model
+        ' tb_aa holds the power, not a range.
+        If tb_aa.Focused And it_combo.SelectedIndex <> 3 And IsNumeric(tb_aa.Text) And IsNumeric(tb_aa1.Text) Then
+            If CDbl(tb_aa1.Text) > 0 Then
+                nUD_HA.Value = Math.Max(nUD_HA.Minimum, Math.Min(nUD_HA.Maximum, CDec(tb_aa.Text / tb_aa1.Text)))
+                recalculate()
+            End If
+        End If
+    End Sub
+
+    Private Sub btn_updgrd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_updgrd.Click
+        setgrid()
+        refresh_form()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the variogram form on the data and the model of the variogram panel; OK brings the
+    ''' fitted model back. The stochastic form works on the events picked first.
+    ''' </summary>
+    Private Sub btn_EditVar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_EditVar.Click
+        If xparfile = "noparfile" Or xparfile = "" Then
+            MsgBox("No active parfile", MsgBoxStyle.Exclamation, "Warning")
+            Exit Sub
+        End If
+        defaultpath = IO.Path.GetDirectoryName(xparfile) & "\"
+        IO.Directory.SetCurrentDirectory(defaultpath)
+        If Not update_array(marray) Then Exit Sub
+        update_par()
+        If Not stochastic Then
+            datafile = IO.Path.GetFileNameWithoutExtension(parfile) & ".in"
+            If Not create_infile(datafile) Then Exit Sub
+        Else
+            Find_events(tot_num_event, m_events, cb_iextv.SelectedIndex)
+            m_event_type = event_type.Kriging
+            If Not event_selector(selected_events, tot_num_event, m_events, num_selected_events, breaktimes, maxtime, True) Then Exit Sub
+        End If
+        m_it = it_combo.SelectedIndex + 1
+        m_cc = tb_cc.Text
+        m_c0 = tb_c0.Text
+        m_ang1 = tb_ang1.Value
+        m_ang2 = tb_ang2.Value
+        m_ang3 = tb_ang3.Value
+        m_a_hmax = CDbl(tb_aa.Text)
+        m_a_hmin = CDbl(tb_aa1.Text)
+        ' The form divides by the vertical range, which 2-D models leave at 0.
+        m_a_vert = IIf(CDbl(tb_aa2.Text) > 0, CDbl(tb_aa2.Text), m_a_hmax)
+        Dim frm As Form
+        If stochastic Then
+            frm = New frmVar_st
+        Else
+            frm = New frmVar
+        End If
+        If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            it_combo.SelectedIndex = m_it - 1
+            tb_cc.Text = m_cc
+            tb_c0.Text = m_c0
+            tb_ang1.Value = m_ang1
+            tb_ang2.Value = m_ang2
+            tb_ang3.Value = m_ang3
+            tb_aa.Text = m_a_hmax
+            tb_aa1.Text = m_a_hmin
+            If vardim = 3 Then tb_aa2.Text = m_a_vert
+            update_par()
+            recalculate()
+        End If
     End Sub
 
     Private Sub idrif10_box_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles idrif10_box.TextChanged
@@ -666,8 +784,7 @@ Partial Public Class frmKT3D
                 Exit Sub
             End If
         End If
-        ' Close raises FormClosing, which asks about saving again unless xparfile is already
-        ' "noparfile".
+        xparfile = "noparfile"
         Close()
         Dispose()
     End Sub

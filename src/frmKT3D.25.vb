@@ -228,14 +228,14 @@ Partial Public Class frmKT3D
             Next n
             grid.Close()
 
-            datafl_shapefile = Path.GetFileNameWithoutExtension(datafl) & "_" & selected_events(i) & "_res.shp"
+            datafl_shapefile = Path.GetFileNameWithoutExtension(datafl) & "_res.shp"
             Call import_res_shp(datafl_shapefile, er, Data_array, res_array)
             If cb_add2Map.Checked Then
                 AddMap(datafl_shapefile)
                 Call do_groups(datafl_shapefile, parfile)
             End If
             'called to update the drift values if they were updated in the .par file
-            Call update_array_res(marray, res_array, selected_events(i))
+            Call update_array_res(marray, res_array, "")
             If header_exists Then
                 Call popul_dgv_w_header(marray)
             Else

@@ -231,9 +231,7 @@ Partial Public Class frmKT3D
                 nry = Int((rymx - rymn) / dr) + 1
                 np = nrx * nry
 
-                ' Two decimals are always written, and a spacing below 1 loses its leading zero,
-                ' so 0.5 becomes ".50".
-                line = "space " & Format(dr, "##.00")
+                line = "space " & dr
                 PrintLine(11, line)
 
                 line = "xmn " & rxmn

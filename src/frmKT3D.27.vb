@@ -10,8 +10,6 @@ Partial Public Class frmKT3D
     Public Sub CreatePT_IN_TT(ByRef filein As String, ByRef nrow As Integer, ByRef pcoord(,) As Object, ByRef xc As Integer, ByRef yc As Integer, ByRef GridFiles() As String, ByRef welldriftfiles() As String, ByRef linedriftfiles() As String, ByRef p2dfile As String, ByRef np As Integer, ByRef nrx As Integer, ByRef nry As Integer, ByRef num_selected_events As Integer, ByRef drifts(,) As Integer)
         Dim Str As String
         Dim temp_dr As Integer
-        ' This is the only assignment to temp_idrif12 in this method, so the backtracking branch
-        ' always reads the third flag as 0.
         temp_idrif12 = 0
         Try
             ' Output mode replaces any existing file; file number 11 must not already be open.
@@ -124,65 +122,63 @@ Partial Public Class frmKT3D
                 ' forward order; with 3 events grid 3 gets breaktimes(1) and grid 1 gets
                 ' breaktimes(3).
                 For i = num_selected_events To 1 Step -1 ' they appear to be flipped but something oddly weird is happening
-                    If temp_idrif10 = 0 And temp_idrif11 = 0 And temp_idrif12 = 0 Then 'no drift files have been selected for all grids
+                    If drifts(1, i) = 0 And drifts(2, i) = 0 And drifts(3, i) = 0 Then 'no drift files have been selected for all grids
                         Str = Path.GetFileName(GridFiles(i)) & " " & "nowells.dat" & " " & "nosinks.dat" & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                     Else
 
-                        ' In backtracking the flags are the same for every grid, and the line
-                        ' drift name is always ls2dfile rather than a per-grid entry.
-                        If temp_idrif10 <> 0 Then     ' Well & line drift has been selected
+                        If drifts(1, i) <> 0 Then     ' Well & line drift has been selected
 
-                            If temp_idrif11 <> 0 AndAlso temp_idrif12 <> 0 Then   'Pond drift has been selected
-                                Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & ls2dfile & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
+                            If drifts(2, i) <> 0 AndAlso drifts(3, i) <> 0 Then   'Pond drift has been selected
+                                Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & linedriftfiles(i) & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                             End If
 
-                            If temp_idrif11 = 0 AndAlso temp_idrif12 <> 0 Then  ' Pond drift has NOT been selected
+                            If drifts(2, i) = 0 AndAlso drifts(3, i) <> 0 Then  ' Pond drift has NOT been selected
                                 Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & "nosinks.dat " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                             End If
 
-                            If temp_idrif11 <> 0 AndAlso temp_idrif12 = 0 Then  ' Pond drift has NOT been selected
-                                Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & ls2dfile & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
+                            If drifts(2, i) <> 0 AndAlso drifts(3, i) = 0 Then  ' Pond drift has NOT been selected
+                                Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & linedriftfiles(i) & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                             End If
 
-                            If temp_idrif11 = 0 AndAlso temp_idrif12 = 0 Then  ' Pond drift has NOT been selected 
+                            If drifts(2, i) = 0 AndAlso drifts(3, i) = 0 Then  ' Pond drift has NOT been selected 
                                 Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & " nosinks.dat  " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                             End If
                         End If
 
-                        If temp_idrif11 <> 0 Then     ' Well drift has NOT Well been selected
+                        If drifts(2, i) <> 0 Then     ' Well drift has NOT Well been selected
 
-                            If temp_idrif10 <> 0 AndAlso temp_idrif12 <> 0 Then   'Pond drift has been selected
-                                Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & ls2dfile & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
+                            If drifts(1, i) <> 0 AndAlso drifts(3, i) <> 0 Then   'Pond drift has been selected
+                                Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & linedriftfiles(i) & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                             End If
 
-                            If temp_idrif10 = 0 AndAlso temp_idrif12 <> 0 Then  ' Pond drift has NOT been selected
-                                Str = Path.GetFileName(GridFiles(i)) & " " & "nowells.dat " & ls2dfile & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
+                            If drifts(1, i) = 0 AndAlso drifts(3, i) <> 0 Then  ' Pond drift has NOT been selected
+                                Str = Path.GetFileName(GridFiles(i)) & " " & "nowells.dat " & linedriftfiles(i) & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                             End If
 
-                            If temp_idrif10 <> 0 AndAlso temp_idrif12 = 0 Then  ' Pond drift has NOT been selected
-                                Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & ls2dfile & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
+                            If drifts(1, i) <> 0 AndAlso drifts(3, i) = 0 Then  ' Pond drift has NOT been selected
+                                Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & linedriftfiles(i) & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                             End If
 
-                            If temp_idrif10 = 0 AndAlso temp_idrif12 = 0 Then  ' Pond drift has NOT been selected 
-                                Str = Path.GetFileName(GridFiles(i)) & " " & "nowells.dat " & ls2dfile & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
+                            If drifts(1, i) = 0 AndAlso drifts(3, i) = 0 Then  ' Pond drift has NOT been selected 
+                                Str = Path.GetFileName(GridFiles(i)) & " " & "nowells.dat " & linedriftfiles(i) & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                             End If
                         End If
 
-                        If temp_idrif12 <> 0 Then     ' pond drift has Pond been selected
+                        If drifts(3, i) <> 0 Then     ' pond drift has Pond been selected
 
-                            If temp_idrif10 <> 0 AndAlso temp_idrif11 <> 0 Then   'Pond drift has been selected
-                                Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & ls2dfile & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000") 'no linedrift file provided
+                            If drifts(1, i) <> 0 AndAlso drifts(2, i) <> 0 Then   'Pond drift has been selected
+                                Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & linedriftfiles(i) & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000") 'no linedrift file provided
                             End If
 
-                            If temp_idrif10 = 0 AndAlso temp_idrif11 <> 0 Then  ' Pond drift has NOT been selected
-                                Str = Path.GetFileName(GridFiles(i)) & " " & "nowells.dat " & ls2dfile & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000") 'no linedrift file provided
+                            If drifts(1, i) = 0 AndAlso drifts(2, i) <> 0 Then  ' Pond drift has NOT been selected
+                                Str = Path.GetFileName(GridFiles(i)) & " " & "nowells.dat " & linedriftfiles(i) & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000") 'no linedrift file provided
                             End If
 
-                            If temp_idrif10 <> 0 AndAlso temp_idrif11 = 0 Then  ' Well drift has Well been selected
+                            If drifts(1, i) <> 0 AndAlso drifts(2, i) = 0 Then  ' Well drift has Well been selected
                                 Str = Path.GetFileName(GridFiles(i)) & " " & welldriftfiles(i) & " " & " nosinks.dat " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                             End If
 
-                            If temp_idrif10 = 0 AndAlso temp_idrif11 = 0 Then  ' All drifts have been selected 
+                            If drifts(1, i) = 0 AndAlso drifts(2, i) = 0 Then  ' All drifts have been selected 
                                 Str = Path.GetFileName(GridFiles(i)) & " " & "nowells.dat" & "    nosinks.dat" & " " & Format(breaktimes(num_selected_events - i + 1), "#0.0000")
                             End If
                         End If
@@ -235,8 +231,7 @@ Partial Public Class frmKT3D
                 ' The np parameter hides the field of the same name, so the caller's variable
                 ' receives the count, not the field.
                 np = nrx * nry
-                ' "##.00" drops a leading zero: 2.5 is written "2.50" and 0.5 is written ".50".
-                Str = "space " & Format(dr, "##.00")
+                Str = "space " & dr
                 PrintLine(11, Str)
                 Str = "xmn " & rxmn
                 PrintLine(11, Str)
@@ -257,9 +252,6 @@ Partial Public Class frmKT3D
 
                 nrx = nx
                 nry = ny
-                ' This replaces the value just copied from ny. CInt rounds where Int truncates, so
-                ' a 95 range with dr 10 gives 11 here against 10 in the rectangular-grid branch.
-                nry = CInt((rymx - rymn) / dr) + 1
                 Str = "nparticles " & nrow
                 PrintLine(11, Str)
 

@@ -58,7 +58,7 @@ Partial Public Class frmKT3D
             Exit Sub
         End If
         m_summary = m_summary & "Total Number of Events selected: " & num_selected_events & vbCrLf
-        Dim postdefined_variance As Long = 0
+        postdefined_variance = 0
         er = 0
         If chkVar.Checked Then
             postdefined_variance = 1
@@ -278,9 +278,8 @@ Partial Public Class frmKT3D
                         If nz = 1 Then
                             gridfile = defaultpath & tempn & "_" & selected_events(ievent) & ".asc"
                         Else
-                            ' Single-layer file names carry the event name, while layered file
-                            ' names carry the layer number.
-                            gridfile = defaultpath & tempn & "L-" & j & ".asc"
+                            ' Layered file names carry the event name and the layer number.
+                            gridfile = defaultpath & tempn & "_" & selected_events(ievent) & "L-" & j & ".asc"
                         End If
                         Filter = "ASCII grid (*.asc)|*.asc"
                         Dim grid As String

@@ -97,7 +97,7 @@ Partial Public Class frmKT3D
                 row = row + 1
                 ' Comment lines starting with "#" are skipped after the row counter has already
                 ' advanced.
-                Do While Left(line, 1) = "#"
+                Do While Strings.Left(line, 1) = "#"
                     line = LineInput(n)
 
                 Loop

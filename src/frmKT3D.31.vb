@@ -160,7 +160,7 @@ Partial Public Class frmKT3D
 
 
     End Sub
-    Private Sub cb_createXML_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cb_createXML_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_createXML.CheckedChanged
         If cb_createXML.Checked Then
             create_xml = True
         Else
@@ -172,7 +172,7 @@ Partial Public Class frmKT3D
     ''' The stochastic case with PT type 0 forces track type 0 and locks the x/y location picks.
     ''' When showdata is set, it returns before do_parttype runs.
     ''' </summary>
-    Sub set_PT_options()
+    Sub set_PT_options() Handles cb_PTType.SelectedIndexChanged
         If stochastic = True AndAlso cb_PTType.SelectedIndex = 0 Then
             track_type.SelectedIndex = 0
 

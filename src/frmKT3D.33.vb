@@ -298,7 +298,7 @@ Partial Public Class frmKT3D
         busy = False
     End Sub
 
-    Private Sub cb_refresh_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub cb_refresh_CheckedChanged(sender As Object, e As EventArgs) Handles cb_refresh.CheckedChanged
         If cb_refresh.Checked = True Then
             m_refresh = True
         Else

@@ -238,6 +238,22 @@ Partial Public Class frmKT3D
         plot_ls2ddrift()
     End Sub
 
+    Private Sub TSM_WellDrif_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSM_WellDrif.Click
+        plot_welldrift()
+    End Sub
+
+    Private Sub TSM_DataPoints_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSM_DataPoints.Click
+        plot_datafl()
+    End Sub
+
+    Private Sub TSM_ColorFlood_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSM_ColorFlood.Click
+        plot_colorflood()
+    End Sub
+
+    Private Sub TSM_KrigedNod_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSM_KrigedNod.Click, TSM_GridMesh.Click
+        plot_gridpoints()
+    End Sub
+
     ''' <summary>
     ''' Writes line drift shapefiles. In stochastic runs, only the lines of each selected event are
     ''' included.

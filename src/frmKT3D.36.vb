@@ -51,10 +51,9 @@ Partial Public Class frmKT3D
             ' existing well number.
             oldwellnumber = weldriftdata.GetUpperBound(1)
         End If
-        append_welldrift()
 
         'get the new drift info
-        If Not get_welldrift() Then
+        If Not append_welldrift() AndAlso weldriftdata IsNot Nothing Then
             Dim i As Integer
             'pad the weldriftdata array with a new data line for the new bore
             i = weldriftdata.GetUpperBound(0)

@@ -390,15 +390,16 @@ Partial Public Class frmKT3D
 
         Dim dlg As New OpenFileDialog
 
-        FileOpen(11, "x:/1051/grd.lst", OpenMode.Input, OpenAccess.Read, OpenShare.Default)
+        dlg.Title = "Select the list of Surfer Grid Files."
+        If dlg.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Return
+        FileOpen(11, dlg.FileName, OpenMode.Input, OpenAccess.Read, OpenShare.Default)
 
 
-        ' Reads exactly 33 names from the list file and writes each converted grid beside its
-        ' source with an .asc extension. i is the class-level field, so it is left at 34
-        ' afterwards.
-        For i = 1 To 33
+        ' Reads every name in the list file (relative to the list's folder) and writes each
+        ' converted grid beside its source with an .asc extension.
+        Do While Not EOF(11)
             gridfile = LineInput(11)
-            gridfile = "x:/1051/" & gridfile
+            gridfile = Path.Combine(Path.GetDirectoryName(dlg.FileName), gridfile)
 
 
             FileOpen(1, gridfile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
@@ -424,7 +425,7 @@ Partial Public Class frmKT3D
 
             UTL_writeASCIIASC(blank, nx, ny, nz, catin(0, 0, 0), xmn, ymn, xsiz, ysiz, 1, msg, goutfile, Len(msg), Len(goutfile))
 
-        Next
+        Loop
         FileClose(11)
 
     End Sub

@@ -53,6 +53,14 @@ Partial Public Class frmKT3D
             End If
 
 
+        ElseIf System.IO.Path.GetExtension(cfile) = ".grd" Then
+            msg = "OK                                                                "
+            UTL_WRITESRFGRD(msg, cfile, nx, ny, nz, catin(0, 0, 0), xmn, ymn, xsiz, ysiz, 1, Len(msg), Len(cfile))
+            If msg <> "OK                                                                " Then
+                MsgBox(Trim(msg))
+                Exit Sub
+            End If
+
         ElseIf System.IO.Path.GetExtension(cfile) = ".kbf" Then
             kbfile = cfile
             DoSave_kbf(kbfile)

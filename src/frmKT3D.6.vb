@@ -24,7 +24,7 @@ Partial Public Class frmKT3D
             ' The loop skips lines until one begins with "STAR" (InStr returns 1 only when the
             ' match is at the start); a file without such a line throws at end of file and ends in
             ' the outer Catch.
-            Do : line = LineInput(1)
+            Do : line = LineInput(ifl)
             Loop While InStr(1, line, "STAR") <> 1
             line = LineInput(ifl)
             datafl = line
@@ -112,7 +112,7 @@ Partial Public Class frmKT3D
             extfl = wordparse(line, 0, 0)
             line = LineInput(ifl)
             iextve = wordparse(line, 0, 0)
-            line = LineInput(1)
+            line = LineInput(ifl)
             nst = wordparse(line, 0, 0)
             c0 = wordparse(line, 0, 0)
             ' With nst of zero or less the variogram arrays keep their earlier size and no
@@ -128,7 +128,7 @@ Partial Public Class frmKT3D
                     ang1(i) = wordparse(line, 0, 0)
                     ang2(i) = wordparse(line, 0, 0)
                     ang3(i) = wordparse(line, 0, 0)
-                    line = LineInput(1)
+                    line = LineInput(ifl)
                     aa(i) = wordparse(line, 0, 0)
                     aa1(i) = wordparse(line, 0, 0)
                     aa2(i) = wordparse(line, 0, 0)

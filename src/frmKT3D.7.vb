@@ -35,7 +35,7 @@ Partial Public Class frmKT3D
                 ' The row is counted before comment lines are skipped, so a comment block just
                 ' takes the next line as this row's data.
                 row = row + 1 ' count the rows
-                Do While Left(line, 1) = "#" ' skip any comments
+                Do While Strings.Left(line, 1) = "#" ' skip any comments
                     line = LineInput(f)
                 Loop
                 For i = 1 To col
@@ -186,8 +186,8 @@ Partial Public Class frmKT3D
         ReportProgress("", 15, "")
 
 
-        iextv = 0
-        If chkVar.Checked = True Then iextv = 1
+        postdefined_variance = 0
+        If chkVar.Checked = True Then postdefined_variance = 1
 
 
         'Determine if 2D or 3D

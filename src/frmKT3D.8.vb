@@ -178,8 +178,8 @@ Partial Public Class frmKT3D
                             Return False
                         End If
                         count = count + 1
-                        Data_array(4, count) = marray(variable_col, j)
-                        Data_array(5, count) = marray(X_col, j)
+                        Data_array(4, count) = marray(X_col, j)
+                        Data_array(5, count) = marray(variable_col, j)
                     End If
                 Next
             End If

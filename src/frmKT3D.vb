@@ -92,7 +92,7 @@ Partial Public Class frmKT3D
     Public datafile As String
     Dim statustext As String
     Dim gfname As String
-    Dim grid As MapWinGIS.Grid
+    Dim grid As New MapWinGIS.Grid
     Dim col As Integer
     Dim row As Integer
     Dim z As Single

@@ -9,7 +9,7 @@ Public Class frmXY
     Private Sub frmGridExtend_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         'FORMS Unload
         g_MW.View.Draw.ClearDrawing(m_hDraw)
-        mBL = Nothing
+        mXY = Nothing
         m_GetXY = False
         MeasuringCurrently = False
     End Sub
@@ -24,7 +24,7 @@ ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         End If
 
         g_MW.View.CursorMode = MapWinGIS.tkCursorMode.cmSelection
-        m_GetBoundLine = False
+        m_GetXY = False
         MeasuringCurrently = False
         ' OK, Cancel and Button2 all close through here, so each of them shows the main tool
         ' again.

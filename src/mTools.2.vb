@@ -242,7 +242,7 @@ Partial Module mTools
     ''' A cmax of zero or more splits on space, comma or tab. A negative cmax instead cuts a
     ''' fixed-width field of -cmax characters. Example: "  12.5,, 7" gives "12.5" and leaves "7".
     ''' </summary>
-    Function wordparse(ByRef line As String, ByVal cmax As Integer, ByRef vflg As Integer) As String
+    Function wordparse(ByRef line As String, ByVal cmax As Integer, Optional ByRef vflg As Integer = 0) As String
         'returns next value in de|limited line
         Dim xx, c1, c2, c3, c0, cmin As Integer
         Dim mode As Boolean

@@ -102,7 +102,7 @@ Partial Module mTools
         numdatufile = 0
         For i = 0 To numdatum - 1
             'note that number of points is unknown
-            If array(2, i) <> 0 Then
+            If array(3, i) <> 0 Then
                 numdatufile = numdatufile + 1
             End If
         Next
@@ -110,7 +110,7 @@ Partial Module mTools
             FileOpen(2, file, OpenMode.Output)
             PrintLine(2, numdatufile)
             For i = 0 To numdatum - 1
-                If array(2, i) <> 0 Then
+                If array(3, i) <> 0 Then
                     For j = 1 To 7
                         Print(2, CStr(array(j, i)), TAB())
                     Next
@@ -139,7 +139,7 @@ Partial Module mTools
         Dim finduniq(1) As Object
         Dim col As Integer = 3 'column with line name
         ReDim uniquerowofvalues(1)
-        Find_unique(uniqueline, finduniq, uniquerowofvalues, array, col, False)
+        Find_unique(uniqueline, finduniq, uniquerowofvalues, array, col, Not header_exists)
         ' The file starts with the number of groups found by name in column 3.
         numuniq = uniquerowofvalues.GetUpperBound(0) + 1
         Try
@@ -184,7 +184,7 @@ Partial Module mTools
         numdatufile = 0 ' unknown
         uniqueline = -1
         Dim finduniq(1) As Object
-        Find_unique(uniqueline, finduniq, uniquerowofvalues, array, col, False)
+        Find_unique(uniqueline, finduniq, uniquerowofvalues, array, col, Not header_exists)
         numuniq = uniquerowofvalues.GetUpperBound(0) + 1
         Try
             FileOpen(2, file, OpenMode.Output)

@@ -81,7 +81,7 @@ Public Class mwKT3D_H2O
         Catch ex As Exception
         End Try
     End Sub
-    Public Sub LayerSelected(ByVal Handle As Integer)
+    Public Sub LayerSelected(ByVal Handle As Integer) Implements MapWindow.Interfaces.IPlugin.LayerSelected
 
         Setcolors(Handle)
     End Sub
@@ -175,6 +175,7 @@ Public Class mwKT3D_H2O
 
         ElseIf m_GetBoundLine = True And g_MW.View.CursorMode = tkCursorMode.cmSelection Then
             Bound_Lines(x, y)
+            MeasuringScreenPointStart = New System.Drawing.Point(x, y)
         ElseIf m_GetScreenPonds = True And g_MW.View.CursorMode = tkCursorMode.cmSelection Then
             g_MW.View.CursorMode = tkCursorMode.cmSelection
             If PolyX.Count = 0 Then
@@ -262,6 +263,21 @@ Public Class mwKT3D_H2O
             Handled = True
         End If
 
+    End Sub
+
+    Public Sub MapMouseMove(ByVal ScreenX As Integer, ByVal ScreenY As Integer, ByRef Handled As Boolean) Implements MapWindow.Interfaces.IPlugin.MapMouseMove
+        Dim xxd, yyd As Double
+        If mKT3D Is Nothing OrElse mKT3D.IsDisposed Then Exit Sub
+        g_MW.View.PixelToProj(ScreenX, ScreenY, xxd, yyd)
+        mKT3D.show_Z(xxd, yyd)
+    End Sub
+
+    ' A bound line runs from the mouse-down point to the mouse-up point.
+    Public Sub MapMouseUp(ByVal Button As Integer, ByVal Shift As Integer, ByVal x As Integer, ByVal y As Integer, ByRef Handled As Boolean) Implements MapWindow.Interfaces.IPlugin.MapMouseUp
+        If m_GetBoundLine = True And g_MW.View.CursorMode = tkCursorMode.cmSelection Then
+            MeasuringScreenPointFinish = New System.Drawing.Point(x, y)
+            DrawBoundLines()
+        End If
     End Sub
 
     Public Sub Message(ByVal msg As String, ByRef Handled As Boolean) Implements MapWindow.Interfaces.IPlugin.Message

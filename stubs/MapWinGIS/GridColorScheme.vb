@@ -1,0 +1,42 @@
+' Stand-in for MapWinGIS: GridColorScheme, the colour breaks of a grid legend.
+Imports System.Drawing
+
+Namespace MapWinGIS
+
+    Public Class GridColorBreak
+        Public Property LowValue As Double
+        Public Property HighValue As Double
+        Public Property LowColor As Color
+        Public Property HighColor As Color
+        Public Property Caption As String = ""
+    End Class
+
+    Public Class GridColorScheme
+        Private m_breaks As New List(Of GridColorBreak)
+
+        Public ReadOnly Property NumBreaks As Integer
+            Get
+                Return m_breaks.Count
+            End Get
+        End Property
+
+        Public ReadOnly Property Break(ByVal Index As Integer) As GridColorBreak
+            Get
+                Return m_breaks(Index)
+            End Get
+        End Property
+
+        Public Sub InsertBreak(ByVal BrkInfo As GridColorBreak)
+            m_breaks.Add(BrkInfo)
+        End Sub
+
+        Public Sub Clear()
+            m_breaks.Clear()
+        End Sub
+    End Class
+
+    Public Class GridColorSchemeClass
+        Inherits GridColorScheme
+    End Class
+
+End Namespace

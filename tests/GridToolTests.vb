@@ -1,0 +1,494 @@
+Imports System.Reflection
+Imports KT3D_H2O
+
+''' <summary>
+''' The plotting jobs (J39-J42) and the grid tools (J43-J48), each run from the main window on
+''' small input files made here; the files written are read back and looked for in the host's
+''' layer list.
+''' </summary>
+Public Class GridToolTests
+
+#Region "Helpers"
+    ''' <summary>Answers the windows a job opens, one step after the other.</summary>
+    Private Class Answerer
+        Public ReadOnly Seen As New List(Of String)
+        Public ReadOnly Errors As New List(Of String)
+        Public ReadOnly Steps As New Queue(Of Tuple(Of String, Action(Of Form)))
+        Public Tm As System.Windows.Forms.Timer
+        Private ReadOnly m_done As New HashSet(Of Form)
+
+        Public Sub Tick()
+            If Steps.Count = 0 Then Tm.Stop() : Return
+            Dim st = Steps.Peek()
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If f.Visible AndAlso Not m_done.Contains(f) AndAlso (f.Text.Contains(st.Item1) OrElse f.GetType().Name.Contains(st.Item1)) Then
+                    m_done.Add(f)
+                    Steps.Dequeue()
+                    Dim fld = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Seen.Add(f.Text & ": " & If(fld Is Nothing, "", CStr(fld.GetValue(f))))
+                    f.BeginInvoke(New MethodInvoker(Sub()
+                                                        Try
+                                                            st.Item2.Invoke(f)
+                                                        Catch ex As Exception
+                                                            Errors.Add(ex.ToString())
+                                                        End Try
+                                                    End Sub))
+                    Exit For
+                End If
+            Next
+        End Sub
+
+        ''' <summary>Every step was taken, without errors.</summary>
+        Public Sub Finish()
+            UI.Run(Sub() Tm.Stop())
+            Assert.Empty(Errors)
+            Assert.True(Steps.Count = 0, "windows not seen: " & String.Join(", ", Steps.Select(Function(s) s.Item1)) & " / seen: " & String.Join(" | ", Seen))
+        End Sub
+    End Class
+
+    Private Shared Function Answers(ByVal ParamArray steps() As Tuple(Of String, Action(Of Form))) As Answerer
+        Dim a As New Answerer
+        For Each s In steps
+            a.Steps.Enqueue(s)
+        Next
+        UI.Run(Sub()
+                   a.Tm = New System.Windows.Forms.Timer With {.Interval = 100}
+                   AddHandler a.Tm.Tick, Sub() a.Tick()
+                   a.Tm.Start()
+               End Sub)
+        Return a
+    End Function
+
+    Private Shared Function Dlg(ByVal key As String, ByVal act As Action(Of Form)) As Tuple(Of String, Action(Of Form))
+        Return Tuple.Create(key, act)
+    End Function
+
+    Private Shared Iterator Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        For Each x As Control In c.Controls
+            Yield x
+            For Each y In AllControls(x)
+                Yield y
+            Next
+        Next
+    End Function
+
+    ''' <summary>Types the path into the (Mono, managed) open/save file dialog and presses its button.</summary>
+    Private Shared Function FileAns(ByVal file As String) As Tuple(Of String, Action(Of Form))
+        Return Dlg("DialogForm", Sub(f)
+                                     Dim box = AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList)
+                                     box.Text = file
+                                     AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Save") OrElse b.Text.Contains("Open")).PerformClick()
+                                 End Sub)
+    End Function
+
+    Private Shared Function Box(ByVal result As DialogResult) As Tuple(Of String, Action(Of Form))
+        Return Dlg("MessageBoxForm", Sub(f) f.DialogResult = result)
+    End Function
+
+    ''' <summary>Opens the main window and makes a new single-event project in a new folder.</summary>
+    Private Shared Function NewProject(ByVal name As String, ByRef dir As String) As frmKT3D
+        Dim f = Host.Open()
+        dir = Host.NewFolder(name)
+        Dim a = Answers(FileAns(Path.Combine(dir, name & ".xpar")))
+        UI.Run(Sub()
+                   Assert.True(f.Do_New())
+                   f.cb_overwrite.Checked = False
+                   f.cb_add2Map.Checked = True
+               End Sub)
+        a.Finish()
+        Return f
+    End Function
+
+    Private Shared Function HasLayer(ByVal file As String) As Boolean
+        Dim found As Boolean
+        UI.Run(Sub()
+                   With Host.Main.Layers
+                       For i = 0 To .NumLayers - 1
+                           If String.Compare(Path.GetFullPath(.Item(.GetHandle(i)).FileName), Path.GetFullPath(file), True) = 0 Then found = True
+                       Next
+                   End With
+               End Sub)
+        Return found
+    End Function
+
+    Private Shared Function ReadShp(ByVal file As String, ByVal type As MapWinGIS.ShpfileType) As MapWinGIS.Shapefile
+        Dim sf As New MapWinGIS.Shapefile
+        Assert.True(sf.Open(file), file)
+        Assert.Equal(type, sf.ShapefileType)
+        Return sf
+    End Function
+
+    Private Shared Function FieldIndex(ByVal sf As MapWinGIS.Shapefile, ByVal name As String) As Integer
+        For j = 0 To sf.NumFields - 1
+            If sf.Field(j).Name = name Then Return j
+        Next
+        Throw New Exception("no field " & name)
+    End Function
+
+    Private Shared Function ReadGrid(ByVal file As String) As MapWinGIS.Grid
+        Dim g As New MapWinGIS.Grid
+        Assert.True(g.Open(file), file)
+        Return g
+    End Function
+
+    ''' <summary>An ESRI ASCII grid, rows given north first.</summary>
+    Private Shared Sub WriteAsc(ByVal fname As String, ByVal xll As Double, ByVal yll As Double, ByVal d As Double, ByVal ParamArray rows() As String)
+        File.WriteAllText(fname, "NCOLS " & rows(0).Split(" "c).Length & vbLf & "NROWS " & rows.Length & vbLf &
+                          "XLLCENTER " & xll & vbLf & "YLLCENTER " & yll & vbLf & "DX " & d & vbLf & "DY " & d & vbLf &
+                          "NODATA_VALUE -9999" & vbLf & String.Join(vbLf, rows) & vbLf)
+    End Sub
+
+    ''' <summary>Reads a .kbf/.cbf back: (nx, ny, ntime), the days and a(ix, iy north first, slice).</summary>
+    Private Shared Function ReadPbf(ByVal file As String, ByRef days() As Integer) As Double(,,)
+        Dim msg As String = "OK" & Space(62)
+        Dim xmin, ymin, rot, dx, dy As Double
+        Dim nx, ny, nz, nt As Integer
+        UTL_readPBFSize(msg, xmin, ymin, rot, dx, dy, nx, ny, nz, nt, file, Len(msg), Len(file))
+        Assert.Equal("OK", Trim(msg))
+        Dim a(nx - 1, ny - 1, nt * nz - 1) As Double
+        Dim xl(Math.Max(nx - 2, 0)), yl(Math.Max(ny - 2, 0)) As Double
+        ReDim days(nt - 1)
+        Dim nodata As Double
+        UTL_readPBF(nodata, nx, ny, nz, xl(0), yl(0), xmin, ymin, rot, nt, days(0), a(0, 0, 0), msg, file, Len(msg), Len(file))
+        Assert.Equal("OK", Trim(msg))
+        Return a
+    End Function
+#End Region
+
+    ' J39: Plot > Contours on a grid whose value is its x coordinate: the 25 line is x = 25.
+    <Fact>
+    Public Sub J39_ContoursOfAGrid()
+        Dim dir As String = Nothing
+        Dim f = NewProject("j39", dir)
+        Dim grd = Path.Combine(dir, "h.asc"), shp = Path.Combine(dir, "h_contour.shp")
+        WriteAsc(grd, 0, 0, 10, "0 10 20 30 40", "0 10 20 30 40", "0 10 20 30 40", "0 10 20 30 40")
+        Dim a = Answers(FileAns(grd), FileAns(shp),
+                        Dlg("frmContour", Sub(c)
+                                              Dim fc = DirectCast(c, frmContour)
+                                              fc.rdFl.Checked = True
+                                              fc.tb_FLInterval.Text = "25"
+                                              fc.Button2.PerformClick()
+                                          End Sub),
+                        Box(DialogResult.OK))
+        UI.Run(Sub() f.TSM_Contours.PerformClick())
+        a.Finish()
+        Assert.Contains("Done! The contour shapefile has been generated.", a.Seen.Last())
+
+        Dim sf = ReadShp(shp, MapWinGIS.ShpfileType.SHP_POLYLINE)
+        Assert.Equal(1, sf.NumShapes)
+        Assert.Equal(25.0, CDbl(sf.CellValue(FieldIndex(sf, "ELEV"), 0)))
+        Dim line = sf.Shape(0)
+        Assert.Equal(4, line.numPoints)
+        For p = 0 To line.numPoints - 1
+            Assert.Equal(25.0, line.Point(p).x, 6)
+        Next
+        sf.Close()
+        Assert.True(File.Exists(Path.ChangeExtension(shp, ".xshp")))
+        Assert.True(HasLayer(shp))
+    End Sub
+
+    ' J40: Plot > Well Drift, ADD Wells, Line Drift, Pond Drift, Kriged Nodes and Color Flood.
+    <Fact>
+    Public Sub J40_DriftFeaturesNodesAndFlood()
+        Dim dir As String = Nothing
+        Dim f = NewProject("j40", dir)
+        Dim p = Path.Combine(dir, "j40")
+        UI.Run(Sub()
+                   ' as the drift dialogs leave them: one column per well / point / pond
+                   weldriftdata = New Object(,) {{True, True}, {100.0, 300.0}, {200.0, 400.0}, {-50.0, 20.0}, {0.5, 0.5}, {1, 1}, {"R", "R"}, {"W1", "W2"}}
+                   theiswelldata = New Object(,) {{True}, {150.0}, {250.0}, {-100.0}, {"A1"}, {"R"}, {"Extraction"}}
+                   Linedriftdata = New Object(,) {{True, True, True}, {0.0, 50.0, 100.0}, {10.0, 10.0, 60.0}, {"L1", "L1", "L1"}, {1, 1, 1}, {"H", "H", "H"}}
+                   Ponddriftdata = New Object(,) {{True}, {500.0}, {600.0}, {"P1"}, {1}, {2.5}, {40.0}}
+                   f.TSM_Plot.PerformClick()
+               End Sub)
+        For Each item In {Tuple.Create(f.TSM_WellDrif, "_WD"), Tuple.Create(f.tsm_Addwells, "_AW"), Tuple.Create(f.TSM_LineDriftData, "_LD"),
+                          Tuple.Create(f.TSM_PondDriftData, "_PD"), Tuple.Create(f.TSM_KrigedNod, "-kriged_points")}
+            Dim a = Answers(FileAns(p & item.Item2 & ".shp"))
+            UI.Run(Sub()
+                       ' as kriging leaves them: a 3 x 2 grid, iy = 0 the southern row
+                       nx = 3 : ny = 2 : xmn = 0 : ymn = 0 : xsiz = 10 : ysiz = 10
+                       catin = New Double(2, 1, 0) {{{1}, {4}}, {{2}, {5}}, {{3}, {6}}}
+                       item.Item1.PerformClick()
+                   End Sub)
+            a.Finish()
+        Next
+        Dim fl = Answers(FileAns(Path.Combine(dir, "h.asc")))
+        WriteAsc(Path.Combine(dir, "h.asc"), 0, 0, 10, "1 2", "3 4")
+        UI.Run(Sub() f.TSM_ColorFlood.PerformClick())
+        fl.Finish()
+
+        Dim sf = ReadShp(p & "_WD.shp", MapWinGIS.ShpfileType.SHP_POINT)
+        Assert.Equal(2, sf.NumShapes)
+        Assert.Equal(300.0, sf.Shape(1).Point(0).x)
+        Assert.Equal(400.0, sf.Shape(1).Point(0).y)
+        Assert.Equal("W2", CStr(sf.CellValue(FieldIndex(sf, "WellName"), 1)))
+        sf.Close()
+        sf = ReadShp(p & "_AW.shp", MapWinGIS.ShpfileType.SHP_POINT)
+        Assert.Equal(1, sf.NumShapes)
+        Assert.Equal(150.0, sf.Shape(0).Point(0).x)
+        Assert.Equal(-100.0, CDbl(sf.CellValue(FieldIndex(sf, "Q"), 0)))
+        sf.Close()
+        sf = ReadShp(p & "_LD.shp", MapWinGIS.ShpfileType.SHP_POLYLINE)
+        Assert.Equal(1, sf.NumShapes)
+        Assert.Equal(3, sf.Shape(0).numPoints)
+        Assert.Equal(60.0, sf.Shape(0).Point(2).y)
+        sf.Close()
+        sf = ReadShp(p & "_PD.shp", MapWinGIS.ShpfileType.SHP_POLYGON)
+        Assert.Equal(1, sf.NumShapes)
+        Assert.Equal(500.0, sf.Shape(0).Point(25).x, 6)
+        Assert.Equal(640.0, sf.Shape(0).Point(25).y, 6)
+        Assert.Equal(40.0, CDbl(sf.CellValue(FieldIndex(sf, "Radius"), 0)))
+        sf.Close()
+        sf = ReadShp(p & "-kriged_points.shp", MapWinGIS.ShpfileType.SHP_POINT)
+        Assert.Equal(6, sf.NumShapes)
+        For k = 0 To 5
+            Dim pt = sf.Shape(k).Point(0)
+            Assert.Equal(pt.x / 10 + 1 + 3 * pt.y / 10, CDbl(sf.CellValue(FieldIndex(sf, "KrigVal"), k)))
+        Next
+        sf.Close()
+        For Each s In {"_WD", "_AW", "_LD", "_PD", "-kriged_points"}
+            Assert.True(HasLayer(p & s & ".shp"), s)
+        Next
+        Assert.True(HasLayer(Path.Combine(dir, "h.asc")))
+    End Sub
+
+    ' J40 (data points) and J41: data loaded from a text file, plotted, and the residuals
+    ' against a grid sampled at each point.
+    <Fact>
+    Public Sub J41_DataPointsAndResiduals()
+        Dim dir As String = Nothing
+        Dim f = NewProject("j41", dir)
+        Dim data = Path.Combine(dir, "data.txt"), grd = Path.Combine(dir, "k.asc")
+        File.WriteAllText(data, "X,Y,Head,Name" & vbCrLf & "5,5,12.5,A" & vbCrLf & "15,15,13,B" & vbCrLf & "25,5,11,C" & vbCrLf)
+        WriteAsc(grd, 5, 5, 10, "1 2 3", "4 5 6")
+        Dim a = Answers(FileAns(data))
+        UI.Run(Sub() f.NewDataSetToolStripMenuItem.PerformClick())
+        a.Finish()
+
+        a = Answers(FileAns(Path.Combine(dir, "j41.shp")))
+        UI.Run(Sub() f.TSM_DataPoints.PerformClick())
+        a.Finish()
+        Dim sf = ReadShp(Path.Combine(dir, "j41.shp"), MapWinGIS.ShpfileType.SHP_POINT)
+        Assert.Equal(3, sf.NumShapes)
+        Assert.Equal(15.0, sf.Shape(1).Point(0).x)
+        sf.Close()
+        Assert.True(HasLayer(Path.Combine(dir, "j41.shp")))
+
+        Dim res = Path.Combine(dir, "j41_res.shp")
+        a = Answers(FileAns(grd), FileAns(res))
+        UI.Run(Sub() f.ResidualsToolStripMenuItem.PerformClick())
+        a.Finish()
+        sf = ReadShp(res, MapWinGIS.ShpfileType.SHP_POINT)
+        Assert.Equal(3, sf.NumShapes)
+        Dim expect = {Tuple.Create(4.0, 8.5), Tuple.Create(2.0, 11.0), Tuple.Create(6.0, 5.0)}
+        For k = 0 To 2
+            Assert.Equal(expect(k).Item1, CDbl(sf.CellValue(FieldIndex(sf, "GridedWL"), k)))
+            Assert.Equal(expect(k).Item2, CDbl(sf.CellValue(FieldIndex(sf, "Residual"), k)))
+        Next
+        sf.Close()
+        Assert.True(HasLayer(res))
+    End Sub
+
+    ' J42: Theis drawdown of one ADD well; 10 m away u = r²S/(4Tt) = 0.01, W(u) = 4.03793.
+    <Fact>
+    Public Sub J42_AddWellDrawdownGrid()
+        Dim dir As String = Nothing
+        Dim f = NewProject("j42", dir)
+        UI.Run(Sub()
+                   f.tb_xmn.Text = "0" : f.tb_xmx.Text = "40" : f.nx_box.Text = "5" : f.tb_xsiz.Text = "10"
+                   f.tb_ymn.Text = "0" : f.tb_ymx.Text = "40" : f.ny_box.Text = "5" : f.tb_ysiz.Text = "10"
+                   f.tb_trans.Text = "100" : f.tb_storage.Text = "0.04" : f.tb_Time.Text = "1"
+                   f.cb_overwrite.Checked = True
+                   theiswelldata = New Object(,) {{True}, {20.0}, {20.0}, {-100.0}, {"A1"}, {"R"}, {"Extraction"}}
+                   f.AddWellsDrowdownToolStripMenuItem.PerformClick()
+               End Sub)
+        Dim dd = Path.Combine(dir, "j42_DD.asc")
+        Dim g = ReadGrid(dd)
+        Assert.Equal(5, g.Header.NumberCols)
+        Assert.Equal(10.0, g.Header.dX)
+        Dim c, r As Integer
+        g.ProjToCell(30, 20, c, r)
+        Assert.Equal(100 * 4.037929 / (4 * Math.PI * 100), g.Value(c, r), 4)
+        g.ProjToCell(20, 30, c, r)
+        Assert.Equal(100 * 4.037929 / (4 * Math.PI * 100), g.Value(c, r), 4)
+        Assert.True(HasLayer(dd))
+    End Sub
+
+    ' J43: Surfer .grd to .asc from the menu, and the batch button on a list of grids.
+    <Fact>
+    Public Sub J43_SurferGridToAscii()
+        Dim dir As String = Nothing
+        Dim f = NewProject("j43", dir)
+        Dim grd = Path.Combine(dir, "a.grd"), asc = Path.Combine(dir, "a.asc")
+        ' Surfer rows go south first
+        File.WriteAllText(grd, "DSAA" & vbLf & "3 2" & vbLf & "0 20" & vbLf & "0 10" & vbLf & "1 6" & vbLf & "1 2 3" & vbLf & "4 5 6" & vbLf)
+        Dim a = Answers(FileAns(grd), FileAns(asc))
+        UI.Run(Sub() f.SurferGridToolStripMenuItem.PerformClick())
+        a.Finish()
+        Dim g = ReadGrid(asc)
+        Assert.Equal(3, g.Header.NumberCols)
+        Assert.Equal(2, g.Header.NumberRows)
+        Assert.Equal(10.0, g.Header.dX)
+        Assert.Equal(4.0, g.Value(0, 0))   ' north-west
+        Assert.Equal(3.0, g.Value(2, 1))   ' south-east
+        Assert.True(HasLayer(asc))
+
+        File.Copy(grd, Path.Combine(dir, "b.grd"))
+        File.WriteAllText(Path.Combine(dir, "c.grd"), File.ReadAllText(grd).Replace("4 5 6", "7 8 9"))
+        File.WriteAllText(Path.Combine(dir, "grd.lst"), "b.grd" & vbCrLf & "c.grd" & vbCrLf)
+        a = Answers(FileAns(Path.Combine(dir, "grd.lst")))
+        UI.Run(Sub() f.Button6.PerformClick())
+        a.Finish()
+        Assert.Equal(4.0, ReadGrid(Path.Combine(dir, "b.asc")).Value(0, 0))
+        Assert.Equal(9.0, ReadGrid(Path.Combine(dir, "c.asc")).Value(2, 0))
+    End Sub
+
+    ' J44: the current .asc layer to a Surfer .grd beside it.
+    <Fact>
+    Public Sub J44_AsciiGridToSurfer()
+        Dim dir As String = Nothing
+        Dim f = NewProject("j44", dir)
+        Dim asc = Path.Combine(dir, "g.asc")
+        WriteAsc(asc, 0, 0, 10, "4 5 6", "1 2 3")
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(asc)
+                   f.cb_overwrite.Checked = True
+                   f.ASCIISurferGridToolStripMenuItem.PerformClick()
+               End Sub)
+        Dim tok = File.ReadAllText(Path.Combine(dir, "g.grd")).Split({" "c, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.Equal({"DSAA", "3", "2", "0", "20", "0", "10", "1", "6", "1", "2", "3", "4", "5", "6"}, tok)
+    End Sub
+
+    ' J45: File > Export of the kriged grid as .kbf, .cbf, .tif and .grd.
+    <Fact>
+    Public Sub J45_ExportKrigedGrid()
+        Dim dir As String = Nothing
+        Dim f = NewProject("j45", dir)
+        UI.Run(Sub()
+                   nx = 3 : ny = 2 : nz = 1 : xmn = 0 : ymn = 0 : xsiz = 10 : ysiz = 10 : zsiz = 1
+                   catin = New Double(2, 1, 0) {{{1}, {4}}, {{2}, {5}}, {{3}, {6}}}
+               End Sub)
+        For Each ext In {".kbf", ".cbf", ".tif", ".grd"}
+            Dim a = Answers(FileAns(Path.Combine(dir, "out" & ext)))
+            UI.Run(Sub() f.BinaryFileTSM.PerformClick())
+            a.Finish()
+        Next
+        For Each ext In {".kbf", ".cbf"}
+            Dim days() As Integer = Nothing
+            Dim v = ReadPbf(Path.Combine(dir, "out" & ext), days)
+            Assert.Equal(1, days.Length)
+            Assert.Equal(4.0, v(0, 0, 0))   ' north-west
+            Assert.Equal(3.0, v(2, 1, 0))   ' south-east
+        Next
+        For Each ext In {".tif", ".grd"}
+            Dim g = ReadGrid(Path.Combine(dir, "out" & ext))
+            Assert.Equal(3, g.Header.NumberCols)
+            Assert.Equal(4.0, g.Value(0, 0))
+            Assert.Equal(3.0, g.Value(2, 1))
+            Assert.Equal(0.0, g.Header.XllCenter, 6)
+            Assert.Equal(10.0, g.Header.dY, 6)
+        Next
+    End Sub
+
+    ' J46: two one-slice .kbf files combined into a new two-slice file.
+    <Fact>
+    Public Sub J46_CombineBinaryFiles()
+        Dim dir As String = Nothing
+        Dim f = NewProject("j46", dir)
+        Dim k1 = Path.Combine(dir, "k1.kbf"), k2 = Path.Combine(dir, "k2.kbf"), out = Path.Combine(dir, "k12.kbf")
+        For Each k In {Tuple.Create(k1, 10, 1.0), Tuple.Create(k2, 20, 100.0)}
+            Dim grid As Double(,,) = {{{1 * k.Item3}, {4 * k.Item3}}, {{2 * k.Item3}, {5 * k.Item3}}, {{3 * k.Item3}, {6 * k.Item3}}}
+            Dim dx() As Double = {10, 10}, dy() As Double = {10}
+            Dim day() As Integer = {k.Item2}
+            Dim msg As String = "OK" & Space(62)
+            UTL_writePBF(-9999, 3, 2, 1, dx(0), dy(0), 0, 0, 0, 1, day(0), grid(0, 0, 0), msg, k.Item1, "Kriging Data" & Space(37), "N", Len(msg), Len(k.Item1), 49, 1)
+            Assert.Equal("OK", Trim(msg))
+        Next
+        Dim a = Answers(Dlg("dlg_combine", Sub(d)
+                                               Dim c = DirectCast(d, dlg_combine)
+                                               c.btn_kbffile1.PerformClick()
+                                               c.btn_kbffile2.PerformClick()
+                                               c.btn_OK.PerformClick()
+                                           End Sub),
+                        FileAns(k1), FileAns(k2), FileAns(out))
+        UI.Run(Sub() f.CombineBinaryFilesToolStripMenuItem.PerformClick())
+        a.Finish()
+        Dim days() As Integer = Nothing
+        Dim v = ReadPbf(out, days)
+        Assert.Equal({10, 20}, days)
+        Assert.Equal(4.0, v(0, 0, 0))
+        Assert.Equal(300.0, v(2, 1, 1))
+    End Sub
+
+    ' J47: Grid math sums two .asc grids; a grid of another size gives the code's own message.
+    <Fact>
+    Public Sub J47_GridMath()
+        Dim dir As String = Nothing
+        Dim f = NewProject("j47", dir)
+        Dim ga = Path.Combine(dir, "a.asc"), gb = Path.Combine(dir, "b.asc"), gc = Path.Combine(dir, "c.asc"), out = Path.Combine(dir, "sum.asc")
+        WriteAsc(ga, 0, 0, 10, "1 2 3", "4 5 6")
+        WriteAsc(gb, 0, 0, 10, "10 20 30", "40 50 60")
+        WriteAsc(gc, 0, 0, 10, "1 2 3 4", "5 6 7 8")
+        Dim run = Function(second As String, ok As Boolean) As Answerer
+                      Dim steps As New List(Of Tuple(Of String, Action(Of Form)))
+                      steps.Add(Dlg("dlg_gridmath", Sub(d)
+                                                        Dim m = DirectCast(d, dlg_gridmath)
+                                                        m.btn_kbffile1.PerformClick()
+                                                        m.btn_kbffile2.PerformClick()
+                                                        m.cb_operation.SelectedIndex = 0
+                                                        m.cb_add2Map.Checked = True
+                                                        m.btn_OK.PerformClick()
+                                                        If Not ok Then m.btn_cancel.PerformClick()
+                                                    End Sub))
+                      steps.Add(FileAns(ga))
+                      steps.Add(FileAns(second))
+                      steps.Add(If(ok, FileAns(out), Box(DialogResult.Cancel)))
+                      Dim a = Answers(steps.ToArray())
+                      UI.Run(Sub() f.MathToolStripMenuItem.PerformClick())
+                      a.Finish()
+                      Return a
+                  End Function
+        run(gb, True)
+        Dim g = ReadGrid(out)
+        Assert.Equal(44.0, g.Value(0, 1))
+        Assert.Equal(33.0, g.Value(2, 0))
+        Assert.True(HasLayer(out))
+
+        File.Delete(out)
+        Dim seen = run(gc, False).Seen
+        Assert.Equal("ERROR: Grids have a different number of Columns", seen.Last())
+        Assert.False(File.Exists(out))
+    End Sub
+
+    ' J48: Excel to point shapefile, from the table its (Jet OLE DB) reader would fill.
+    <Fact>
+    Public Sub J48_TableToPointShapefile()
+        Dim dir As String = Nothing
+        Dim f = NewProject("j48", dir)
+        Dim shp = Path.Combine(dir, "pts.shp")
+        Dim x As frmExcel2SHP = Nothing
+        UI.Run(Sub()
+                   f.tsm_Excel2Shape.PerformClick()
+                   x = Application.OpenForms.OfType(Of frmExcel2SHP).Last()
+                   ' marray(column, row) as read_excel2007file fills it: row 0 the headers, column 0 the flags
+                   Dim arr(,) As Object = {{True, True, True, True}, {"Name", "W1", "W2", "W3"}, {"X", 1.0, 2.0, 3.0}, {"Y", 10.0, 20.0, 30.0}}
+                   For Each fld In {Tuple.Create("marray", CObj(arr)), Tuple.Create("lcol", CObj(3)), Tuple.Create("lrow", CObj(3))}
+                       GetType(frmExcel2SHP).GetField(fld.Item1, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(x, fld.Item2)
+                   Next
+                   x.popul_dgv_w_headern(arr)
+                   x.fill_field_sel()
+               End Sub)
+        Dim a = Answers(FileAns(shp), Box(DialogResult.OK))
+        UI.Run(Sub() x.btnConvert.PerformClick())
+        a.Finish()
+        Assert.Equal("Complete: The file has been converted and added to the map.", a.Seen.Last())
+        Dim sf = ReadShp(shp, MapWinGIS.ShpfileType.SHP_POINT)
+        Assert.Equal(3, sf.NumShapes)
+        Assert.Equal(2.0, sf.Shape(1).Point(0).x)
+        Assert.Equal(20.0, sf.Shape(1).Point(0).y)
+        Assert.Equal("W2", CStr(sf.CellValue(FieldIndex(sf, "Name"), 1)))
+        sf.Close()
+        Assert.True(HasLayer(shp))
+    End Sub
+
+End Class

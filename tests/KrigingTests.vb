@@ -1,0 +1,270 @@
+Imports System.Globalization
+Imports KT3D_H2O
+
+''' <summary>
+''' The kriging jobs J20-J23 (issue 8), run as a new user does: open a data file (which starts a new
+''' project), set the grid and variogram boxes, press btn_krig, answer the dialogs.
+''' </summary>
+Public Class KrigingTests
+
+    ' Wells on the nodes of a 50 m grid with origin 1000, 2000: lattice (i, j) is at 1000 + 50 i, 2000 + 50 j.
+    Private Shared ReadOnly Lat As Integer(,) = {{2, 3}, {5, 17}, {8, 9}, {11, 2}, {14, 14}, {17, 6}, {19, 18},
+                                                 {3, 11}, {7, 4}, {10, 19}, {13, 8}, {16, 12}, {18, 1}, {1, 16}, {9, 14}}
+
+    Private Shared Function X(ByVal k As Integer) As Double
+        Return 1000 + 50 * Lat(k, 0)
+    End Function
+    Private Shared Function Y(ByVal k As Integer) As Double
+        Return 2000 + 50 * Lat(k, 1)
+    End Function
+    Private Shared Function S(ByVal v As Double) As String
+        Return v.ToString("R", CultureInfo.InvariantCulture)
+    End Function
+    ' A data row "x,y,value,well".
+    Private Shared Function Row(ByVal k As Integer, ByVal v As Double) As String
+        Return S(X(k)) & "," & S(Y(k)) & "," & S(v) & ",W" & k
+    End Function
+
+    ' The project folder of the running test.
+    Private dir As String
+
+    ' weldriftdata as the well drift dialog fills it: one selected well, Q 500, radius 12, drift term 1.
+    Private Shared Function OneWell(ByVal wx As Double, ByVal wy As Double) As Object(,)
+        Dim w(7, 0) As Object
+        w(0, 0) = True : w(1, 0) = wx : w(2, 0) = wy : w(3, 0) = 500.0
+        w(4, 0) = 12 : w(5, 0) = 1 : w(6, 0) = "N" : w(7, 0) = "PW1"
+        Return w
+    End Function
+
+    ' A mono FileDialog form: type the file into its name box and press Save/Open.
+    Private Shared Function PickFile(ByVal file As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim all As New List(Of Control)
+                   Dim walk As Action(Of Control) = Nothing
+                   walk = Sub(c)
+                              all.Add(c)
+                              For Each ch As Control In c.Controls : walk(ch) : Next
+                          End Sub
+                   walk(f)
+                   all.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
+                   all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' A new project named name (.xpar or .xpars) in a new folder, made by opening the data file
+    ''' (rows "x,y,value,well[,date]") from a window with no project; then a 21 x 21 grid of 50 m
+    ''' from (1000, 2000) and a spherical variogram (sill 1.5, range 800, no nugget).
+    ''' </summary>
+    Private Function NewProject(ByVal name As String, ByVal ext As String, ByVal rows As IEnumerable(Of String)) As frmKT3D
+        Dim f As frmKT3D = Host.Open()
+        Dim d As String = Host.NewFolder(name)
+        dir = d
+        Dim hdr As String = If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")
+        File.WriteAllLines(Path.Combine(d, name & ".txt"), {hdr}.Concat(rows))
+        UI.Run(Sub() mPublics.xparfile = "noparfile")
+        UI.Answer("Select Data File", PickFile(Path.Combine(d, name & ".txt")))
+        UI.Answer("Enter name of KT3D Parameter File", PickFile(Path.Combine(d, name & ext)))
+        UI.Run(Sub()
+                   f.open_datafile()
+                   Assert.Equal(Path.Combine(d, name & ext), mPublics.xparfile)
+                   f.nx_box.Text = "21" : f.ny_box.Text = "21"
+                   f.tb_xmn.Text = "1000" : f.tb_ymn.Text = "2000"
+                   f.tb_xsiz.Text = "50" : f.tb_ysiz.Text = "50"
+                   f.tb_xmx.Text = "2000" : f.tb_ymx.Text = "3000"
+                   f.radius_box.Text = "5000" : f.radius1_box.Text = "5000"
+                   f.it_combo.SelectedIndex = 0
+                   f.tb_cc.Text = "1.5" : f.tb_c0.Text = "0"
+                   f.tb_aa.Text = "800" : f.tb_aa1.Text = "800"
+                   f.cb_ktype.SelectedIndex = 1
+               End Sub)
+        Return f
+    End Function
+
+    ' ESRI ASCII grid as written: value of node (ix, iy), iy = 0 the southern row.
+    Private Shared Function ReadAsc(ByVal file As String) As Double(,)
+        Dim t() As String = IO.File.ReadAllText(file).Split(New Char() {" "c, ControlChars.Lf, ControlChars.Cr}, StringSplitOptions.RemoveEmptyEntries)
+        Dim nx As Integer = CInt(t(1)), ny As Integer = CInt(t(3))
+        Assert.Equal("1000", t(5)) : Assert.Equal("2000", t(7))
+        Dim v(nx - 1, ny - 1) As Double
+        For r As Integer = 0 To ny - 1
+            For c As Integer = 0 To nx - 1
+                v(c, ny - 1 - r) = Double.Parse(t(14 + r * nx + c), CultureInfo.InvariantCulture)
+            Next
+        Next
+        Return v
+    End Function
+
+    Private Shared Function LayerFiles() As List(Of String)
+        Dim l As New List(Of String)
+        UI.Run(Sub()
+                   For i As Integer = 0 To Host.Main.Layers.NumLayers - 1
+                       l.Add(Host.Main.Layers.Item(Host.Main.Layers.GetHandle(i)).FileName.Replace("\"c, "/"c))
+                   Next
+               End Sub)
+        Return l
+    End Function
+
+    ' Runs btn_krig, answering the output-file dialog with the proposed grid.
+    Private Sub Krige(ByVal f As frmKT3D, ByVal asc As String)
+        UI.Answer("Select the output File", PickFile(asc))
+        UI.Run(Sub() f.btn_krig.PerformClick())
+    End Sub
+
+    ' J20: ordinary kriging of 15 wells writes <name>.asc, adds it to the map, and honours every datum.
+    <Fact>
+    Public Sub OrdinaryKrigingWritesGridThatHonoursTheData()
+        Dim h = Function(k As Integer) 100 + 3 * Math.Sin(k * 1.7) + 0.001 * X(k)
+        Dim f = NewProject("ok1", ".xpar", Enumerable.Range(0, 15).Select(Function(k) Row(k, h(k))))
+        Dim asc As String = Path.Combine(dir, "ok1.asc")
+        Krige(f, asc)
+        Assert.True(File.Exists(Path.Combine(dir, "ok1.in")) And File.Exists(Path.Combine(dir, "ok1.par")))
+        Dim g = ReadAsc(asc)
+        For k As Integer = 0 To 14
+            Assert.Equal(h(k), g(Lat(k, 0), Lat(k, 1)), 6)
+        Next
+        ' between the data the surface is smooth, not flat or blank
+        Assert.InRange(g(0, 0), 95.0, 110.0)
+        Assert.Contains(asc, LayerFiles())
+    End Sub
+
+    ' J20: universal kriging with linear drift in X and Y reproduces a linear trend at every node.
+    <Fact>
+    Public Sub UniversalKrigingReproducesLinearTrend()
+        Dim h = Function(xx As Double, yy As Double) 10 + 0.02 * xx - 0.01 * yy
+        Dim f = NewProject("uk1", ".xpar", Enumerable.Range(0, 15).Select(Function(k) Row(k, h(X(k), Y(k)))))
+        UI.Run(Sub()
+                   f.idrif1_box.Text = "1" : f.idrif2_box.Text = "1"
+                   f.ListViewDrift.Items(0).Checked = True : f.ListViewDrift.Items(1).Checked = True
+               End Sub)
+        Dim asc As String = Path.Combine(dir, "uk1.asc")
+        Krige(f, asc)
+        Dim g = ReadAsc(asc)
+        For ix As Integer = 0 To 20
+            For iy As Integer = 0 To 20
+                Assert.Equal(h(1000 + 50 * ix, 2000 + 50 * iy), g(ix, iy), 6)
+            Next
+        Next
+    End Sub
+
+    ' J20: a pumping well as drift (idrif10) bends the surface down to the well; ordinary kriging
+    ' without it stays at the level of the surrounding wells.
+    <Fact>
+    Public Sub WellDriftBendsSurfaceTowardPumpingWell()
+        Dim wx As Double = 1512.5, wy As Double = 2512.5
+        Dim h = Function(xx As Double, yy As Double) 50 + 2 * Math.Log(Math.Sqrt((xx - wx) ^ 2 + (yy - wy) ^ 2))
+        Dim f = NewProject("wd1", ".xpar", Enumerable.Range(0, 15).Select(Function(k) Row(k, h(X(k), Y(k)))))
+        Dim asc As String = Path.Combine(dir, "wd1.asc")
+        Krige(f, asc)
+        Dim plain As Double = ReadAsc(asc)(10, 10)
+        File.Delete(asc)
+        UI.Run(Sub()
+                   mPublics.weldriftdata = OneWell(wx, wy)
+                   f.idrif10_box.Text = "1" : f.ListViewDrift.Items(9).Checked = True
+               End Sub)
+        Krige(f, asc)
+        Assert.StartsWith("1", File.ReadAllText(Path.Combine(dir, "wd1_WD.txt")))
+        Dim drift As Double = ReadAsc(asc)(10, 10)
+        ' node (10, 10) is (1500, 2500), 17.7 m from the well
+        Assert.Equal(h(1500, 2500), drift, 4)
+        Assert.True(drift < plain - 2, "with drift " & drift & ", without " & plain)
+    End Sub
+
+    ' J22: cross-validation (koption 1) opens dlg_cross with an estimate and error per datum; under
+    ' a linear drift the leave-one-out estimate of a linear field is exact. OK loads them into the sheet.
+    <Fact>
+    Public Sub CrossValidationShowsEstimateAndErrorPerDatum()
+        Dim h = Function(xx As Double, yy As Double) 10 + 0.02 * xx - 0.01 * yy
+        Dim f = NewProject("cv1", ".xpar", Enumerable.Range(0, 15).Select(Function(k) Row(k, h(X(k), Y(k)))))
+        UI.Run(Sub()
+                   f.idrif1_box.Text = "1" : f.idrif2_box.Text = "1"
+                   f.cb_koption.SelectedIndex = 1
+               End Sub)
+        Dim rows As New List(Of Double())
+        UI.Answer("dlg_cross", Sub(dlg)
+                                   Dim c = CType(dlg, dlg_cross)
+                                   For Each r As DataGridViewRow In c.DGV_excel.Rows
+                                       If Not r.IsNewRow Then rows.Add({CDbl(r.Cells(1).Value), CDbl(r.Cells(2).Value), CDbl(r.Cells(3).Value), CDbl(r.Cells(5).Value), CDbl(r.Cells(7).Value)})
+                                   Next
+                                   c.cb_addshape.Checked = False : c.cb_load.Checked = True
+                                   c.OK_Button.PerformClick()
+                               End Sub)
+        UI.Run(Sub() f.btn_krig.PerformClick())
+        Assert.Equal(15, rows.Count)
+        For k As Integer = 0 To 14
+            Assert.Equal(X(k), rows(k)(0)) : Assert.Equal(Y(k), rows(k)(1))
+            Assert.Equal(h(X(k), Y(k)), rows(k)(3), 6)
+            Assert.Equal(0.0, rows(k)(4), 6)
+        Next
+        Dim est As Integer = Enumerable.Range(0, mPublics.marray.GetUpperBound(0) + 1).First(Function(i) "Estimate".Equals(mPublics.marray(i, 0)))
+        Assert.Equal(h(X(3), Y(3)), CDbl(mPublics.marray(est, 4)), 6)
+    End Sub
+
+    ' J21 + J23: a multi-event (.xpars) project with two events writes one grid per event (each
+    ' honouring its own data) and the kriging log; the run summary shows in pnl_info and saves.
+    <Fact>
+    Public Sub MultiEventRunWritesGridPerEventAndSummary()
+        Dim h = Function(k As Integer, ev As Integer) 80 + 2 * Math.Cos(k) + 5 * ev
+        Dim rows = Enumerable.Range(0, 30).Select(Function(i) Row(i Mod 15, h(i Mod 15, i \ 15)) & "," & If(i < 15, "2020-01-15", "2020-06-15"))
+        Dim f = NewProject("st1", ".xpars", rows)
+                UI.Run(Sub()
+                   Assert.True(mPublics.stochastic)
+                   f.cb_overwrite.Checked = True : f.cb_add2Map.Checked = True
+               End Sub)
+        UI.Answer("frmEvOpt", Sub(ev)
+                                  Dim e = CType(ev, frmEvOpt)
+                                  For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
+                                      r.Selected = r.Cells(0).Value IsNot Nothing
+                                  Next
+                                  e.btn_OK.PerformClick()
+                              End Sub)
+        UI.Run(Sub() f.btn_krig.PerformClick())
+        Dim layers = LayerFiles()
+        Dim events() As String = {"15-Jan-2020", "15-Jun-2020"}
+        For ev As Integer = 0 To 1
+            Dim asc As String = Path.Combine(dir, "st1_" & events(ev) & ".asc")
+            Assert.Contains(asc, layers)
+            Dim g = ReadAsc(asc)
+            For k As Integer = 0 To 14
+                Assert.Equal(h(k, ev), g(Lat(k, 0), Lat(k, 1)), 6)
+            Next
+        Next
+        Assert.Contains("Kriging Ended Successfully", File.ReadAllText(Path.Combine(dir, "st1_kriginglog.txt")))
+
+        ' J23
+        Dim log As String = Path.Combine(dir, "summary.txt")
+        UI.Run(Sub()
+                   f.KrigingSuToolStripMenuItem.PerformClick()
+                   Assert.Equal("pnl_info", LCase(f.PM_Tabs.SelectedPanel.Name))
+                   Assert.Contains("st1_15-Jun-2020.asc created successfully", f.RTB_summry.Text)
+               End Sub)
+        UI.Answer("DialogForm", PickFile(log))
+        UI.Run(Sub() f.btn_savelog.PerformClick())
+        Assert.Contains("Total Number of Events selected: 2", File.ReadAllText(log))
+    End Sub
+
+    ' Two wells at one place, or a well at a drift well, stop the run with the code's message and no grid.
+    <Fact>
+    Public Sub ColocatedDataGiveMessageNotGrid()
+        Dim rows = Enumerable.Range(0, 15).Select(Function(k) Row(k, 100 + k)).ToList()
+        rows.Add(Row(4, 99))
+        Dim f = NewProject("co1", ".xpar", rows)
+        Dim n As Integer = LayerFiles().Count
+        Dim box = UI.AnswerBox(DialogResult.OK)
+        UI.Run(Sub() f.btn_krig.PerformClick())
+        Assert.Contains("Colocated data found at X = " & X(4), String.Join(" ", box))
+        Assert.False(File.Exists(Path.Combine(dir, "co1.asc")))
+
+        ' without the double, but with a drift well on datum 2
+        UI.Run(Sub()
+                   f.DGV_excel.Rows(15).Cells(0).Value = False
+                   mPublics.weldriftdata = OneWell(X(2), Y(2))
+                   f.idrif10_box.Text = "1"
+               End Sub)
+        box = UI.AnswerBox(DialogResult.OK)
+        UI.Run(Sub() f.btn_krig.PerformClick())
+        Assert.Contains("drift well PW1", String.Join(" ", box))
+        Assert.False(File.Exists(Path.Combine(dir, "co1.asc")))
+        Assert.Equal(n, LayerFiles().Count)
+    End Sub
+End Class

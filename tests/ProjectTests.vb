@@ -1,0 +1,254 @@
+Imports System.Xml
+
+''' <summary>Steps the project, data and drift tests share: answer a file dialog, make a project.</summary>
+Friend Module ProjSteps
+    Private Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    ''' <summary>Answers the next file dialog titled key with the file p (Mono's dialog is a managed form:
+    ''' its file-name box and Open/Save button). then, if given, runs (arms the next answer) before the click.</summary>
+    Public Sub PickFile(ByVal key As String, ByVal p As String, Optional ByVal [then] As Action = Nothing)
+        UI.Answer(key, Sub(f)
+                           AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = p
+                           If [then] IsNot Nothing Then [then]()
+                           AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Open") OrElse b.Text.Contains("Save")).PerformClick()
+                       End Sub)
+    End Sub
+
+    ''' <summary>A new project (File > New) named name in a new folder; returns the main window.</summary>
+    Public Function NewProject(ByVal name As String) As KT3D_H2O.frmKT3D
+        Dim f As KT3D_H2O.frmKT3D = Host.Open()
+        Dim d As String = Host.NewFolder(name)
+        PickFile("Enter name of KT3D Parameter File", Path.Combine(d, name))
+        UI.Run(Sub() f.mnu_New.PerformClick())
+        Return f
+    End Function
+
+    ''' <summary>Clicks the button named name on form f.</summary>
+    Public Sub Press(ByVal f As Form, ByVal name As String)
+        CType(f.Controls.Find(name, True)(0), Button).PerformClick()
+    End Sub
+
+    ''' <summary>Writes a text file in the current folder and returns its full path.</summary>
+    Public Function WriteFile(ByVal name As String, ByVal ParamArray lines() As String) As String
+        File.WriteAllLines(name, lines)
+        Return Path.GetFullPath(name)
+    End Function
+
+    ''' <summary>Loads the data file p through the data button (File dialog answered).</summary>
+    Public Sub LoadData(ByVal f As KT3D_H2O.frmKT3D, ByVal p As String)
+        PickFile("Select Data File", p)
+        UI.Run(Sub() f.btn_datafl.PerformClick())
+    End Sub
+
+    Public Function XmlAttr(ByVal file As String, ByVal xpath As String, ByVal attr As String) As String
+        Dim x As New XmlDocument
+        x.Load(file)
+        Return x.SelectSingleNode(xpath).Attributes(attr).Value
+    End Function
+End Module
+
+Public Class ProjectTests
+    ' J03: File > New writes the single-event project file and names its data and output files.
+    <Fact>
+    Public Sub NewProjectWritesXpar()
+        Dim f = NewProject("j03")
+        Dim x As New XmlDocument
+        x.Load("j03.xpar")
+        Assert.Equal(KT3D_H2O.fltype.KT3D_parfile, x.SelectSingleNode("/KT3D_H2O/FileProperties/FileType").InnerText)
+        Assert.False(KT3D_H2O.stochastic)
+        Assert.Equal("j03.in", KT3D_H2O.datafl)
+        Assert.Equal("j03.out", KT3D_H2O.outfl)
+        UI.Run(Sub() Assert.Contains("j03", f.lbl_kt3d.Text))
+    End Sub
+
+    ' J04: File > Open reads a project back into the globals and the form.
+    <Fact>
+    Public Sub OpenProjectFillsForm()
+        Dim f = NewProject("j04")
+        Dim x As New XmlDocument
+        x.Load("j04.xpar")
+        x.SelectSingleNode("//X_Grid_Def").Attributes("nx").Value = "33"
+        x.Save("j04.xpar")
+        UI.Run(Sub() f.nx_box.Text = "5")
+        PickFile("Select the PARAMETER File", Path.GetFullPath("j04.xpar"))
+        UI.Run(Sub() f.mnu_Open.PerformClick())
+        Assert.Equal(33, KT3D_H2O.nx)
+        UI.Run(Sub() Assert.Equal("33", f.nx_box.Text))
+        Assert.EndsWith("j04.par", KT3D_H2O.parfile)
+    End Sub
+
+    ' J05: File > Save as .xpars switches to the multi-event mode and writes the edited boxes.
+    <Fact>
+    Public Sub SaveAsXparsWritesBoxes()
+        Dim f = NewProject("j05")
+        UI.Run(Sub() f.nx_box.Text = "40")
+        PickFile("DialogForm", Path.GetFullPath("j05b.xpars"))
+        UI.Run(Sub() f.mnu_Save.PerformClick())
+        Assert.True(KT3D_H2O.stochastic)
+        Assert.Equal("40", XmlAttr("j05b.xpars", "//X_Grid_Def", "nx"))
+    End Sub
+
+    ' J06: closing asks to save; Cancel keeps the window open, Exit with No asks once and closes it.
+    <Fact>
+    Public Sub CloseAsksToSave()
+        Dim f = NewProject("j06")
+        Dim seen = UI.AnswerBox(DialogResult.Cancel)
+        UI.Run(Sub() f.Close())
+        Assert.Contains("Do you want to save parameter file", String.Join(" ", seen))
+        UI.Run(Sub() Assert.False(f.IsDisposed))
+        Dim first = UI.AnswerBox(DialogResult.No)
+        Dim second = UI.AnswerBox(DialogResult.No)
+        UI.Run(Sub() f.ExitToolStripMenuItem.PerformClick())
+        Assert.Equal(1, first.Count + second.Count)
+        UI.Run(Sub() Assert.True(f.IsDisposed))
+        UI.Run(Sub() MsgBox("spent"))   ' takes the second answer that was not needed
+    End Sub
+
+    ' J07: import settings from a grid's .xasc sidecar (written by the code's own writer).
+    <Fact>
+    Public Sub ImportXascSidecar()
+        Dim f = NewProject("j07")
+        KT3D_H2O.nx = 27
+        KT3D_H2O.XmlProjectFile.CreateXMLPar("", KT3D_H2O.parfile, "grid", "grid.asc", KT3D_H2O.fltype.KT3D_ASCII_grid)
+        KT3D_H2O.nx = 5
+        UI.Run(Sub() f.nx_box.Text = "5")
+        PickFile("Select XML Data File", Path.GetFullPath("grid.xasc"))
+        UI.Run(Sub() f.XMLDataToolStripMenuItem.PerformClick())
+        UI.Run(Sub() Assert.Equal("27", f.nx_box.Text))
+    End Sub
+
+    ' J08: with "refresh" ticked, a click on a grid layer in the legend refills the form from its .xasc.
+    <Fact>
+    Public Sub LegendClickRefreshesFromGridLayer()
+        Dim f = NewProject("j08")
+        KT3D_H2O.nx = 19
+        KT3D_H2O.XmlProjectFile.CreateXMLPar("", KT3D_H2O.parfile, "g8", "g8.asc", KT3D_H2O.fltype.KT3D_ASCII_grid)
+        WriteFile("g8.asc", "ncols 2", "nrows 2", "xllcorner 0", "yllcorner 0", "cellsize 10", "NODATA_value -9999", "1 2", "3 4")
+        UI.Run(Sub()
+                   f.nx_box.Text = "5"
+                   f.cb_refresh.Checked = True
+                   Dim lyr = Host.Main.Layers.Add(Path.GetFullPath("g8.asc"))
+                   Host.Main.Plugin.LegendMouseDown(lyr.Handle, 1, Nothing, False)
+                   f.cb_refresh.Checked = False
+                   Assert.Equal("19", f.nx_box.Text)
+               End Sub)
+    End Sub
+
+    ' J09: .in, .txt and point .shp data files each fill the data array and the data sheet.
+    <Fact>
+    Public Sub LoadDataFiles()
+        Dim f = NewProject("j09")
+        LoadData(f, WriteFile("d.in", "wells", "3", "X", "Y", "Head", "10 20 5.5", "30 40 6.5"))
+        Assert.Equal(2, KT3D_H2O.lrow)
+        Assert.Equal(6.5, CDbl(KT3D_H2O.marray(3, 2)))
+        UI.Run(Sub() Assert.Equal("6.5", CStr(f.DGV_excel.Rows(1).Cells(3).Value)))
+        LoadData(f, WriteFile("d.txt", "X,Y,Head,Name", "1,2,3,A", "4,5,6,B", "7,8,9,C"))
+        Assert.Equal(3, KT3D_H2O.lrow)
+        Assert.Equal("C", CStr(KT3D_H2O.marray(4, 3)))
+        UI.Run(Sub() Assert.Equal("9", CStr(f.DGV_excel.Rows(2).Cells(3).Value)))
+        Dim shp As Object = Activator.CreateInstance(Type.GetType("MapWinGIS.Shapefile, MapWinGIS"))
+        shp.CreateNew(Path.GetFullPath("pts.shp"), 1)   ' SHP_POINT
+        For i As Integer = 0 To 1
+            Dim s As Object = Activator.CreateInstance(Type.GetType("MapWinGIS.Shape, MapWinGIS"))
+            s.Create(1)
+            Dim p As Object = Activator.CreateInstance(Type.GetType("MapWinGIS.Point, MapWinGIS"))
+            p.x = 100 + i : p.y = 200 + i
+            s.InsertPoint(p, 0)
+            shp.EditInsertShape(s, i)
+        Next
+        shp.StopEditingShapes(True, True)
+        shp.Close()
+        LoadData(f, Path.GetFullPath("pts.shp"))
+        Assert.Equal(2, KT3D_H2O.lrow)
+        Assert.Equal(201.0, CDbl(KT3D_H2O.marray(2, 2)))
+        UI.Run(Sub() Assert.Equal("201", CStr(f.DGV_excel.Rows(1).Cells(2).Value)))
+    End Sub
+
+    ' J10: a non-numeric grid box gets the code's message; the grid boxes keep each other consistent.
+    <Fact>
+    Public Sub GridBoxesValidateAndAgree()
+        Dim f = NewProject("j10")
+        UI.Run(Sub()
+                   f.Activate()
+                   f.click_tab("pnl_grid")
+                   f.tb_xmn.Text = "0"
+                   f.tb_xmx.Text = "abc"
+                   f.ValidateChildren()
+                   Assert.Equal("Entered value must be a number", f.ErrorProvider1.GetError(f.tb_xmx))
+                   f.tb_xmx.Text = "1000"
+                   f.nx_box.Focus()
+                   f.nx_box.Text = "11"
+                   Assert.Equal("100", f.tb_xsiz.Text)
+                   f.tb_xsiz.Focus()
+                   f.tb_xsiz.Text = "50"
+                   Assert.Equal("21", f.nx_box.Text)
+               End Sub)
+    End Sub
+
+    ' J11: multi-event project: new variable data from a text file are appended to the data array.
+    <Fact>
+    Public Sub AppendVariableData()
+        Dim f = NewProject("j11.xpars")
+        LoadData(f, WriteFile("d.txt", "X,Y,Head,Name,Event", "1,2,3,A,1", "4,5,6,B,1"))
+        Dim add = WriteFile("add.txt", "X,Y,Head,Name,Event", "1,2,7,A,2")
+        PickFile("Select Data File", add, Sub() UI.Answer("dlg_Append_st", Sub(d) Press(d, "OK_Button")))
+        UI.Run(Sub() f.Btn_append.PerformClick())
+        Assert.Equal(3, KT3D_H2O.marray.GetUpperBound(1))
+        Assert.Equal(7.0, CDbl(KT3D_H2O.marray(3, 3)))
+        Assert.Equal("2", CStr(KT3D_H2O.marray(5, 3)))
+    End Sub
+
+    ' J49: the event selector returns the events picked in its list.
+    <Fact>
+    Public Sub EventSelectorReturnsSelection()
+        Dim f = NewProject("j49.xpars")
+        LoadData(f, WriteFile("d.txt", "X,Y,Head,Name,Event", "1,2,3,A,1", "4,5,6,B,2", "7,8,9,C,3"))
+        KT3D_H2O.m_event_type = KT3D_H2O.event_type.Kriging
+        KT3D_H2O.Find_events(KT3D_H2O.tot_num_event, KT3D_H2O.m_events, 5)
+        Assert.Equal(3, KT3D_H2O.tot_num_event)
+        UI.Answer("frmEvOpt", Sub(d)
+                                  Dim g As DataGridView = d.Controls.Find("DGV_grdfiles", True)(0)
+                                  g.ClearSelection()
+                                  g.Rows(1).Selected = True
+                                  Press(d, "btn_OK")
+                              End Sub)
+        Dim ok As Boolean
+        UI.Run(Sub() ok = KT3D_H2O.event_selector(KT3D_H2O.selected_events, KT3D_H2O.tot_num_event, KT3D_H2O.m_events, KT3D_H2O.num_selected_events, KT3D_H2O.breaktimes, KT3D_H2O.maxtime))
+        Assert.True(ok)
+        Assert.Equal(1, KT3D_H2O.num_selected_events)
+        Assert.Equal("2", CStr(KT3D_H2O.selected_events(1)))
+    End Sub
+
+    ' J50: Help > About opens frmIntro; Help > User manual without the PDF says it is missing.
+    <Fact>
+    Public Sub AboutAndMissingManual()
+        Dim f = Host.Open()
+        UI.Run(Sub()
+                   f.AboutToolStripMenuItem.PerformClick()
+                   Dim about = Application.OpenForms.OfType(Of KT3D_H2O.frmIntro).Single()
+                   Assert.Contains("Version", about.lbl_version.Text)
+                   about.Close()
+               End Sub)
+        Dim seen = UI.AnswerBox(DialogResult.OK)
+        UI.Run(Sub() f.UsersManualToolStripMenuItem.PerformClick())
+        Assert.Contains("User Manual", String.Join(" ", seen))
+    End Sub
+
+    ' J51: "Variogram Analysis..." opens frmVar: experimental variogram from gamvdll, model from
+    ' vmodel; OK stores the edited model.
+    <Fact>
+    Public Sub VariogramFormRunsAndAppliesModel()
+        Dim f = NewProject("j51")
+        LoadData(f, WriteFile("d.txt", "X,Y,Head", "0,0,1", "10,0,2", "20,0,3", "0,10,2", "10,10,3", "20,10,4", "0,20,3", "10,20,4", "20,20,5"))
+        UI.Answer("frmVar", Sub(v)
+                                Assert.True(File.Exists("gamv.out"))
+                                Assert.True(File.Exists("modelv.out"))
+                                v.Controls.Find("cc_box", True)(0).Text = "2.5"
+                                Press(v, "btn_OK")
+                            End Sub)
+        UI.Run(Sub() f.btn_EditVar.PerformClick())
+        Assert.Equal("2.5", CStr(KT3D_H2O.m_cc))
+    End Sub
+End Class

@@ -1,0 +1,432 @@
+Imports System.Globalization
+Imports KT3D_H2O
+
+''' <summary>
+''' The particle-tracking and capture-zone jobs J24-J36 (issue 9), run as a user does: a new project,
+''' a head grid on the map (51 x 51 nodes, 20 m, from (0, 0)), the tracking boxes, btn_track (or the
+''' menu item, the map click), the dialogs answered; then the files written are read back.
+''' K 100 and porosity 0.2 throughout, so a gradient of 0.001 gives a seepage velocity of 0.5.
+''' </summary>
+Public Class TrackingTests
+
+    ' The project folder of the running test.
+    Private dir As String
+
+    Private Shared Function S(ByVal v As Double) As String
+        Return v.ToString("R", CultureInfo.InvariantCulture)
+    End Function
+
+    ' The regional gradient: 0.001 down to the east.
+    Private Shared Function Uniform(ByVal x As Double, ByVal y As Double) As Double
+        Return 100 - 0.001 * x
+    End Function
+
+    ' The regional gradient with the cone of a well at (500, 500); its stagnation point is 50 m
+    ' downgradient and its capture zone about +-80 m wide upgradient.
+    Private Shared Function Cone(ByVal x As Double, ByVal y As Double) As Double
+        Return Uniform(x, y) + 0.05 * Math.Log(Math.Max(Math.Sqrt((x - 500) ^ 2 + (y - 500) ^ 2), 1))
+    End Function
+
+    ' A head grid as the kriging writes it, in the project folder.
+    Private Sub WriteGrid(ByVal name As String, ByVal h As Func(Of Double, Double, Double))
+        Dim sb As New Text.StringBuilder("NCOLS 51" & vbLf & "NROWS 51" & vbLf & "XLLCENTER 0" & vbLf & "YLLCENTER 0" & vbLf & "DX 20" & vbLf & "DY 20" & vbLf & "NODATA_VALUE -9999" & vbLf)
+        For r As Integer = 50 To 0 Step -1
+            sb.Append(String.Join(" ", Enumerable.Range(0, 51).Select(Function(c) S(h(20 * c, 20 * r))))).Append(vbLf)
+        Next
+        File.WriteAllText(Path.Combine(dir, name), sb.ToString())
+    End Sub
+
+    ' weldriftdata as the well drift dialog fills it: the recovery well W1 at (500, 500).
+    Private Shared Function OneWell(Optional ByVal ev As String = Nothing) As Object(,)
+        Dim w(If(ev Is Nothing, 7, 8), 0) As Object
+        w(0, 0) = True : w(1, 0) = 500.0 : w(2, 0) = 500.0 : w(3, 0) = -1000.0
+        w(4, 0) = 2.5 : w(5, 0) = 1 : w(6, 0) = "R" : w(7, 0) = "W1"
+        If ev IsNot Nothing Then w(8, 0) = ev
+        Return w
+    End Function
+
+    ' A mono FileDialog form: type the file into its name box and press Save/Open.
+    Private Shared Function PickFile(ByVal file As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim all As New List(Of Control)
+                   Dim walk As Action(Of Control) = Nothing
+                   walk = Sub(c)
+                              all.Add(c)
+                              For Each ch As Control In c.Controls : walk(ch) : Next
+                          End Sub
+                   walk(f)
+                   all.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
+                   all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
+               End Sub
+    End Function
+
+    ' Grid value at (x, y) of an ESRI ASCII grid file, and the cell area.
+    Private Shared Function ReadAsc(ByVal file As String, ByRef area As Double) As Func(Of Double, Double, Double)
+        Dim t() As String = IO.File.ReadAllText(file).Split(New Char() {" "c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+        Dim h As New Dictionary(Of String, Double)
+        Dim k As Integer = 0
+        While Char.IsLetter(t(k)(0))
+            h(t(k).ToUpper()) = Double.Parse(t(k + 1), CultureInfo.InvariantCulture)
+            k += 2
+        End While
+        Dim nc As Integer = CInt(h("NCOLS")), nr As Integer = CInt(h("NROWS"))
+        area = h("DX") * h("DY")
+        Dim v As Double() = t.Skip(k).Take(nc * nr).Select(Function(s1) Double.Parse(s1, CultureInfo.InvariantCulture)).ToArray()
+        Assert.Equal(nc * nr, v.Length)
+        Return Function(x, y) v((nr - 1 - CInt(Math.Round((y - h("YLLCENTER")) / h("DY")))) * nc + CInt(Math.Round((x - h("XLLCENTER")) / h("DX"))))
+    End Function
+
+    ' The points of every shape of a shapefile.
+    Private Shared Function Tracks(ByVal file As String) As List(Of MapWinGIS.Point())
+        Dim sf As New MapWinGIS.Shapefile
+        Assert.True(sf.Open(file), file)
+        Dim l As New List(Of MapWinGIS.Point())
+        For i As Integer = 0 To sf.NumShapes - 1
+            Dim sh As MapWinGIS.Shape = sf.Shape(i)
+            l.Add(Enumerable.Range(0, sh.numPoints).Select(Function(k) sh.Point(k)).ToArray())
+        Next
+        sf.Close()
+        Return l
+    End Function
+
+    ' A point shapefile with the points (x0, y0, x1, y1, ...).
+    Private Sub WritePoints(ByVal name As String, ByVal ParamArray xy() As Double)
+        Dim sf As New MapWinGIS.Shapefile
+        Assert.True(sf.CreateNew(Path.Combine(dir, name), MapWinGIS.ShpfileType.SHP_POINT))
+        sf.StartEditingShapes(True)
+        Dim fld As New MapWinGIS.Field With {.Name = "ID", .Type = MapWinGIS.FieldType.INTEGER_FIELD, .Width = 10}
+        sf.EditInsertField(fld, 0)
+        For i As Integer = 0 To xy.Length \ 2 - 1
+            Dim sh As New MapWinGIS.Shape With {.ShapeType = MapWinGIS.ShpfileType.SHP_POINT}
+            sh.InsertPoint(New MapWinGIS.Point With {.x = xy(2 * i), .y = xy(2 * i + 1)}, 0)
+            sf.EditInsertShape(sh, i)
+            sf.EditCellValue(0, i, i + 1)
+        Next
+        sf.StopEditingShapes(True, True)
+        sf.Close()
+    End Sub
+
+
+    ' A capture grid of 3 x 3 cells of 100 m from (0, 0), rows north first.
+    Private Sub WriteCapture(ByVal name As String, ByVal ParamArray rows() As String)
+        File.WriteAllText(Path.Combine(dir, name), "NCOLS 3" & vbLf & "NROWS 3" & vbLf & "XLLCENTER 0" & vbLf & "YLLCENTER 0" & vbLf & "DX 100" & vbLf & "DY 100" & vbLf & "NODATA_VALUE -9999" & vbLf & String.Join(vbLf, rows) & vbLf)
+    End Sub
+
+    ' Answers frmEvOpt with every event row selected (the transient tracker's end-time row left out
+    ' and set to endtime).
+    Private Shared Sub SelectEvents(Optional ByVal endtime As Object = Nothing)
+        UI.Answer("frmEvOpt", Sub(ev)
+                                  Dim e = CType(ev, frmEvOpt)
+                                  For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
+                                      r.Selected = r.Index < e.DGV_grdfiles.Rows.Count - If(endtime Is Nothing, 0, 1)
+                                  Next
+                                  If endtime IsNot Nothing Then e.DGV_grdfiles.Rows(e.DGV_grdfiles.Rows.Count - 1).Cells(1).Value = endtime
+                                  e.btn_OK.PerformClick()
+                              End Sub)
+    End Sub
+
+    Private Shared Function LayerFiles() As List(Of String)
+        Dim l As New List(Of String)
+        UI.Run(Sub()
+                   For i As Integer = 0 To Host.Main.Layers.NumLayers - 1
+                       l.Add(Host.Main.Layers.Item(Host.Main.Layers.GetHandle(i)).FileName.Replace("\"c, "/"c))
+                   Next
+               End Sub)
+        Return l
+    End Function
+
+    ''' <summary>
+    ''' A new project named name (.xpar, or .xpars with the events 15-Jan-2020 and 15-Jun-2020) in a
+    ''' new folder, made by opening a head data file from a window with no project; its grid over
+    ''' (0, 0)-(1000, 1000), the tracking panel opened from its toolbar button and set: K 100,
+    ''' porosity 0.2, forward, polyline tracks, results overwritten and added to the map, no drift.
+    ''' </summary>
+    Private Function NewProject(ByVal name As String, Optional ByVal ext As String = ".xpar") As frmKT3D
+        Dim f As frmKT3D = Host.Open()
+        dir = Host.NewFolder(name)
+        Dim rows As New List(Of String) From {If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")}
+        For Each ev As String In If(ext = ".xpars", {",2020-01-15", ",2020-06-15"}, {""})
+            rows.Add("100,100,100.2,A" & ev) : rows.Add("900,100,99.4,B" & ev) : rows.Add("100,900,100.1,C" & ev) : rows.Add("900,900,99.3,D" & ev)
+        Next
+        File.WriteAllLines(Path.Combine(dir, name & ".txt"), rows)
+        UI.Run(Sub() mPublics.xparfile = "noparfile")
+        UI.Answer("Select Data File", PickFile(Path.Combine(dir, name & ".txt")))
+        UI.Answer("Enter name of KT3D Parameter File", PickFile(Path.Combine(dir, name & ext)))
+        UI.Run(Sub()
+                   f.open_datafile()
+                   Assert.Equal(Path.Combine(dir, name & ext), mPublics.xparfile)
+                   f.nx_box.Text = "51" : f.ny_box.Text = "51"
+                   f.tb_xmn.Text = "0" : f.tb_ymn.Text = "0" : f.tb_xmx.Text = "1000" : f.tb_ymx.Text = "1000"
+                   f.tb_xsiz.Text = "20" : f.tb_ysiz.Text = "20"
+                   f.tsm_pt.PerformClick()
+                   f.transmis_box.Text = "100" : f.porosity_box.Text = "0.2" : f.nptp_box.Text = "1000"
+                   f.track_type.SelectedIndex = 0 : f.cb_shapetype.SelectedIndex = 0
+                   f.cb_overwrite.Checked = True : f.cb_add2Map.Checked = True
+                   mPublics.weldriftdata = Nothing : f.idrif10_box.Text = "0"
+                   mPublics.m_customPL = False
+               End Sub)
+        Return f
+    End Function
+
+    ' J24, J31, J35: single-event tracking from a regular release grid (300..700, 100 m) on a head
+    ' grid with a recovery well: btn_track writes <grid>_PT.shp and <grid>_capture.asc and adds both
+    ' to the map; the particles released at and 100 m upgradient of the well are captured by it
+    ' (code 11), one released 200 m aside leaves the grid (code 1). The capture zones menu adds the
+    ' chosen capture grid to the map; the capture statistics give W1's area as its cells times
+    ' the cell area.
+    <Fact>
+    Public Sub SingleEventRegularGridCapturesAtWell()
+        Dim f = NewProject("pt1")
+        WriteGrid("head.asc", AddressOf Cone)
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   mPublics.weldriftdata = OneWell()
+                   f.idrif10_box.Text = "1"
+                   f.cb_partloc_type.SelectedIndex = 3
+                   f.cb_generateshapes.Checked = True
+                   f.tb_rxmn.Text = "300" : f.tb_rxmx.Text = "700" : f.tb_rymn.Text = "300" : f.tb_rymx.Text = "700"
+                   f.tb_dr.Text = "100"
+                   f.btn_track.PerformClick()
+               End Sub)
+        Dim shp As String = Path.Combine(dir, "head_PT.shp"), cap As String = Path.Combine(dir, "head_capture.asc")
+        Dim t = Tracks(shp)
+        Assert.Equal(25, t.Count)
+        Assert.Equal(300, t(0)(0).x, 6) : Assert.Equal(300, t(0)(0).y, 6)
+        Dim area As Double
+        Dim c = ReadAsc(cap, area)
+        Assert.Equal(10000, area)
+        Assert.Equal(11, c(500, 500)) : Assert.Equal(11, c(400, 500)) : Assert.Equal(11, c(300, 500))
+        Assert.Equal(1, c(300, 300)) : Assert.Equal(1, c(600, 500))
+        ' the track from (400, 500) ends at the well
+        Dim w = t(2 * 5 + 1)
+        Assert.Equal(500, w(w.Length - 1).x, 6) : Assert.Equal(500, w(w.Length - 1).y, 6)
+        Dim layers = LayerFiles()
+        Assert.Contains(shp, layers) : Assert.Contains(cap, layers)
+
+        ' J31
+        UI.Answer("Select ASCII Grid File", PickFile(cap))
+        UI.Run(Sub() f.tsm_CaptureZones.PerformClick())
+        Assert.Equal(layers.Count + 1, LayerFiles().Count)
+        Assert.Equal(cap, LayerFiles().Last())
+
+        ' J35
+        Dim n11 As Integer = Enumerable.Range(0, 5).Sum(Function(i) Enumerable.Range(0, 5).Count(Function(j) c(300 + 100 * i, 300 + 100 * j) = 11))
+        Dim rows As New Dictionary(Of String, String)
+        Dim total As String = ""
+        UI.Answer("Select ASCII Grid File", PickFile(cap))
+        UI.Answer("dlg_CaptureStat", Sub(d)
+                                         Dim st = CType(d, dlg_CaptureStat)
+                                         For Each r As DataGridViewRow In st.DGV_excel.Rows
+                                             If r.Cells(0).Value IsNot Nothing Then rows(CStr(r.Cells(0).Value)) = CStr(r.Cells(1).Value)
+                                         Next
+                                         total = st.tb_tot_capArea.Text
+                                         st.DialogResult = DialogResult.Cancel
+                                     End Sub)
+        UI.Run(Sub() f.CapToolStripMenuItem.PerformClick())
+        Assert.Equal(CStr(n11 * 10000), rows("W1"))
+        Assert.Equal(CStr(n11 * 10000), total)
+        Assert.True(rows.ContainsKey("Boundary"))
+    End Sub
+
+    ' J26 and the v t check: start locations from a point layer on the map (adding it lists it in
+    ' startlocfl_box, choosing it there reads its points); on the uniform gradient a particle tracked
+    ' forward for t = 100 moves v t = 50 down the gradient, tracked backward 50 up it.
+    <Fact>
+    Public Sub StartPointsFromLayerMoveByVelocityTimesTime()
+        Dim f = NewProject("pt2")
+        WriteGrid("head.asc", AddressOf Uniform)
+        WritePoints("starts.shp", 200, 500, 400, 300)
+        Dim shp As String = Path.Combine(dir, "head_PT.shp")
+        For Each dirn As Integer In {0, 1}
+            UI.Run(Sub()
+                       If dirn = 0 Then
+                           Host.Main.Layers.Add(Path.Combine(dir, "starts.shp"))
+                           Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                           f.cb_partloc_type.SelectedIndex = 0
+                           f.startlocfl_box.SelectedItem = f.startlocfl_box.Items.Cast(Of Object).Last(Function(o) CStr(o).EndsWith("starts.shp"))
+                           f.tb_maxtime.Text = "100"
+                       End If
+                       f.track_type.SelectedIndex = dirn
+                       f.btn_track.PerformClick()
+                   End Sub)
+            Dim t = Tracks(shp)
+            Assert.Equal(2, t.Count)
+            Dim sign As Double = If(dirn = 0, 1, -1)
+            Dim p = t(0)
+            Assert.Equal(200, p(0).x, 6) : Assert.Equal(500, p(0).y, 6)
+            Assert.Equal(200 + sign * 50, p(p.Length - 1).x, 3) : Assert.Equal(500, p(p.Length - 1).y, 3)
+            p = t(1)
+            Assert.Equal(400 + sign * 50, p(p.Length - 1).x, 3) : Assert.Equal(300, p(p.Length - 1).y, 3)
+        Next
+    End Sub
+
+    ' J28: Shift+right-click on the map tracks one particle from the clicked point into
+    ' <grid>_screen_pt.shp; on the uniform gradient it moves 50 down the gradient in t = 100.
+    <Fact>
+    Public Sub ShiftRightClickTracksFromClickedPoint()
+        Dim f = NewProject("pt3")
+        WriteGrid("head.asc", AddressOf Uniform)
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   f.tb_maxtime.Text = "100"
+                   Dim px, py As Double
+                   Host.Main.View.ProjToPixel(300, 500, px, py)
+                   Host.Main.Plugin.MapMouseDown(2, 1, CInt(px), CInt(py), False)
+               End Sub)
+        Dim t = Tracks(Path.Combine(dir, "head_screen_pt.shp"))
+        Assert.Single(t)
+        Dim p = t(0)
+        Assert.InRange(p(0).x, 280, 320) : Assert.InRange(p(0).y, 480, 520)
+        Assert.Equal(p(0).x + 50, p(p.Length - 1).x, 3) : Assert.Equal(p(0).y, p(p.Length - 1).y, 3)
+    End Sub
+
+    ' J27: custom start locations digitised on the map: choosing "Custom" hides the main window and
+    ' opens frmCustomPL; each right-click with its polyline tool marks a point that Add keeps;
+    ' Create shape writes PL_points.shp and adds it to the map; OK hands the points to the main
+    ' window's start-location table (parray) and shows it again.
+    <Fact>
+    Public Sub CustomLocationsDigitisedOnMap()
+        Dim f = NewProject("pt4")
+        WriteGrid("head.asc", AddressOf Uniform)
+        Dim pts = {New Double() {300, 300}, New Double() {300, 600}, New Double() {700, 450}}
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   f.cb_partloc_type.SelectedIndex = 2
+                   Assert.False(f.Visible)
+                   mPublics.mPL.TSBtn_polyline.PerformClick()
+                   For Each c In pts
+                       Dim px, py As Double
+                       Host.Main.View.ProjToPixel(c(0), c(1), px, py)
+                       Host.Main.Plugin.MapMouseDown(2, 0, CInt(px), CInt(py), False)
+                       mPublics.mPL.btn_add.PerformClick()
+                   Next
+               End Sub)
+        Dim shp As String = Path.Combine(dir, "PL_points.shp")
+        UI.Answer("Select the output File", PickFile(shp))
+        UI.Run(Sub() mPublics.mPL.btn_createshape.PerformClick())
+        Dim t = Tracks(shp)
+        Assert.Equal(3, t.Count)
+        For i As Integer = 0 To 2
+            Assert.InRange(t(i)(0).x, pts(i)(0) - 3, pts(i)(0) + 3) : Assert.InRange(t(i)(0).y, pts(i)(1) - 3, pts(i)(1) + 3)
+        Next
+        Assert.Contains(shp, LayerFiles())
+        UI.Run(Sub()
+                   mPublics.mPL.btn_OK.PerformClick()
+                   Assert.True(f.Visible)
+                   Assert.Equal(3, mPublics.prow)
+                   For i As Integer = 0 To 2
+                       Assert.Equal(t(i)(0).x, CDbl(mPublics.parray(1, i + 1)), 6) : Assert.Equal(t(i)(0).y, CDbl(mPublics.parray(2, i + 1)), 6)
+                   Next
+               End Sub)
+    End Sub
+
+    ' J25 multi-event: on an .xpars project with two events (the recovery well W1 pumps in the
+    ' first only) the multi-event tracker tracks the release grid on each event's head grid into
+    ' <par>_<event>_capture.asc, maps the share of events that capture each release cell into
+    ' <par>_frequency.asc and writes the capture log.
+    <Fact>
+    Public Sub MultiEventTracksEachEventAndMapsFrequency()
+        Dim f = NewProject("me1", ".xpars")
+        WriteGrid("me1_15-Jan-2020.asc", AddressOf Cone)
+        WriteGrid("me1_15-Jun-2020.asc", AddressOf Uniform)
+        UI.Run(Sub()
+                   Assert.True(mPublics.stochastic)
+                   mPublics.weldriftdata = OneWell("15-Jan-2020")
+                   f.idrif10_box.Text = "1"
+                   f.cb_PTType.SelectedIndex = 0
+                   f.cb_partloc_type.SelectedIndex = 3
+                   f.tb_rxmn.Text = "300" : f.tb_rxmx.Text = "700" : f.tb_rymn.Text = "300" : f.tb_rymx.Text = "700"
+                   f.tb_dr.Text = "100"
+               End Sub)
+        SelectEvents()
+        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "me1_frequency.asc")))
+        UI.Run(Sub() f.btn_track.PerformClick())
+        Dim a As Double
+        Dim c1 = ReadAsc(Path.Combine(dir, "me1_15-Jan-2020_capture.asc"), a)
+        Dim c2 = ReadAsc(Path.Combine(dir, "me1_15-Jun-2020_capture.asc"), a)
+        Dim fr = ReadAsc(Path.Combine(dir, "me1_frequency.asc"), a)
+        Assert.Equal(11, c1(400, 500)) : Assert.Equal(1, c1(300, 300))
+        Assert.Equal(1, c2(400, 500))
+        Assert.Equal(0.5, fr(400, 500)) : Assert.Equal(0.5, fr(500, 500)) : Assert.Equal(0, fr(300, 300))
+        Assert.Contains("Total Number of Events selected: 2", File.ReadAllText(Path.Combine(dir, "me1_capturelog.txt")))
+    End Sub
+
+    ' J25 transient: the transient tracker carries a particle through both events' head grids in
+    ' turn: gradient 0.001 (v 0.5) until the second event 152 days later, then 0.002 (v 1.0) until
+    ' the end time 30 days after that, so it moves 76 + 30 = 106 down the gradient (<par>_PT.shp).
+    <Fact>
+    Public Sub TransientTrackerCrossesStressPeriods()
+        Dim f = NewProject("tt1", ".xpars")
+        WriteGrid("tt1_15-Jan-2020.asc", AddressOf Uniform)
+        WriteGrid("tt1_15-Jun-2020.asc", Function(x, y) 100 - 0.002 * x)
+        WritePoints("starts.shp", 100, 500)
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "starts.shp"))
+                   f.cb_PTType.SelectedIndex = 1
+                   f.cb_partloc_type.SelectedIndex = 0
+                   f.startlocfl_box.SelectedItem = f.startlocfl_box.Items.Cast(Of Object).Last(Function(o) CStr(o).Replace("\"c, "/"c) = Path.Combine(dir, "starts.shp"))
+               End Sub)
+        SelectEvents(New Date(2020, 7, 15))
+        UI.Run(Sub() f.btn_track.PerformClick())
+        Dim t = Tracks(Path.Combine(dir, "tt1_PT.shp"))
+        Assert.Single(t)
+        Dim p = t(0)
+        Assert.Equal(100, p(0).x, 6)
+        Assert.Equal(206, p(p.Length - 1).x, 3) : Assert.Equal(500, p(p.Length - 1).y, 3)
+    End Sub
+
+    ' J32, J33, J36 on two events' capture grids (3 x 3 cells of 100 m; W1 captures give 11, W2
+    ' 12): the frequency map gives each cell's share of events captured by any well; the per-well
+    ' map for W2 alone (combined) the share captured by W2; the frequency-area table the area of
+    ' each frequency class.
+    <Fact>
+    Public Sub CaptureFrequencyMapsAndAreas()
+        Dim f = NewProject("fq1", ".xpars")
+        WriteCapture("fq1_15-Jan-2020_capture.asc", "11 11 1", "12 1 1", "1 1 1")
+        WriteCapture("fq1_15-Jun-2020_capture.asc", "11 1 1", "12 12 1", "1 1 1")
+        UI.Run(Sub()
+                   Dim w(8, 3) As Object
+                   For i As Integer = 0 To 3
+                       w(0, i) = True : w(1, i) = 50.0 + 100 * (i Mod 2) : w(2, i) = 150.0 : w(3, i) = -1000.0
+                       w(4, i) = 2.5 : w(5, i) = 1 : w(6, i) = "R" : w(7, i) = "W" & (i Mod 2 + 1)
+                       w(8, i) = If(i < 2, "15-Jan-2020", "15-Jun-2020")
+                   Next
+                   mPublics.weldriftdata = w
+               End Sub)
+        Dim a As Double
+        ' J32
+        SelectEvents()
+        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "fq1_frequency.asc")))
+        UI.Run(Sub() f.TSM_FreqMap.PerformClick())
+        Dim fr = ReadAsc(Path.Combine(dir, "fq1_frequency.asc"), a)
+        Assert.Equal({1, 0.5, 0, 1, 0.5, 0, 0, 0, 0}, {fr(0, 200), fr(100, 200), fr(200, 200), fr(0, 100), fr(100, 100), fr(200, 100), fr(0, 0), fr(100, 0), fr(200, 0)})
+        Assert.Contains(Path.Combine(dir, "fq1_frequency.asc"), LayerFiles())
+        ' J33
+        UI.Answer("dlgSelectWells", Sub(d)
+                                        Dim s = CType(d, dlgSelectWells)
+                                        For i As Integer = 0 To s.clb_wells.Items.Count - 1
+                                            s.clb_wells.SetItemChecked(i, CStr(s.clb_wells.Items(i)) = "W2")
+                                        Next
+                                        s.cb_CombWels.Checked = True
+                                        s.OK_Button.PerformClick()
+                                    End Sub)
+        SelectEvents()
+        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "fq1_combined_frequency.asc")))
+        UI.Run(Sub() f.FrequencyMapperWellToolStripMenuItem.PerformClick())
+        Dim w2 = ReadAsc(Path.Combine(dir, "fq1_combined_frequency.asc"), a)
+        Assert.Equal({0, 0, 1, 0.5}, {w2(0, 200), w2(100, 200), w2(0, 100), w2(100, 100)})
+        ' J36: classes of 50 %: (0, 0.5] holds 2 cells, (0.5, 1] 2 cells of 10000
+        Dim areas As New List(Of String)
+        SelectEvents()
+        UI.Answer("dlg_FreqMapArea", Sub(d)
+                                         Dim s = CType(d, dlg_FreqMapArea)
+                                         For Each r As DataGridViewRow In s.DGV_excel.Rows
+                                             areas.Add(CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value))
+                                         Next
+                                         areas.Add(s.tb_tot_capArea.Text)
+                                         s.DialogResult = DialogResult.Cancel
+                                     End Sub)
+        UI.Run(Sub() f.CalculateCaptFreqAreaToolStripMenuItem.PerformClick())
+        Assert.Equal("", String.Join(" | ", areas))
+    End Sub
+End Class
