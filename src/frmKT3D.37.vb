@@ -149,8 +149,8 @@ Partial Public Class frmKT3D
             do_groups(mPublics.gridfile, parfile)
         End If
 
-        ' Reached by every path that does not return early, including the non-stochastic one.
-        mEvOpt.Close()
+        ' Only the stochastic path opened the event selector.
+        If stochastic Then mEvOpt.Close()
     End Sub
 
     Private Sub SurferGridToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SurferGridToolStripMenuItem.Click

@@ -1029,16 +1029,19 @@ Partial Class frmKT3D
         'ColorPickerButton1
         '
         Me.ColorPickerButton1.Name = "ColorPickerButton1"
+        Me.ColorPickerButton1.Text = "Line"
         Me.ColorPickerButton1.ToolTipText = "Line color"
         '
         'ColorPickerButton2
         '
         Me.ColorPickerButton2.Name = "ColorPickerButton2"
+        Me.ColorPickerButton2.Text = "Fill"
         Me.ColorPickerButton2.ToolTipText = "Fill color"
         '
         'LineStyleButton1
         '
         Me.LineStyleButton1.Name = "LineStyleButton1"
+        Me.LineStyleButton1.Text = "Style"
         Me.LineStyleButton1.ToolTipText = "Line style"
         '
         'LineWidthButton1

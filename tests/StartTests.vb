@@ -13,3 +13,47 @@ Public Class StartTests
                End Sub)
     End Sub
 End Class
+
+Public Class StartLayerTests
+    ' J03 start: a shapefile added to the host is listed, reaches LayersAdded and lands in the start-location list.
+    <Fact>
+    Public Sub AddedShapefileReachesThePlugin()
+        Dim f As KT3D_H2O.frmKT3D = Host.Open()
+        Dim d As String = Host.NewFolder("layers")
+        Dim sf As New MapWinGIS.Shapefile
+        Assert.True(sf.CreateNew(Path.Combine(d, "pts.shp"), MapWinGIS.ShpfileType.SHP_POINT))
+        Dim shp As New MapWinGIS.Shape
+        shp.Create(MapWinGIS.ShpfileType.SHP_POINT)
+        shp.InsertPoint(New MapWinGIS.Point With {.x = 1, .y = 2}, 0)
+        sf.EditInsertShape(shp, 0)
+        sf.StopEditingShapes(True, True)
+        sf.Close()
+        UI.Run(Sub()
+                   Dim lyr = Host.Main.Layers.Add(Path.Combine(d, "pts.shp"))
+                   Assert.Equal(MapWindow.Interfaces.eLayerType.PointShapefile, lyr.LayerType)
+                   Assert.Contains(f.startlocfl_box.Items.Cast(Of Object), Function(o) o.ToString().EndsWith("pts.shp"))
+               End Sub)
+    End Sub
+End Class
+
+Public Class ResourceTests
+    ' The forms whose designers read images from their resources open, and the tool-strip pickers open from their buttons.
+    <Fact>
+    Public Sub FormsLoadTheirResourcesAndPickersOpen()
+        Dim f As KT3D_H2O.frmKT3D = Host.Open()
+        UI.Run(Sub()
+                   For Each t As Type In GetType(KT3D_H2O.frmKT3D).Assembly.GetTypes().Where(Function(x) GetType(Form).IsAssignableFrom(x) AndAlso x.GetConstructor(Type.EmptyTypes) IsNot Nothing)
+                       If t Is GetType(KT3D_H2O.frmKT3D) OrElse t.Name = "ContextMenuForm" Then Continue For
+                       Dim frm As Form = CType(Activator.CreateInstance(t), Form)
+                       frm.Dispose()
+                   Next
+                   For Each b As ToolStripItem In {CType(f.LineStyleButton1, ToolStripItem), f.LineWidthButton1, f.PointStyleButton1}
+                       b.PerformClick()
+                       Assert.Contains(Application.OpenForms.Cast(Of Form), Function(o) o.GetType().Name = "ContextMenuForm" AndAlso o.Visible)
+                       For Each o As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name = "ContextMenuForm").ToList()
+                           o.Hide()
+                       Next
+                   Next
+               End Sub)
+    End Sub
+End Class
