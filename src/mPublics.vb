@@ -208,7 +208,7 @@ Partial Public Module mPublics
     Public selected_events() As Object
     Public m_event_type As event_type
     Public breaktimes() As Double
-    Public endtime As Double
+    Public endtime As Date
     Public ix, iy, iz, itm As Integer
     Public ixmin, iymin, irot As Double
     Public idx(), idy() As Double
@@ -262,28 +262,17 @@ Partial Public Module mPublics
     Public numsht As Integer
     Public listsheets() As String
     Public selected_sheet As Integer
-    ''' <summary>Item 0 means no column; item i names spreadsheet column i.</summary>
-    Public colnames() As String = {"None", "Column A", "Column B", "Column C", "Column D", "Column E", "Column F", "Column G", "Column H", _
-                "Column I", "Column J", "Column K", "Column L", "Column M", "Column N", "Column O", "Column P", "Column Q", _
-                "Column R", "Column S", "Column T", "Column U", "Column V", "Column W", "Column X", "Column Y", "Column Z", _
-                "Column AA", "Column AB", "Column AC", "Column AD", "Column AE", "Column AF", "Column AG", "Column AH", "Column AI", "Column AJ", "Column AK", "Column AL", "Column AM", "Column AN", "Column AO", "Column AP", "Column AQ", _
-                "Column AR", "Column AS", "Column AT", "Column AU", "Column AV", "Column AW", "Column AX", "Column AY", "Column AZ", _
-                "Column BA", "Column BB", "Column BC", "Column BD", "Column BE", "Column BF", "Column BG", "Column BH", "Column BI", "Column BJ", "Column BK", "Column BL", "Column BM", "Column BN", "Column BO", "Column BP", "Column BQ", _
-                "Column BR", "Column BS", "Column BT", "Column BU", "Column BV", "Column BW", "Column BX", "Column BY", "Column BZ", _
-                "Column CA", "Column CB", "Column CC", "Column CD", "Column CE", "Column CF", "Column CG", "Column CH", "Column CI", "Column CJ", "Column CK", "Column CL", "Column CM", "Column CN", "Column CO", "Column CP", "Column CQ", _
-                "Column CR", "Column CS", "Column CT", "Column CU", "Column CV", "Column CW", "Column CX", "Column CY", "Column CZ", _
-                "Column DA", "Column DB", "Column DC", "Column DD", "Column DE", "Column DF", "Column DG", "Column DH", "Column DI", "Column DJ", "Column DK", "Column DL", "Column DM", "Column DN", "Column DO", "Column DP", "Column DQ", _
-                "Column DR", "Column DS", "Column DT", "Column DU", "Column DV", "Column DW", "Column DX", "Column DY", "Column DZ", _
-                "Column EA", "Column EB", "Column EC", "Column ED", "Column EE", "Column EF", "Column EG", "Column EH", "Column EI", "Column EJ", "Column EK", "Column EL", "Column EM", "Column EN", "Column EO", "Column EP", "Column EQ", _
-                "Column ER", "Column ES", "Column ET", "Column EU", "Column EV", "Column EW", "Column EX", "Column EY", "Column EZ", _
-                "Column FA", "Column FB", "Column FC", "Column FD", "Column FE", "Column FF", "Column FG", "Column FH", "Column FI", "Column FJ", "Column FK", "Column FL", "Column FM", "Column FN", "Column FO", "Column FP", "Column FQ", _
-                "Column FR", "Column FS", "Column FT", "Column FU", "Column FV", "Column FW", "Column FX", "Column FY", "Column FZ", _
-                "Column GA", "Column GB", "Column GC", "Column GD", "Column GE", "Column GF", "Column GG", "Column GH", "Column GI", "Column GJ", "Column GK", "Column GL", "Column GM", "Column GN", "Column GO", "Column GP", "Column GQ", _
-                "Column GR", "Column GS", "Column GT", "Column GU", "Column GV", "Column GW", "Column GX", "Column GY", "Column GZ", _
-                "Column HA", "Column HB", "Column HC", "Column HD", "Column HE", "Column HF", "Column HG", "Column HH", "Column HI", "Column HJ", "Column HK", "Column HL", "Column HM", "Column HN", "Column HO", "Column HP", "Column HQ", _
-                "Column HR", "Column HS", "Column HT", "Column HU", "Column HV", "Column HW", "Column HX", "Column HY", "Column HZ", _
-                "Column IA", "Column IB", "Column IC", "Column ID", "Column IE", "Column IF", "Column IG", "Column IH", "Column II", "Column IJ", "Column IK", "Column IL", "Column IM", "Column IN", "Column IO", "Column IP", "Column IQ", _
-                "Column IR", "Column IS", "Column IT", "Column IU", "Column IV"}
+    ''' <summary>Item 0 means no column; item i names spreadsheet column i, up to 256 for IV.</summary>
+    Public colnames() As String = column_names()
+
+    Private Function column_names() As String()
+        Dim n(256) As String
+        n(0) = "None"
+        For i As Integer = 1 To 256
+            n(i) = "Column " & If(i > 26, Chr(64 + (i - 1) \ 26), "") & Chr(65 + (i - 1) Mod 26)
+        Next
+        Return n
+    End Function
 #End Region
 
 #Region "Variogram forms"
