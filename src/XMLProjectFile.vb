@@ -10,6 +10,14 @@ Module XmlProjectFile
     Dim m_ErrorOccured As Boolean
 
     ''' <summary>
+    ''' Attributes.Item("name") in this module reads the attribute by its name.
+    ''' </summary>
+    <System.Runtime.CompilerServices.Extension()> _
+    Private Function Item(ByVal attributes As XmlAttributeCollection, ByVal name As String) As XmlAttribute
+        Return attributes.ItemOf(name)
+    End Function
+
+    ''' <summary>
     ''' Returns True only when the file parses and its FileType equals filetype; inputGridFile then
     ''' receives UsedGridFile. Any failure, including a missing FileProperties or FileType element,
     ''' returns False with inputGridFile unchanged.

@@ -228,10 +228,10 @@ Public Class frmEvOpt
         DGV_grdfiles.AllowUserToAddRows = False
         DGV_grdfiles.Columns(1).Visible = False
         DGV_grdfiles.Columns(2).Visible = False
-        DGV_grdfiles.Columns(2).Width = 2
-        DGV_grdfiles.Columns(1).Width = 2
+        DGV_grdfiles.Columns(2).Width = 5
+        DGV_grdfiles.Columns(1).Width = 5
         DGV_grdfiles.Columns(0).Width = 160
-        ' Example with 5 events: 160 + 2 + 30 + 3 = 195 pixels wide. The per-type setup below sets
+        ' Example with 5 events: 160 + 5 + 30 + 3 = 198 pixels wide. The per-type setup below sets
         ' the width again.
         For i = 0 To 1
             nr += DGV_grdfiles.Columns(i).Width
@@ -298,7 +298,7 @@ Public Class frmEvOpt
         End Try
         DGV_grdfiles.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         DGV_grdfiles.Columns(2).Width = 200
-        DGV_grdfiles.Columns(1).Width = 2
+        DGV_grdfiles.Columns(1).Width = 5
         DGV_grdfiles.Columns(0).Width = 160
         kr = 15
         icol = -2
@@ -309,7 +309,7 @@ Public Class frmEvOpt
         ElseIf tot_num_event < 1000 Then
             DGV_grdfiles.RowHeadersWidth = 44
         End If
-        ' Hidden columns count too. Example with 8 events: 160 + 2 + 200 + 30 - 2 = 390.
+        ' Hidden columns count too. Example with 8 events: 160 + 5 + 200 + 30 - 2 = 393.
         For m = 0 To DGV_grdfiles.Columns.Count - 1
             nr += DGV_grdfiles.Columns(m).Width
         Next
@@ -369,7 +369,7 @@ Public Class frmEvOpt
         DGV_grdfiles.Columns(1).HeaderText = "CutOff Value"
         DGV_grdfiles.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         DGV_grdfiles.Columns(3).Width = 260
-        DGV_grdfiles.Columns(2).Width = 2
+        DGV_grdfiles.Columns(2).Width = 5
         DGV_grdfiles.Columns(1).Width = 100
 
         kr = 15
@@ -609,7 +609,7 @@ Public Class frmEvOpt
         DGV_grdfiles.MultiSelect = True
         DGV_grdfiles.Columns(1).HeaderText = "Kriging Event"
         DGV_grdfiles.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-        DGV_grdfiles.Columns(2).Width = 2
+        DGV_grdfiles.Columns(2).Width = 5
         DGV_grdfiles.Columns(1).Width = 170
         kr = 15
         icol = -2
@@ -652,7 +652,7 @@ Public Class frmEvOpt
         DGV_grdfiles.MultiSelect = True
         DGV_grdfiles.Columns(1).HeaderText = "Capture Event"
         DGV_grdfiles.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-        DGV_grdfiles.Columns(2).Width = 2
+        DGV_grdfiles.Columns(2).Width = 5
         DGV_grdfiles.Columns(1).Width = 170
         kr = 15
         icol = -2

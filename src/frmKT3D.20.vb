@@ -279,7 +279,7 @@ ErrHandler:
             End If
 
         End If
-        mEvOpt.Close()
+        If mEvOpt IsNot Nothing Then mEvOpt.Close()
 
     End Sub
     ''' <summary>

@@ -78,7 +78,7 @@ Partial Public Class frmKT3D
         update_array(marray)
         'update the plotting arrays
         If xparfile = "" Then
-            mEvOpt.Close()
+            If mEvOpt IsNot Nothing Then mEvOpt.Close()
             Exit Sub
         End If
 
@@ -249,7 +249,7 @@ Partial Public Class frmKT3D
             cb_wname.SelectedIndex = izl
             cb_iextv.SelectedIndex = iextv
         End If
-        mEvOpt.Close()
+        If mEvOpt IsNot Nothing Then mEvOpt.Close()
 
     End Sub
 

@@ -117,7 +117,7 @@ Partial Public Class frmKT3D
             End If
         End If
         ' mEvOpt is closed whichever branch ran, unless an earlier Exit Sub left first.
-        mEvOpt.Close()
+        If mEvOpt IsNot Nothing Then mEvOpt.Close()
 
     End Sub
 

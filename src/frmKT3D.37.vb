@@ -200,7 +200,7 @@ Partial Public Class frmKT3D
         msg = "OK                                                                "
         do_stsbrtxt("Writing ASCII grid File")
         Application.DoEvents()
-        UTL_writeASCIIASC(blank, nx, ny, nz, catin(0, 0, 0), xmn, ymn, xsiz, ysiz, 1, msg, goutfile, Len(msg), Len(goutfile))
+        UTL_writeASCIIASC(blank, nx, ny, 1, catin(0, 0, 0), xmn, ymn, xsiz, ysiz, 1, msg, goutfile, Len(msg), Len(goutfile))
         AddMap(goutfile)
     End Sub
 
@@ -423,7 +423,7 @@ Partial Public Class frmKT3D
             msg = "OK                                                                "
             goutfile = Path.ChangeExtension(gridfile, ".asc")
 
-            UTL_writeASCIIASC(blank, nx, ny, nz, catin(0, 0, 0), xmn, ymn, xsiz, ysiz, 1, msg, goutfile, Len(msg), Len(goutfile))
+            UTL_writeASCIIASC(blank, nx, ny, 1, catin(0, 0, 0), xmn, ymn, xsiz, ysiz, 1, msg, goutfile, Len(msg), Len(goutfile))
 
         Loop
         FileClose(11)

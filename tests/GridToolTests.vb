@@ -314,7 +314,8 @@ Public Class GridToolTests
         Assert.True(HasLayer(dd))
     End Sub
 
-    ' J43: Surfer .grd to .asc from the menu, and the batch button on a list of grids.
+    ' J43: Surfer .grd to .asc from the menu (in a three-layer project), and the batch button on
+    ' a list of grids.
     <Fact>
     Public Sub J43_SurferGridToAscii()
         Dim dir As String = Nothing
@@ -323,7 +324,10 @@ Public Class GridToolTests
         ' Surfer rows go south first
         File.WriteAllText(grd, "DSAA" & vbLf & "3 2" & vbLf & "0 20" & vbLf & "0 10" & vbLf & "1 6" & vbLf & "1 2 3" & vbLf & "4 5 6" & vbLf)
         Dim a = Answers(FileAns(grd), FileAns(asc))
-        UI.Run(Sub() f.SurferGridToolStripMenuItem.PerformClick())
+        UI.Run(Sub()
+                   nz = 3   ' a project of three layers: the converted grid is still one layer
+                   f.SurferGridToolStripMenuItem.PerformClick()
+               End Sub)
         a.Finish()
         Dim g = ReadGrid(asc)
         Assert.Equal(3, g.Header.NumberCols)

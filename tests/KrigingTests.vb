@@ -62,7 +62,11 @@ Public Class KrigingTests
         dir = d
         Dim hdr As String = If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")
         File.WriteAllLines(Path.Combine(d, name & ".txt"), {hdr}.Concat(rows))
-        UI.Run(Sub() mPublics.xparfile = "noparfile")
+        ' the state of a window just opened: no project, no data, no drift features
+        UI.Run(Sub()
+                   f.clean_arrays()
+                   mPublics.xparfile = "noparfile"
+               End Sub)
         UI.Answer("Select Data File", PickFile(Path.Combine(d, name & ".txt")))
         UI.Answer("Enter name of KT3D Parameter File", PickFile(Path.Combine(d, name & ext)))
         UI.Run(Sub()
@@ -102,6 +106,16 @@ Public Class KrigingTests
                        l.Add(Host.Main.Layers.Item(Host.Main.Layers.GetHandle(i)).FileName.Replace("\"c, "/"c))
                    Next
                End Sub)
+        Return l
+    End Function
+
+    ' Answers the next message box with OK; the list gets its text.
+    Private Shared Function AnswerMsg() As List(Of String)
+        Dim l As New List(Of String)
+        UI.Answer("MessageBox", Sub(m)
+                                    l.Add(CStr(m.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m)))
+                                    m.DialogResult = DialogResult.OK
+                                End Sub)
         Return l
     End Function
 
@@ -163,7 +177,7 @@ Public Class KrigingTests
                    f.idrif10_box.Text = "1" : f.ListViewDrift.Items(9).Checked = True
                End Sub)
         Krige(f, asc)
-        Assert.StartsWith("1", File.ReadAllText(Path.Combine(dir, "wd1_WD.txt")))
+        Assert.StartsWith("1", File.ReadAllText(Path.Combine(dir, "wd1_WD.txt")).TrimStart())
         Dim drift As Double = ReadAsc(asc)(10, 10)
         ' node (10, 10) is (1500, 2500), 17.7 m from the well
         Assert.Equal(h(1500, 2500), drift, 4)
@@ -211,12 +225,19 @@ Public Class KrigingTests
                    Assert.True(mPublics.stochastic)
                    f.cb_overwrite.Checked = True : f.cb_add2Map.Checked = True
                End Sub)
+        ' frmEvOpt shows while its Load still fills the events; pick them once the list is complete
         UI.Answer("frmEvOpt", Sub(ev)
                                   Dim e = CType(ev, frmEvOpt)
-                                  For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
-                                      r.Selected = r.Cells(0).Value IsNot Nothing
-                                  Next
-                                  e.btn_OK.PerformClick()
+                                  Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
+                                  AddHandler tm.Tick, Sub()
+                                                          If e.DGV_grdfiles.AllowUserToAddRows Then Exit Sub
+                                                          tm.Stop()
+                                                          For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
+                                                              r.Selected = r.Cells(0).Value IsNot Nothing
+                                                          Next
+                                                          e.btn_OK.PerformClick()
+                                                      End Sub
+                                  tm.Start()
                               End Sub)
         UI.Run(Sub() f.btn_krig.PerformClick())
         Dim layers = LayerFiles()
@@ -250,7 +271,7 @@ Public Class KrigingTests
         rows.Add(Row(4, 99))
         Dim f = NewProject("co1", ".xpar", rows)
         Dim n As Integer = LayerFiles().Count
-        Dim box = UI.AnswerBox(DialogResult.OK)
+        Dim box = AnswerMsg()
         UI.Run(Sub() f.btn_krig.PerformClick())
         Assert.Contains("Colocated data found at X = " & X(4), String.Join(" ", box))
         Assert.False(File.Exists(Path.Combine(dir, "co1.asc")))
@@ -261,7 +282,7 @@ Public Class KrigingTests
                    mPublics.weldriftdata = OneWell(X(2), Y(2))
                    f.idrif10_box.Text = "1"
                End Sub)
-        box = UI.AnswerBox(DialogResult.OK)
+        box = AnswerMsg()
         UI.Run(Sub() f.btn_krig.PerformClick())
         Assert.Contains("drift well PW1", String.Join(" ", box))
         Assert.False(File.Exists(Path.Combine(dir, "co1.asc")))

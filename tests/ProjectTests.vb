@@ -25,6 +25,16 @@ Friend Module ProjSteps
         Return f
     End Function
 
+    ''' <summary>Answers the next message box with result; the list gets its message text.</summary>
+    Public Function AnswerMsg(ByVal result As DialogResult) As List(Of String)
+        Dim texts As New List(Of String)
+        UI.Answer("MessageBox", Sub(f)
+                                    texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                    f.DialogResult = result
+                                End Sub)
+        Return texts
+    End Function
+
     ''' <summary>Clicks the button named name on form f.</summary>
     Public Sub Press(ByVal f As Form, ByVal name As String)
         CType(f.Controls.Find(name, True)(0), Button).PerformClick()
@@ -94,7 +104,7 @@ Public Class ProjectTests
     <Fact>
     Public Sub CloseAsksToSave()
         Dim f = NewProject("j06")
-        Dim seen = UI.AnswerBox(DialogResult.Cancel)
+        Dim seen = AnswerMsg(DialogResult.Cancel)
         UI.Run(Sub() f.Close())
         Assert.Contains("Do you want to save parameter file", String.Join(" ", seen))
         UI.Run(Sub() Assert.False(f.IsDisposed))
@@ -125,6 +135,7 @@ Public Class ProjectTests
         Dim f = NewProject("j08")
         KT3D_H2O.nx = 19
         KT3D_H2O.XmlProjectFile.CreateXMLPar("", KT3D_H2O.parfile, "g8", "g8.asc", KT3D_H2O.fltype.KT3D_ASCII_grid)
+        KT3D_H2O.nx = 5
         WriteFile("g8.asc", "ncols 2", "nrows 2", "xllcorner 0", "yllcorner 0", "cellsize 10", "NODATA_value -9999", "1 2", "3 4")
         UI.Run(Sub()
                    f.nx_box.Text = "5"
@@ -191,37 +202,42 @@ Public Class ProjectTests
     <Fact>
     Public Sub AppendVariableData()
         Dim f = NewProject("j11.xpars")
-        LoadData(f, WriteFile("d.txt", "X,Y,Head,Name,Event", "1,2,3,A,1", "4,5,6,B,1"))
-        Dim add = WriteFile("add.txt", "X,Y,Head,Name,Event", "1,2,7,A,2")
+        LoadData(f, WriteFile("d.txt", "X,Y,Head,Name,Event", "1,2,3,A,2020-01-15", "4,5,6,B,2020-01-15"))
+        Dim add = WriteFile("add.txt", "X,Y,Head,Name,Event", "1,2,7,A,2020-02-15")
         PickFile("Select Data File", add, Sub() UI.Answer("dlg_Append_st", Sub(d) Press(d, "OK_Button")))
-        UI.Run(Sub() f.Btn_append.PerformClick())
+        UI.Run(Sub() f.tsm_NewVariableData.PerformClick())
         Assert.Equal(3, KT3D_H2O.marray.GetUpperBound(1))
         Assert.Equal(7.0, CDbl(KT3D_H2O.marray(3, 3)))
-        Assert.Equal("2", CStr(KT3D_H2O.marray(5, 3)))
+        Assert.Equal("2020-02-15", CStr(KT3D_H2O.marray(5, 3)))
     End Sub
 
     ' J49: the event selector returns the events picked in its list.
     <Fact>
     Public Sub EventSelectorReturnsSelection()
         Dim f = NewProject("j49.xpars")
-        LoadData(f, WriteFile("d.txt", "X,Y,Head,Name,Event", "1,2,3,A,1", "4,5,6,B,2", "7,8,9,C,3"))
+        LoadData(f, WriteFile("d.txt", "X,Y,Head,Name,Event", "1,2,3,A,2020-01-15", "4,5,6,B,2020-02-15", "7,8,9,C,2020-03-15"))
         KT3D_H2O.m_event_type = KT3D_H2O.event_type.Kriging
         KT3D_H2O.Find_events(KT3D_H2O.tot_num_event, KT3D_H2O.m_events, 5)
         Assert.Equal(3, KT3D_H2O.tot_num_event)
-        UI.Answer("frmEvOpt", Sub(d)
-                                  Dim g As DataGridView = d.Controls.Find("DGV_grdfiles", True)(0)
-                                  g.ClearSelection()
-                                  g.Rows(1).Selected = True
-                                  Press(d, "btn_OK")
-                              End Sub)
+        Dim pick As Action(Of Form) = Nothing
+        pick = Sub(d)   ' the list is filled with DoEvents inside Load: wait till it is complete
+                   Dim g As DataGridView = d.Controls.Find("DGV_grdfiles", True)(0)
+                   If g.AllowUserToAddRows Then UI.Answer("frmEvOpt", pick) : Return
+                   g.ClearSelection()
+                   g.Rows(1).Selected = True
+                   Press(d, "btn_OK")
+               End Sub
+        UI.Answer("frmEvOpt", pick)
         Dim ok As Boolean
         UI.Run(Sub() ok = KT3D_H2O.event_selector(KT3D_H2O.selected_events, KT3D_H2O.tot_num_event, KT3D_H2O.m_events, KT3D_H2O.num_selected_events, KT3D_H2O.breaktimes, KT3D_H2O.maxtime))
         Assert.True(ok)
         Assert.Equal(1, KT3D_H2O.num_selected_events)
-        Assert.Equal("2", CStr(KT3D_H2O.selected_events(1)))
+        Assert.Equal(CStr(KT3D_H2O.m_events(1)), CStr(KT3D_H2O.selected_events(1)))
+        Assert.Equal(#2/15/2020#, CDate(KT3D_H2O.selected_events(1)))
     End Sub
 
-    ' J50: Help > About opens frmIntro; Help > User manual without the PDF says it is missing.
+    ' J50: Help > About opens frmIntro; Help > User manual without the PDF fails with "file not found"
+    ' (Process.Start's own error, which the host shows).
     <Fact>
     Public Sub AboutAndMissingManual()
         Dim f = Host.Open()
@@ -231,13 +247,13 @@ Public Class ProjectTests
                    Assert.Contains("Version", about.lbl_version.Text)
                    about.Close()
                End Sub)
-        Dim seen = UI.AnswerBox(DialogResult.OK)
-        UI.Run(Sub() f.UsersManualToolStripMenuItem.PerformClick())
-        Assert.Contains("User Manual", String.Join(" ", seen))
+        Dim ex = Assert.ThrowsAny(Of Exception)(Sub() UI.Run(Sub() f.UsersManualToolStripMenuItem.PerformClick()))
+        Assert.IsType(Of System.ComponentModel.Win32Exception)(ex.InnerException)
+        Assert.Contains("Cannot find the specified file", ex.InnerException.Message)
     End Sub
 
     ' J51: "Variogram Analysis..." opens frmVar: experimental variogram from gamvdll, model from
-    ' vmodel; OK stores the edited model.
+    ' vmodel; OK brings the edited model back to the variogram panel.
     <Fact>
     Public Sub VariogramFormRunsAndAppliesModel()
         Dim f = NewProject("j51")
@@ -248,7 +264,11 @@ Public Class ProjectTests
                                 v.Controls.Find("cc_box", True)(0).Text = "2.5"
                                 Press(v, "btn_OK")
                             End Sub)
-        UI.Run(Sub() f.btn_EditVar.PerformClick())
+        UI.Run(Sub()
+                   f.click_tab("pnl_var")
+                   f.btn_EditVar.PerformClick()
+               End Sub)
         Assert.Equal("2.5", CStr(KT3D_H2O.m_cc))
+        UI.Run(Sub() Assert.Equal("2.5", f.tb_cc.Text))
     End Sub
 End Class

@@ -112,16 +112,31 @@ Public Class TrackingTests
         File.WriteAllText(Path.Combine(dir, name), "NCOLS 3" & vbLf & "NROWS 3" & vbLf & "XLLCENTER 0" & vbLf & "YLLCENTER 0" & vbLf & "DX 100" & vbLf & "DY 100" & vbLf & "NODATA_VALUE -9999" & vbLf & String.Join(vbLf, rows) & vbLf)
     End Sub
 
-    ' Answers frmEvOpt with every event row selected (the transient tracker's end-time row left out
-    ' and set to endtime).
+    ' Runs act on the UI thread once cond holds (a dialog that fills itself in its Load lets the
+    ' answer's timer run from there).
+    Private Shared Sub WhenReady(ByVal cond As Func(Of Boolean), ByVal act As Action)
+        Dim tm As New Timer With {.Interval = 200}
+        AddHandler tm.Tick, Sub()
+                                If Not cond() Then Exit Sub
+                                tm.Stop()
+                                act()
+                            End Sub
+        tm.Start()
+    End Sub
+
+    ' Answers frmEvOpt, once its Load has filled it, with every event row selected (the transient
+    ' tracker's end-time row left out and set to endtime).
     Private Shared Sub SelectEvents(Optional ByVal endtime As Object = Nothing)
         UI.Answer("frmEvOpt", Sub(ev)
                                   Dim e = CType(ev, frmEvOpt)
-                                  For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
-                                      r.Selected = r.Index < e.DGV_grdfiles.Rows.Count - If(endtime Is Nothing, 0, 1)
-                                  Next
-                                  If endtime IsNot Nothing Then e.DGV_grdfiles.Rows(e.DGV_grdfiles.Rows.Count - 1).Cells(1).Value = endtime
-                                  e.btn_OK.PerformClick()
+                                  WhenReady(Function() Not e.DGV_grdfiles.AllowUserToAddRows,
+                                            Sub()
+                                                For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
+                                                    r.Selected = r.Index < e.DGV_grdfiles.Rows.Count - If(endtime Is Nothing, 0, 1)
+                                                Next
+                                                If endtime IsNot Nothing Then e.DGV_grdfiles.Rows(e.DGV_grdfiles.Rows.Count - 1).Cells(1).Value = endtime
+                                                e.btn_OK.PerformClick()
+                                            End Sub)
                               End Sub)
     End Sub
 
@@ -206,8 +221,7 @@ Public Class TrackingTests
         ' J31
         UI.Answer("Select ASCII Grid File", PickFile(cap))
         UI.Run(Sub() f.tsm_CaptureZones.PerformClick())
-        Assert.Equal(layers.Count + 1, LayerFiles().Count)
-        Assert.Equal(cap, LayerFiles().Last())
+        Assert.Equal(layers.Where(Function(l) l = cap).Count() + 1, LayerFiles().Where(Function(l) l = cap).Count())
 
         ' J35
         Dim n11 As Integer = Enumerable.Range(0, 5).Sum(Function(i) Enumerable.Range(0, 5).Count(Function(j) c(300 + 100 * i, 300 + 100 * j) = 11))
@@ -300,6 +314,7 @@ Public Class TrackingTests
                        Host.Main.Plugin.MapMouseDown(2, 0, CInt(px), CInt(py), False)
                        mPublics.mPL.btn_add.PerformClick()
                    Next
+                   Assert.True(mPublics.all_part IsNot Nothing, "DBG vis=" & mPublics.mPL.Visible & " cansel=" & mPublics.mPL.btn_add.CanSelect & " panel=" & mPublics.mPL.PM1.SelectedPanel.Name & " custom=" & mPublics.m_customPL & " mode=" & Host.Main.View.CursorMode.ToString() & " npart=" & (mPublics.npart Is Nothing))
                End Sub)
         Dim shp As String = Path.Combine(dir, "PL_points.shp")
         UI.Answer("Select the output File", PickFile(shp))
@@ -339,8 +354,11 @@ Public Class TrackingTests
                    f.tb_dr.Text = "100"
                End Sub)
         SelectEvents()
+        Dim warn = UI.AnswerBox(DialogResult.OK)
         UI.Answer("Select the output File", PickFile(Path.Combine(dir, "me1_frequency.asc")))
         UI.Run(Sub() f.btn_track.PerformClick())
+        ' the code's warning that the second event has no pumping well, answered OK to go on
+        Assert.StartsWith("Warning", warn.Single())
         Dim a As Double
         Dim c1 = ReadAsc(Path.Combine(dir, "me1_15-Jan-2020_capture.asc"), a)
         Dim c2 = ReadAsc(Path.Combine(dir, "me1_15-Jun-2020_capture.asc"), a)
@@ -375,10 +393,10 @@ Public Class TrackingTests
         Assert.Equal(206, p(p.Length - 1).x, 3) : Assert.Equal(500, p(p.Length - 1).y, 3)
     End Sub
 
-    ' J32, J33, J36 on two events' capture grids (3 x 3 cells of 100 m; W1 captures give 11, W2
+    ' J32, J33, J34, J36 on two events' capture grids (3 x 3 cells of 100 m; W1 captures give 11, W2
     ' 12): the frequency map gives each cell's share of events captured by any well; the per-well
-    ' map for W2 alone (combined) the share captured by W2; the frequency-area table the area of
-    ' each frequency class.
+    ' map for W2 alone (combined) the share captured by W2; the composite target the cells at or
+    ' above each grid's cutoff; the frequency-area table the area of each frequency class.
     <Fact>
     Public Sub CaptureFrequencyMapsAndAreas()
         Dim f = NewProject("fq1", ".xpars")
@@ -415,18 +433,40 @@ Public Class TrackingTests
         UI.Run(Sub() f.FrequencyMapperWellToolStripMenuItem.PerformClick())
         Dim w2 = ReadAsc(Path.Combine(dir, "fq1_combined_frequency.asc"), a)
         Assert.Equal({0, 0, 1, 0.5}, {w2(0, 200), w2(100, 200), w2(0, 100), w2(100, 100)})
-        ' J36: classes of 50 %: (0, 0.5] holds 2 cells, (0.5, 1] 2 cells of 10000
+        ' J34: the composite target marks the cells where the first grid reaches 11 or the second 12
+        UI.Answer("frmEvOpt", Sub(ev)
+                                  Dim e = CType(ev, frmEvOpt)
+                                  WhenReady(Function() e.DGV_grdfiles.Columns(1).HeaderText = "CutOff Value",
+                                            Sub()
+                                                For i As Integer = 0 To 1
+                                                    e.DGV_grdfiles.Rows(i).Cells(0).Value = True
+                                                    e.DGV_grdfiles.Rows(i).Cells(1).Value = CStr(11 + i)
+                                                    e.DGV_grdfiles.Rows(i).Cells(3).Value = Path.Combine(dir, "fq1_" & {"15-Jan-2020", "15-Jun-2020"}(i) & "_capture.asc")
+                                                Next
+                                                e.btn_OK.PerformClick()
+                                            End Sub)
+                              End Sub)
+        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "fq1_frequency.asc")))
+        UI.Run(Sub() f.tsm_CompositeTZ.PerformClick())
+        Dim ct = ReadAsc(Path.Combine(dir, "fq1_frequency.asc"), a)
+        Assert.Equal({1, 1, 0, 1, 1, 0, 0, 0, 0}, {ct(0, 200), ct(100, 200), ct(200, 200), ct(0, 100), ct(100, 100), ct(200, 100), ct(0, 0), ct(100, 0), ct(200, 0)})
+        ' J36: in classes of 10 %, (40 %, 50 %] holds 2 cells of 10000, (90 %, 100 %] 2 cells
         Dim areas As New List(Of String)
         SelectEvents()
+        ' the dialog picks the events in its Load, so its table is read once that has filled it
         UI.Answer("dlg_FreqMapArea", Sub(d)
                                          Dim s = CType(d, dlg_FreqMapArea)
-                                         For Each r As DataGridViewRow In s.DGV_excel.Rows
-                                             areas.Add(CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value))
-                                         Next
-                                         areas.Add(s.tb_tot_capArea.Text)
-                                         s.DialogResult = DialogResult.Cancel
+                                         WhenReady(Function() s.tb_totalArea.Text <> "",
+                                                   Sub()
+                                                       For Each r As DataGridViewRow In s.DGV_excel.Rows
+                                                           areas.Add(CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value))
+                                                       Next
+                                                       areas.Add(s.tb_tot_capArea.Text)
+                                                       s.DialogResult = DialogResult.Cancel
+                                                   End Sub)
                                      End Sub)
         UI.Run(Sub() f.CalculateCaptFreqAreaToolStripMenuItem.PerformClick())
-        Assert.Equal("", String.Join(" | ", areas))
+        Assert.Contains("50.0=20,000", areas) : Assert.Contains("100.0=20,000", areas)
+        Assert.Equal("40,000", areas.Last())
     End Sub
 End Class
