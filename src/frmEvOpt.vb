@@ -329,8 +329,8 @@ Public Class frmEvOpt
             DGV_grdfiles.Columns(1).Visible = True
             DGV_grdfiles.Columns(2).Visible = True
             ' The end-time row goes at index tot_num_event, after all event rows. OK() and Load
-            ' both skip this last row.
-            DGV_grdfiles.Rows.Add()
+            ' both skip this last row. Load may already have left a blank row there.
+            If DGV_grdfiles.Rows.Count = tot_num_event Then DGV_grdfiles.Rows.Add()
 
             DGV_grdfiles.Rows(tot_num_event).Cells(0).Value = "End Time For Tran.Tracker"
             DGV_grdfiles.Rows(tot_num_event).Cells(1).Value = endtime
@@ -362,6 +362,11 @@ Public Class frmEvOpt
     End Sub
     Sub set_CompTarg()
         Dim i, kr, icol, nr, m As Integer
+        ' Cutoffs are numbers typed in column 1, so the date column Load adds there is replaced by a
+        ' text column; column 3 holds each cutoff's grid file.
+        DGV_grdfiles.Columns.RemoveAt(1)
+        DGV_grdfiles.Columns.Insert(1, New DataGridViewTextBoxColumn)
+        DGV_grdfiles.Columns.Add("colCompGrid", "GridFile")
         DGV_grdfiles.Columns(2).Visible = False
         DGV_grdfiles.Columns(3).Visible = True
         DGV_grdfiles.AllowUserToAddRows = True

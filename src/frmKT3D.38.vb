@@ -122,8 +122,8 @@ Partial Public Class frmKT3D
                 tb_rxmn.Text = CStr(grid_out.Header.XllCenter)
                 tb_rymn.Text = CStr(grid_out.Header.YllCenter)
                 tb_dr.Text = CStr(grid_out.Header.dX)
-                tb_rxmx.Text = CStr(CDbl(tb_rxmn.Text) + CDbl(tb_dr.Text) * grid_out.Header.NumberCols - 1)
-                tb_rymx.Text = CStr(CDbl(tb_rymn.Text) + CDbl(tb_dr.Text) * grid_out.Header.NumberRows - 1)
+                tb_rxmx.Text = CStr(CDbl(tb_rxmn.Text) + CDbl(tb_dr.Text) * (grid_out.Header.NumberCols - 1))
+                tb_rymx.Text = CStr(CDbl(tb_rymn.Text) + CDbl(tb_dr.Text) * (grid_out.Header.NumberRows - 1))
                 grid_out.Save(fn2, MapWinGIS.GridFileType.UseExtension)
                 grid_out.Close()
 

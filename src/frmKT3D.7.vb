@@ -131,6 +131,8 @@ Partial Public Class frmKT3D
             TSPBar1.Visible = False
             Exit Sub
         End If
+        'create_infile lowers the search counts to the number of selected data
+        ndmin = CLng(ndmin_box.Text) : ndmax = CLng(ndmax_box.Text)
 
         'store the true idrif1x values
         'these are used the write the grid file names

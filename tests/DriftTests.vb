@@ -2,7 +2,7 @@ Public Class DriftTests
     ''' <summary>Clicks menu; the drift dialog dlg opens its "Select Data File." picker, which gets data,
     ''' then OK is pressed on the filled table.</summary>
     Private Sub RunDialog(ByVal menu As ToolStripItem, ByVal dlg As String, ByVal data As String)
-        PickFile("Select Data File", data, Sub() UI.Answer(dlg, Sub(d) Press(d, "OK_Button")))
+        PickFile("Select Data File", data, Sub() PressWhenFilled(dlg, "OK_Button"))
         UI.Run(Sub() menu.PerformClick())
     End Sub
 

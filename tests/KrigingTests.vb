@@ -264,28 +264,33 @@ Public Class KrigingTests
         Assert.Contains("Total Number of Events selected: 2", File.ReadAllText(log))
     End Sub
 
-    ' Two wells at one place, or a well at a drift well, stop the run with the code's message and no grid.
+    ' Two wells at one place stop the run with the code's message and no grid; with the double
+    ' unticked the run kriges the data left (and only those); a datum on a drift well stops it again.
     <Fact>
     Public Sub ColocatedDataGiveMessageNotGrid()
         Dim rows = Enumerable.Range(0, 15).Select(Function(k) Row(k, 100 + k)).ToList()
         rows.Add(Row(4, 99))
         Dim f = NewProject("co1", ".xpar", rows)
-        Dim n As Integer = LayerFiles().Count
+        Dim asc As String = Path.Combine(dir, "co1.asc")
         Dim box = AnswerMsg()
         UI.Run(Sub() f.btn_krig.PerformClick())
         Assert.Contains("Colocated data found at X = " & X(4), String.Join(" ", box))
-        Assert.False(File.Exists(Path.Combine(dir, "co1.asc")))
+        Assert.False(File.Exists(asc))
 
-        ' without the double, but with a drift well on datum 2
+        UI.Run(Sub() f.DGV_excel.Rows(15).Cells(0).Value = False)
+        Krige(f, asc)
+        Assert.Equal(104.0, ReadAsc(asc)(Lat(4, 0), Lat(4, 1)), 6)
+        File.Delete(asc)
+        Dim n As Integer = LayerFiles().Count
+
         UI.Run(Sub()
-                   f.DGV_excel.Rows(15).Cells(0).Value = False
                    mPublics.weldriftdata = OneWell(X(2), Y(2))
                    f.idrif10_box.Text = "1"
                End Sub)
         box = AnswerMsg()
         UI.Run(Sub() f.btn_krig.PerformClick())
         Assert.Contains("drift well PW1", String.Join(" ", box))
-        Assert.False(File.Exists(Path.Combine(dir, "co1.asc")))
+        Assert.False(File.Exists(asc))
         Assert.Equal(n, LayerFiles().Count)
     End Sub
 End Class

@@ -1,13 +1,393 @@
+Imports System.Globalization
+Imports System.Reflection
 Imports KT3D_H2O
 
 ''' <summary>
-''' The map jobs: grid extent (J12), X/Y pick (J13), boundary lines (J19), gradient (J29), clip to a
-''' polygon (J30), capture colours (J37) and averaging grids (J38).
+''' The map jobs (issue 11): grid extent J12, X/Y pick J13, boundary lines J19, gradient J29, clip to
+''' a polygon J30, capture colours J37 and averaging grids J38, run as a user does: a new project,
+''' a grid on the map, the menu or button, clicks on the host's map (its MapMouseDown/Up), the
+''' dialogs answered; then the boxes, globals and files written are read back.
 ''' </summary>
 Public Class MapTests
+
+    ' The project folder of the running test.
+    Private dir As String
+
+    Private Shared Function S(ByVal v As Double) As String
+        Return v.ToString("R", CultureInfo.InvariantCulture)
+    End Function
+
+    Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    ' A mono FileDialog form: type the file into its name box and press Save/Open.
+    Private Shared Function PickFile(ByVal file As String) As Action(Of Form)
+        Return Sub(f)
+                   AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
+                   AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' A new project named name (.xpar, or .xpars with the events 15-Jan-2020 and 15-Jun-2020) in a
+    ''' new folder, made by opening a head data file (h = 100 - 0.001 x) from a window with no
+    ''' project; its grid 51 x 51 of 20 m from (0, 0), a spherical variogram; tracking: K 100,
+    ''' porosity 0.2, forward, results overwritten and added to the map.
+    ''' </summary>
+    Private Function NewProject(ByVal name As String, Optional ByVal ext As String = ".xpar") As frmKT3D
+        Dim f As frmKT3D = Host.Open()
+        dir = Host.NewFolder(name)
+        Dim rows As New List(Of String) From {If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")}
+        For Each ev As String In If(ext = ".xpars", {",2020-01-15", ",2020-06-15"}, {""})
+            rows.Add("100,100,99.9,A" & ev) : rows.Add("900,100,99.1,B" & ev) : rows.Add("100,900,99.9,C" & ev)
+            rows.Add("900,900,99.1,D" & ev) : rows.Add("500,500,99.5,E" & ev)
+        Next
+        File.WriteAllLines(Path.Combine(dir, name & ".txt"), rows)
+        UI.Run(Sub() mPublics.xparfile = "noparfile")
+        UI.Answer("Select Data File", PickFile(Path.Combine(dir, name & ".txt")))
+        UI.Answer("Enter name of KT3D Parameter File", PickFile(Path.Combine(dir, name & ext)))
+        UI.Run(Sub()
+                   f.open_datafile()
+                   Assert.Equal(Path.Combine(dir, name & ext), mPublics.xparfile)
+                   f.nx_box.Text = "51" : f.ny_box.Text = "51"
+                   f.tb_xmn.Text = "0" : f.tb_ymn.Text = "0" : f.tb_xmx.Text = "1000" : f.tb_ymx.Text = "1000"
+                   f.tb_xsiz.Text = "20" : f.tb_ysiz.Text = "20"
+                   f.radius_box.Text = "5000" : f.radius1_box.Text = "5000"
+                   f.it_combo.SelectedIndex = 0
+                   f.tb_cc.Text = "1" : f.tb_c0.Text = "0" : f.tb_aa.Text = "2000" : f.tb_aa1.Text = "2000"
+                   f.cb_ktype.SelectedIndex = 1
+                   f.tsm_pt.PerformClick()
+                   f.transmis_box.Text = "100" : f.porosity_box.Text = "0.2" : f.nptp_box.Text = "1000"
+                   f.track_type.SelectedIndex = 0 : f.cb_shapetype.SelectedIndex = 0
+                   f.cb_overwrite.Checked = True : f.cb_add2Map.Checked = True
+                   mPublics.weldriftdata = Nothing : f.idrif10_box.Text = "0"
+                   mPublics.m_customPL = False
+               End Sub)
+        Return f
+    End Function
+
+    ' An ESRI ASCII grid in the project folder: nc x nr nodes of d from (0, 0), values h(x, y).
+    Private Sub WriteGrid(ByVal name As String, ByVal h As Func(Of Double, Double, Double), Optional ByVal nc As Integer = 51, Optional ByVal nr As Integer = 51, Optional ByVal d As Double = 20)
+        Dim sb As New Text.StringBuilder("NCOLS " & nc & vbLf & "NROWS " & nr & vbLf & "XLLCENTER 0" & vbLf & "YLLCENTER 0" & vbLf & "DX " & S(d) & vbLf & "DY " & S(d) & vbLf & "NODATA_VALUE -9999" & vbLf)
+        For r As Integer = nr - 1 To 0 Step -1
+            sb.Append(String.Join(" ", Enumerable.Range(0, nc).Select(Function(c) S(h(d * c, d * r))))).Append(vbLf)
+        Next
+        File.WriteAllText(Path.Combine(dir, name), sb.ToString())
+    End Sub
+
+    ' An ESRI ASCII grid read back: its header keys and the value at (x, y).
+    Private Shared Function ReadAsc(ByVal file As String, ByRef h As Dictionary(Of String, Double)) As Func(Of Double, Double, Double)
+        Dim t() As String = IO.File.ReadAllText(file).Split(New Char() {" "c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+        Dim hd As New Dictionary(Of String, Double)
+        Dim k As Integer = 0
+        While Char.IsLetter(t(k)(0))
+            hd(t(k).ToUpper()) = Double.Parse(t(k + 1), CultureInfo.InvariantCulture)
+            k += 2
+        End While
+        h = hd
+        Dim nc As Integer = CInt(hd("NCOLS")), nr As Integer = CInt(hd("NROWS"))
+        Dim v As Double() = t.Skip(k).Take(nc * nr).Select(Function(s1) Double.Parse(s1, CultureInfo.InvariantCulture)).ToArray()
+        Assert.Equal(nc * nr, v.Length)
+        Return Function(x, y) v((nr - 1 - CInt(Math.Round((y - hd("YLLCENTER")) / hd("DY")))) * nc + CInt(Math.Round((x - hd("XLLCENTER")) / hd("DX"))))
+    End Function
+
+    ' The pixel of the map point (x, y) on the host's map.
+    Private Shared Function Pixel(ByVal x As Double, ByVal y As Double) As Drawing.Point
+        Dim px, py As Double
+        Host.Main.View.ProjToPixel(x, y, px, py)
+        Return New Drawing.Point(CInt(px), CInt(py))
+    End Function
+
+    ' The map point of a pixel.
+    Private Shared Function MapXY(ByVal p As Drawing.Point) As Double()
+        Dim x, y As Double
+        Host.Main.View.PixelToProj(p.X, p.Y, x, y)
+        Return {x, y}
+    End Function
+
+    ' Answers the next message box with result; the list gets its text.
+    Private Shared Function AnswerMsg(ByVal result As DialogResult) As List(Of String)
+        Dim l As New List(Of String)
+        UI.Answer("MessageBox", Sub(m)
+                                    l.Add(CStr(m.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m)))
+                                    m.DialogResult = result
+                                End Sub)
+        Return l
+    End Function
+
+    Private Shared Function LayerFiles() As List(Of String)
+        Dim l As New List(Of String)
+        UI.Run(Sub()
+                   For i As Integer = 0 To Host.Main.Layers.NumLayers - 1
+                       l.Add(Host.Main.Layers.Item(Host.Main.Layers.GetHandle(i)).FileName.Replace("\"c, "/"c))
+                   Next
+               End Sub)
+        Return l
+    End Function
+
+    ' J12: the grid extent button hides the main window and shows frmGridExtent with the current
+    ' extent outlined on the map and in its boxes; the extent typed there goes back to the main
+    ' window on OK, with the cell sizes for its nodes.
     <Fact>
-    Public Sub Placeholder()
-        Dim f = Host.Open()
-        Assert.NotNull(f)
+    Public Sub GridExtentShownAndWrittenBack()
+        Dim f = NewProject("ge")
+        WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   f.tsm_grid.PerformClick()
+                   f.btn_gridExt.PerformClick()
+                   Dim ge = mPublics.mGE
+                   Assert.False(f.Visible)
+                   Assert.Equal(0, CDbl(ge.tb_left.Text), 6) : Assert.Equal(1000, CDbl(ge.tb_right.Text), 6)
+                   Assert.Equal(0, CDbl(ge.tb_bot.Text), 6) : Assert.Equal(1000, CDbl(ge.tb_top.Text), 6)
+                   Dim p = Pixel(500, 500)
+                   Host.Main.Plugin.MapMouseDown(1, 0, p.X, p.Y, False)
+                   ge.tb_left.Text = "100" : ge.tb_right.Text = "900" : ge.tb_bot.Text = "200" : ge.tb_top.Text = "800"
+                   ge.btn_OK.PerformClick()
+                   Assert.True(f.Visible)
+                   Assert.Equal({"100", "900", "200", "800", "16", "12"}, {f.tb_xmn.Text, f.tb_xmx.Text, f.tb_ymn.Text, f.tb_ymx.Text, f.tb_xsiz.Text, f.tb_ysiz.Text})
+               End Sub)
+    End Sub
+
+    ' J13: the point clicked on the map fills frmXY's boxes; asked for by the Theis wells dialog, OK
+    ' adds it as a new well row there and shows that dialog again. Picked from the menu Get XY,
+    ' no dialog waits for it: the Theis table stays as it was and stays hidden.
+    <Fact>
+    Public Sub PickedPointGoesToTheDialogThatAskedForIt()
+        Dim f = NewProject("xy")
+        WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
+        UI.Answer("dlg_Theis", Sub(d) CType(d, dlg_Theis).btn_getline1.PerformClick())
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   mPublics.theiswelldata = New Object(,) {{True}, {100.0}, {100.0}, {-500.0}, {"T1"}, {"R"}, {"Extraction"}}
+                   f.TheisWellsToolStripMenuItem.PerformClick()
+               End Sub)
+        UI.Run(Sub()
+                   Dim p = Pixel(300, 700)
+                   Host.Main.Plugin.MapMouseDown(1, 0, p.X, p.Y, False)
+                   Dim xy = MapXY(p)
+                   Assert.Equal(xy(0), CDbl(mPublics.mXY.tb_XS.Text), 6) : Assert.Equal(xy(1), CDbl(mPublics.mXY.tb_XE.Text), 6)
+                   Dim n As Integer = mPublics.mTheis.dgv_well.Rows.Count
+                   Assert.False(mPublics.mTheis.IsDisposed, "disposed")
+                   Assert.Equal(mPublics.m_activeform.mTheis, mPublics.activefrm)
+                   mPublics.mXY.btn_OK.PerformClick()
+                   Dim dgv = mPublics.mTheis.dgv_well
+                   Assert.Equal(n + 1, dgv.Rows.Count)
+                   Dim r = dgv.Rows.Cast(Of DataGridViewRow).Last(Function(w) w.Cells(1).Value IsNot Nothing)
+                   Assert.Equal(xy(0), CDbl(r.Cells(1).Value), 6) : Assert.Equal(xy(1), CDbl(r.Cells(2).Value), 6)
+                   Assert.True(mPublics.mTheis.Visible)
+                   mPublics.mTheis.Hide()
+
+                   f.GetXYToolStripMenuItem.PerformClick()
+                   p = Pixel(600, 200)
+                   Host.Main.Plugin.MapMouseDown(1, 0, p.X, p.Y, False)
+                   Assert.Equal(MapXY(p)(0), CDbl(mPublics.mXY.tb_XS.Text), 6)
+                   mPublics.mXY.btn_OK.PerformClick()
+                   Assert.Equal(n + 1, dgv.Rows.Count)
+                   Assert.False(mPublics.mTheis.Visible)
+                   mPublics.mTheis.Close()
+               End Sub)
+    End Sub
+
+    ' J19: line 1's "get" button shows frmBoundLine with the line's ends; a press and release on
+    ' the map draws the new line and fills the boxes with its map ends; OK puts them into line 1's
+    ' boxes. The plot menu writes <project>_BL.shp with that line and adds it to the map.
+    <Fact>
+    Public Sub BoundaryLineDrawnOnMapAndPlotted()
+        Dim f = NewProject("bl")
+        WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
+        Dim a, b As Double()
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   f.tsm_drift.PerformClick()
+                   f.tb_lX1_S.Text = "100" : f.tb_lY1_S.Text = "100" : f.tb_lX1_e.Text = "100" : f.tb_lY1_E.Text = "900"
+                   f.btn_getline1.PerformClick()
+                   Assert.Equal({"100", "100", "100", "900"}, {mPublics.mBL.tb_XS.Text, mPublics.mBL.tb_YS.Text, mPublics.mBL.tb_XE.Text, mPublics.mBL.tb_YE.Text})
+                   Dim p1 = Pixel(200, 150), p2 = Pixel(250, 850)
+                   Host.Main.Plugin.MapMouseDown(1, 0, p1.X, p1.Y, False)
+                   Host.Main.Plugin.MapMouseUp(1, 0, p2.X, p2.Y, False)
+                   a = MapXY(p1) : b = MapXY(p2)
+                   Assert.Equal(a(0), CDbl(mPublics.mBL.tb_XS.Text), 6) : Assert.Equal(a(1), CDbl(mPublics.mBL.tb_YS.Text), 6)
+                   Assert.Equal(b(0), CDbl(mPublics.mBL.tb_XE.Text), 6) : Assert.Equal(b(1), CDbl(mPublics.mBL.tb_YE.Text), 6)
+                   mPublics.mBL.btn_OK.PerformClick()
+                   Assert.True(f.Visible)
+                   Assert.Equal(a(0), CDbl(f.tb_lX1_S.Text), 6) : Assert.Equal(b(1), CDbl(f.tb_lY1_E.Text), 6)
+                   f.BoundaryLinesToolStripMenuItem.PerformClick()
+               End Sub)
+        Dim shp As String = Path.Combine(dir, "bl_BL.shp")
+        Dim sf As New MapWinGIS.Shapefile
+        Assert.True(sf.Open(shp))
+        Assert.Equal(1, sf.NumShapes)
+        Dim sh As MapWinGIS.Shape = sf.Shape(0)
+        Assert.Equal(a(0), sh.Point(0).x, 6) : Assert.Equal(a(1), sh.Point(0).y, 6)
+        Assert.Equal(b(0), sh.Point(1).x, 6) : Assert.Equal(b(1), sh.Point(1).y, 6)
+        sf.Close()
+        Assert.Contains(shp, LayerFiles())
+    End Sub
+
+    ' J29: with the gradient tool open, a right-click on a head grid falling 0.001 to the
+    ' north-east (3:4) tracks a particle down the gradient from the clicked point and gives the
+    ' start and end points, their heads, the gradient 0.001 and the azimuth 36.9 degrees, and
+    ' plots the heads along the path.
+    <Fact>
+    Public Sub GradientAlongTrackedPath()
+        Dim f = NewProject("gr")
+        Dim h = Function(x As Double, y As Double) 100 - 0.0006 * x - 0.0008 * y
+        WriteGrid("head.asc", h)
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   f.tb_maxtime.Text = "800"
+                   f.CalculateGradientToolStripMenuItem.PerformClick()
+                   Assert.False(f.Visible)
+                   Dim p = Pixel(300, 300)
+                   Host.Main.Plugin.MapMouseDown(2, 0, p.X, p.Y, False)
+                   Dim g = mPublics.mGrad
+                   Dim xy = MapXY(p)
+                   Assert.Equal(xy(0), CDbl(g.tb_SX.Text), 6) : Assert.Equal(xy(1), CDbl(g.tb_SY.Text), 6)
+                   ' 0.5 m per time unit for 800: 400 m down the gradient
+                   Assert.Equal(xy(0) + 240, CDbl(g.tb_EX.Text), 0) : Assert.Equal(xy(1) + 320, CDbl(g.tb_EY.Text), 0)
+                   Assert.InRange(CDbl(g.tb_sz.Text), h(xy(0), xy(1)) - 0.02, h(xy(0), xy(1)) + 0.02)
+                   Assert.InRange(CDbl(g.tb_gradient.Text), 0.00093, 0.00107)
+                   Assert.InRange(CDbl(g.tb_azimuth.Text), 36.5, 37.3)
+                   Assert.Single(g.ZG.GraphPane.CurveList)
+                   Assert.True(g.ZG.GraphPane.CurveList(0).Points.Count > 1)
+                   g.btn_OK.PerformClick()
+                   Assert.True(f.Visible)
+               End Sub)
+    End Sub
+
+    ' J30: a polygon layer (the triangle x > 50, y > 50, x + y < 1050) chosen in cb_clip2 clips the
+    ' kriging to the nodes inside it (the others blank, the mask in clipgrid.txt); chosen in
+    ' cb_clip it clips the tracking release grid (100 m) into parttrack.asc, whose extent goes
+    ' back into the release grid boxes.
+    <Fact>
+    Public Sub ClipToPolygon()
+        Dim f = NewProject("cl")
+        Dim sf As New MapWinGIS.Shapefile
+        Dim tri As String = Path.Combine(dir, "tri.shp")
+        Assert.True(sf.CreateNew(tri, MapWinGIS.ShpfileType.SHP_POLYGON))
+        sf.StartEditingShapes(True)
+        sf.EditInsertField(New MapWinGIS.Field With {.Name = "ID", .Type = MapWinGIS.FieldType.INTEGER_FIELD, .Width = 10}, 0)
+        Dim sh As New MapWinGIS.Shape With {.ShapeType = MapWinGIS.ShpfileType.SHP_POLYGON}
+        For Each pt In {({50.0, 50.0}), ({50.0, 1000.0}), ({1000.0, 50.0}), ({50.0, 50.0})}
+            sh.InsertPoint(New MapWinGIS.Point With {.x = pt(0), .y = pt(1)}, sh.numPoints)
+        Next
+        sf.EditInsertShape(sh, 0)
+        sf.EditCellValue(0, 0, 1)
+        sf.StopEditingShapes(True, True)
+        sf.Close()
+        Dim inside = Function(x As Double, y As Double) x > 50 And y > 50 And x + y < 1050
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(tri)
+                   f.nx_box.Text = "11" : f.ny_box.Text = "11" : f.tb_xsiz.Text = "100" : f.tb_ysiz.Text = "100"
+                   GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.cb_clip2, {EventArgs.Empty})
+                   f.cb_clip2.SelectedIndex = f.cb_clip2.Items.IndexOf("tri")
+               End Sub)
+        Dim asc As String = Path.Combine(dir, "cl.asc")
+        UI.Answer("Select the output File", PickFile(asc))
+        UI.Run(Sub() f.btn_krig.PerformClick())
+        Dim hd As Dictionary(Of String, Double) = Nothing
+        Dim g = ReadAsc(asc, hd)
+        Dim mask = File.ReadAllLines(Path.Combine(dir, "clipgrid.txt"))
+        For ix As Integer = 0 To 10
+            For iy As Integer = 0 To 10
+                Assert.True(inside(100 * ix, 100 * iy) = (g(100 * ix, 100 * iy) <> hd("NODATA_VALUE")), "node " & ix & "," & iy)
+                Assert.Equal(If(inside(100 * ix, 100 * iy), 1, 0), CDbl(mask(1 + iy * 11 + ix)))
+            Next
+        Next
+
+        UI.Run(Sub()
+                   f.tb_rxmn.Text = "0" : f.tb_rxmx.Text = "1000" : f.tb_rymn.Text = "0" : f.tb_rymx.Text = "1000" : f.tb_dr.Text = "100"
+                   f.cb_clip.SelectedIndex = f.cb_clip.Items.IndexOf("tri")
+                   f.grid_points(f.cb_clip.SelectedIndex)
+               End Sub)
+        Dim r = ReadAsc(Path.Combine(dir, "parttrack.asc"), hd)
+        Dim n As Integer = 0
+        For x As Double = hd("XLLCENTER") To hd("XLLCENTER") + 100 * (hd("NCOLS") - 1) Step 100
+            For y As Double = hd("YLLCENTER") To hd("YLLCENTER") + 100 * (hd("NROWS") - 1) Step 100
+                Assert.Equal(If(inside(x, y), 1, hd("NODATA_VALUE")), r(x, y))
+                If inside(x, y) Then n += 1
+            Next
+        Next
+        Assert.Equal(45, n)
+        UI.Run(Sub()
+                   Assert.Equal(hd("XLLCENTER"), CDbl(f.tb_rxmn.Text)) : Assert.Equal(hd("XLLCENTER") + 100 * (hd("NCOLS") - 1), CDbl(f.tb_rxmx.Text))
+                   Assert.Equal(hd("YLLCENTER"), CDbl(f.tb_rymn.Text)) : Assert.Equal(hd("YLLCENTER") + 100 * (hd("NROWS") - 1), CDbl(f.tb_rymx.Text))
+               End Sub)
+    End Sub
+
+    ' J37: Edit capture colours lists the wells, then the capture categories, each with its
+    ' colour; a right-click on a colour opens dlgColorP, whose Choose picks a new colour; OK keeps
+    ' it for that well in WellsColors.
+    <Fact>
+    Public Sub CaptureColourChosenForWell()
+        Dim f = NewProject("cc")
+        UI.Run(Sub()
+                   Dim w(7, 1) As Object
+                   For i As Integer = 0 To 1
+                       w(0, i) = True : w(1, i) = 300.0 + 400 * i : w(2, i) = 500.0 : w(3, i) = -500.0
+                       w(4, i) = 1 : w(5, i) = 1 : w(6, i) = "R" : w(7, i) = "W" & (i + 1)
+                   Next
+                   mPublics.weldriftdata = w : mPublics.theiswelldata = Nothing
+                   mPublics.WellsNames = Nothing : mPublics.WellsColors = Nothing
+               End Sub)
+        UI.Answer("dlgColorP", Sub(d)
+                                   CType(d, dlgColorP).btn_choose.PerformClick()
+                                   CType(d, dlgColorP).OK_Button.PerformClick()
+                               End Sub)
+        UI.Answer("DialogForm", Sub(d)
+                                    CType(d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), ColorDialog).Color = Drawing.Color.FromArgb(255, 10, 20, 30)
+                                    AllControls(d).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                                End Sub)
+        UI.Run(Sub()
+                   f.EditCaptureColorsToolStripMenuItem.PerformClick()
+                   Dim cc = mPublics.mCaptCol
+                   Assert.Equal(2 + mPublics.captDesc.Length, cc.DGV_grdfiles.Rows.Cast(Of DataGridViewRow).Count(Function(r) r.Cells(0).Value IsNot Nothing))
+                   Assert.Equal("W2", CStr(cc.DGV_grdfiles.Rows(1).Cells(0).Value))
+                   Assert.Equal(mPublics.captDesc(0), cc.DGV_grdfiles.Rows(2).Cells(0).Value)
+                   GetType(DataGridView).GetMethod("OnCellMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cc.DGV_grdfiles,
+                       {New DataGridViewCellMouseEventArgs(1, 1, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))})
+                   cc.btn_OK.PerformClick()
+                   Assert.Equal(Drawing.Color.FromArgb(255, 10, 20, 30).ToArgb(), CType(mPublics.WellsColors(1, 1), Drawing.Color).ToArgb())
+                   Assert.Equal("W2", CStr(mPublics.WellsColors(0, 1)))
+               End Sub)
+    End Sub
+
+    ' J38: on a multi-event project, Averaging grids averages the selected events' grids
+    ' <par>_<event>.asc node by node into the chosen file and adds it to the map; grids of
+    ' different sizes give the code's own message, and Cancel there stops it, writing nothing.
+    <Fact>
+    Public Sub AveragingGridsOfEvents()
+        Dim f = NewProject("av", ".xpars")
+        WriteGrid("av_15-Jan-2020.asc", Function(x, y) x + 2 * y)
+        WriteGrid("av_15-Jun-2020.asc", Function(x, y) 3 * x)
+        Dim sel = Sub() UI.Answer("frmEvOpt", Sub(ev)
+                                                  For Each r As DataGridViewRow In CType(ev, frmEvOpt).DGV_grdfiles.Rows
+                                                      r.Selected = True
+                                                  Next
+                                                  CType(ev, frmEvOpt).btn_OK.PerformClick()
+                                              End Sub)
+        Dim mean As String = Path.Combine(dir, "av_mean.asc")
+        sel()
+        UI.Answer("Select the output File", PickFile(mean))
+        UI.Run(Sub() f.AveragingGridsToolStripMenuItem.PerformClick())
+        Dim hd As Dictionary(Of String, Double) = Nothing
+        Dim g = ReadAsc(mean, hd)
+        Assert.Equal({51.0, 51.0, 0, 0, 20}, {hd("NCOLS"), hd("NROWS"), hd("XLLCENTER"), hd("YLLCENTER"), hd("DX")})
+        For Each x As Double In {0, 20, 500, 1000}
+            For Each y As Double In {0, 40, 1000}
+                Assert.Equal(2 * x + y, g(x, y), 9)
+            Next
+        Next
+        Assert.Contains(mean.Replace("\"c, "/"c), LayerFiles())
+
+        WriteGrid("av_15-Jun-2020.asc", Function(x, y) 3 * x, 50)
+        File.Delete(mean)
+        sel()
+        Dim box = AnswerMsg(DialogResult.Cancel)
+        UI.Run(Sub() f.AveragingGridsToolStripMenuItem.PerformClick())
+        Assert.Equal({"Grids have a different number of Columns"}, box)
+        Assert.False(File.Exists(mean))
     End Sub
 End Class

@@ -6,14 +6,32 @@ Friend Module ProjSteps
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function
 
+    ''' <summary>On the UI thread (test thread: through UI.Run; answer actions: directly): once a window
+    ''' whose caption or type name contains key is up, runs act on it. (UI.Answer cannot be called from
+    ''' an answer, which runs on the UI thread.)</summary>
+    Public Sub Arm(ByVal key As String, ByVal act As Action(Of Form))
+        Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                    If f.Visible AndAlso (f.Text.Contains(key) OrElse f.GetType().Name.Contains(key)) Then
+                                        tm.Stop()
+                                        act(f)
+                                        Exit For
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+    End Sub
+
     ''' <summary>Answers the next file dialog titled key with the file p (Mono's dialog is a managed form:
-    ''' its file-name box and Open/Save button). then, if given, runs (arms the next answer) before the click.</summary>
+    ''' its file-name box and Open/Save button). then, if given, runs on the UI thread (to arm the next
+    ''' answer) before the click.</summary>
     Public Sub PickFile(ByVal key As String, ByVal p As String, Optional ByVal [then] As Action = Nothing)
-        UI.Answer(key, Sub(f)
-                           AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = p
-                           If [then] IsNot Nothing Then [then]()
-                           AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Open") OrElse b.Text.Contains("Save")).PerformClick()
-                       End Sub)
+        UI.Run(Sub() Arm(key, Sub(f)
+                                  AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = p
+                                  If [then] IsNot Nothing Then [then]()
+                                  AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Open") OrElse b.Text.Contains("Save")).PerformClick()
+                              End Sub))
     End Sub
 
     ''' <summary>A new project (File > New) named name in a new folder; returns the main window.</summary>
@@ -34,6 +52,18 @@ Friend Module ProjSteps
                                 End Sub)
         Return texts
     End Function
+
+    ''' <summary>UI thread: once the dialog key is up with its table filled (its Load reads the file
+    ''' first), clicks its button named button.</summary>
+    Public Sub PressWhenFilled(ByVal key As String, ByVal button As String)
+        Arm(key, Sub(d)
+                     If AllControls(d).OfType(Of DataGridView).Any(Function(g) g.Rows.Count > 1) Then
+                         Press(d, button)
+                     Else
+                         PressWhenFilled(key, button)
+                     End If
+                 End Sub)
+    End Sub
 
     ''' <summary>Clicks the button named name on form f.</summary>
     Public Sub Press(ByVal f As Form, ByVal name As String)
@@ -204,11 +234,11 @@ Public Class ProjectTests
         Dim f = NewProject("j11.xpars")
         LoadData(f, WriteFile("d.txt", "X,Y,Head,Name,Event", "1,2,3,A,2020-01-15", "4,5,6,B,2020-01-15"))
         Dim add = WriteFile("add.txt", "X,Y,Head,Name,Event", "1,2,7,A,2020-02-15")
-        PickFile("Select Data File", add, Sub() UI.Answer("dlg_Append_st", Sub(d) Press(d, "OK_Button")))
+        PickFile("Select Data File", add, Sub() PressWhenFilled("dlg_Append_st", "OK_Button"))
         UI.Run(Sub() f.tsm_NewVariableData.PerformClick())
         Assert.Equal(3, KT3D_H2O.marray.GetUpperBound(1))
         Assert.Equal(7.0, CDbl(KT3D_H2O.marray(3, 3)))
-        Assert.Equal("2020-02-15", CStr(KT3D_H2O.marray(5, 3)))
+        Assert.Equal(#2/15/2020#, CDate(KT3D_H2O.marray(5, 3)))
     End Sub
 
     ' J49: the event selector returns the events picked in its list.
@@ -222,12 +252,12 @@ Public Class ProjectTests
         Dim pick As Action(Of Form) = Nothing
         pick = Sub(d)   ' the list is filled with DoEvents inside Load: wait till it is complete
                    Dim g As DataGridView = d.Controls.Find("DGV_grdfiles", True)(0)
-                   If g.AllowUserToAddRows Then UI.Answer("frmEvOpt", pick) : Return
+                   If g.AllowUserToAddRows Then Arm("frmEvOpt", pick) : Return
                    g.ClearSelection()
                    g.Rows(1).Selected = True
                    Press(d, "btn_OK")
                End Sub
-        UI.Answer("frmEvOpt", pick)
+        UI.Run(Sub() Arm("frmEvOpt", pick))
         Dim ok As Boolean
         UI.Run(Sub() ok = KT3D_H2O.event_selector(KT3D_H2O.selected_events, KT3D_H2O.tot_num_event, KT3D_H2O.m_events, KT3D_H2O.num_selected_events, KT3D_H2O.breaktimes, KT3D_H2O.maxtime))
         Assert.True(ok)

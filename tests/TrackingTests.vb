@@ -22,7 +22,7 @@ Public Class TrackingTests
     End Function
 
     ' The regional gradient with the cone of a well at (500, 500); its stagnation point is 50 m
-    ' downgradient and its capture zone about +-80 m wide upgradient.
+    ' downgradient, its capture zone reaches about 80 m aside at the well, 160 m far upgradient.
     Private Shared Function Cone(ByVal x As Double, ByVal y As Double) As Double
         Return Uniform(x, y) + 0.05 * Math.Log(Math.Max(Math.Sqrt((x - 500) ^ 2 + (y - 500) ^ 2), 1))
     End Function
@@ -105,7 +105,6 @@ Public Class TrackingTests
         sf.StopEditingShapes(True, True)
         sf.Close()
     End Sub
-
 
     ' A capture grid of 3 x 3 cells of 100 m from (0, 0), rows north first.
     Private Sub WriteCapture(ByVal name As String, ByVal ParamArray rows() As String)
@@ -314,7 +313,6 @@ Public Class TrackingTests
                        Host.Main.Plugin.MapMouseDown(2, 0, CInt(px), CInt(py), False)
                        mPublics.mPL.btn_add.PerformClick()
                    Next
-                   Assert.True(mPublics.all_part IsNot Nothing, "DBG vis=" & mPublics.mPL.Visible & " cansel=" & mPublics.mPL.btn_add.CanSelect & " panel=" & mPublics.mPL.PM1.SelectedPanel.Name & " custom=" & mPublics.m_customPL & " mode=" & Host.Main.View.CursorMode.ToString() & " npart=" & (mPublics.npart Is Nothing))
                End Sub)
         Dim shp As String = Path.Combine(dir, "PL_points.shp")
         UI.Answer("Select the output File", PickFile(shp))
@@ -438,17 +436,21 @@ Public Class TrackingTests
                                   Dim e = CType(ev, frmEvOpt)
                                   WhenReady(Function() e.DGV_grdfiles.Columns(1).HeaderText = "CutOff Value",
                                             Sub()
+                                                ' the events listed from the last run are deleted, two cutoff rows entered
+                                                For i As Integer = e.DGV_grdfiles.Rows.Count - 1 To 2 Step -1
+                                                    If Not e.DGV_grdfiles.Rows(i).IsNewRow Then e.DGV_grdfiles.Rows.RemoveAt(i)
+                                                Next
                                                 For i As Integer = 0 To 1
                                                     e.DGV_grdfiles.Rows(i).Cells(0).Value = True
                                                     e.DGV_grdfiles.Rows(i).Cells(1).Value = CStr(11 + i)
-                                                    e.DGV_grdfiles.Rows(i).Cells(3).Value = Path.Combine(dir, "fq1_" & {"15-Jan-2020", "15-Jun-2020"}(i) & "_capture.asc")
+                                                    e.DGV_grdfiles.Rows(i).Cells(3).Value = "fq1_" & {"15-Jan-2020", "15-Jun-2020"}(i) & "_capture.asc"
                                                 Next
                                                 e.btn_OK.PerformClick()
                                             End Sub)
                               End Sub)
-        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "fq1_frequency.asc")))
+        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "fq1_target.asc")))
         UI.Run(Sub() f.tsm_CompositeTZ.PerformClick())
-        Dim ct = ReadAsc(Path.Combine(dir, "fq1_frequency.asc"), a)
+        Dim ct = ReadAsc(Path.Combine(dir, "fq1_target.asc"), a)
         Assert.Equal({1, 1, 0, 1, 1, 0, 0, 0, 0}, {ct(0, 200), ct(100, 200), ct(200, 200), ct(0, 100), ct(100, 100), ct(200, 100), ct(0, 0), ct(100, 0), ct(200, 0)})
         ' J36: in classes of 10 %, (40 %, 50 %] holds 2 cells of 10000, (90 %, 100 %] 2 cells
         Dim areas As New List(Of String)

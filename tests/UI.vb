@@ -37,11 +37,12 @@ Public Module UI
                                                                         End Try
                                                                     End Sub))
         If Not ar.AsyncWaitHandle.WaitOne(TimeSpan.FromSeconds(60)) Then
-            Dim open As String = ""
-            m_ui.Invoke(New MethodInvoker(Sub()
+            Dim open As String = "(a busy UI thread)"
+            m_ui.BeginInvoke(New MethodInvoker(Sub()
+                                              open = ""
                                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                                   If f.Modal Then
-                                                      open &= f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " | "
+                                                      open &= Describe(f) & " | "
                                                       f.DialogResult = DialogResult.Cancel
                                                   End If
                                               Next
@@ -64,7 +65,7 @@ Public Module UI
                                         For Each f As Form In Application.OpenForms
                                             If f.Visible AndAlso (f.Text.Contains(key) OrElse f.GetType().Name.Contains(key)) Then
                                                 tm.Stop()
-                                                seen.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                                seen.Add(Describe(f))
                                                 act(f)
                                                 Exit For
                                             End If
@@ -73,6 +74,12 @@ Public Module UI
                 tm.Start()
             End Sub)
         Return seen
+    End Function
+
+    ''' <summary>A window's caption, a message box's text and its controls' texts.</summary>
+    Public Function Describe(ByVal f As Form) As String
+        Dim fi = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return f.Text & ": " & If(fi Is Nothing, "", CStr(fi.GetValue(f)) & " ") & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text))
     End Function
 
     ''' <summary>Answers the next message box with the given result.</summary>
