@@ -21,6 +21,16 @@ Public Class DriftTests
         Assert.StartsWith("300", lines(2).Trim())
     End Sub
 
+    ' J14 (append entry): "new well drift data" with no wells yet shows the dialog once.
+    <Fact>
+    Public Sub NewWellDriftSetAsksOnce()
+        Dim f = NewProject("j14b")
+        KT3D_H2O.weldriftdata = Nothing
+        RunDialog(f.tsm_NewWellDriftData, "dlg_2DWellDrift", WriteFile("w.txt", "X,Y,Q,Name,Drift,Type", "100,200,50,W1,1,R"))
+        Assert.Equal(0, KT3D_H2O.weldriftdata.GetUpperBound(1))
+        Assert.True(File.Exists("j14b_WD.txt"))
+    End Sub
+
     ' J15: line-sink drift: two points of one line; the run writes <project>_LD.txt from the table.
     <Fact>
     Public Sub LineDriftFillsTable()

@@ -171,6 +171,8 @@ Public Class MapTests
                    Dim n As Integer = mPublics.mTheis.dgv_well.Rows.Count
                    Assert.False(mPublics.mTheis.IsDisposed, "disposed")
                    Assert.Equal(mPublics.m_activeform.mTheis, mPublics.activefrm)
+                   Assert.True(mPublics.mXY.Visible, "mXY hidden")
+                   Assert.True(mPublics.mXY.btn_OK.CanSelect, "OK not selectable")
                    mPublics.mXY.btn_OK.PerformClick()
                    Dim dgv = mPublics.mTheis.dgv_well
                    Assert.Equal(n + 1, dgv.Rows.Count)
@@ -198,6 +200,7 @@ Public Class MapTests
         Dim f = NewProject("bl")
         WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
         Dim a, b As Double()
+        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "bl_BL.shp")))
         UI.Run(Sub()
                    Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
                    f.tsm_drift.PerformClick()
@@ -356,20 +359,23 @@ Public Class MapTests
 
     ' J38: on a multi-event project, Averaging grids averages the selected events' grids
     ' <par>_<event>.asc node by node into the chosen file and adds it to the map; grids of
-    ' different sizes give the code's own message, and Cancel there stops it, writing nothing.
+    ' different sizes give the event selector's own message, and nothing is written.
     <Fact>
     Public Sub AveragingGridsOfEvents()
         Dim f = NewProject("av", ".xpars")
         WriteGrid("av_15-Jan-2020.asc", Function(x, y) x + 2 * y)
         WriteGrid("av_15-Jun-2020.asc", Function(x, y) 3 * x)
-        Dim sel = Sub() UI.Answer("frmEvOpt", Sub(ev)
-                                                  For Each r As DataGridViewRow In CType(ev, frmEvOpt).DGV_grdfiles.Rows
-                                                      r.Selected = True
-                                                  Next
-                                                  CType(ev, frmEvOpt).btn_OK.PerformClick()
-                                              End Sub)
+        ' the event selector with every event chosen: OK (then Cancel when OK leaves it open)
+        Dim sel = Sub(cancel As Boolean) UI.Answer("frmEvOpt", Sub(ev)
+                                                                   Dim e = CType(ev, frmEvOpt)
+                                                                   For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
+                                                                       r.Selected = True
+                                                                   Next
+                                                                   e.btn_OK.PerformClick()
+                                                                   If cancel Then e.DialogResult = DialogResult.Cancel
+                                                               End Sub)
         Dim mean As String = Path.Combine(dir, "av_mean.asc")
-        sel()
+        sel(False)
         UI.Answer("Select the output File", PickFile(mean))
         UI.Run(Sub() f.AveragingGridsToolStripMenuItem.PerformClick())
         Dim hd As Dictionary(Of String, Double) = Nothing
@@ -384,10 +390,10 @@ Public Class MapTests
 
         WriteGrid("av_15-Jun-2020.asc", Function(x, y) 3 * x, 50)
         File.Delete(mean)
-        sel()
-        Dim box = AnswerMsg(DialogResult.Cancel)
+        Dim box = AnswerMsg(DialogResult.OK)
+        sel(True)
         UI.Run(Sub() f.AveragingGridsToolStripMenuItem.PerformClick())
-        Assert.Equal({"Grids have a different number of Columns"}, box)
+        Assert.Contains("Incorrect number of columns in file 'av_15-Jun-2020.asc'", String.Join(" ", box))
         Assert.False(File.Exists(mean))
     End Sub
 End Class
