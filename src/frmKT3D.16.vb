@@ -563,9 +563,10 @@ Partial Public Class frmKT3D
                 dgv = DGV_excel
             End If
 
-            ' With no data, only the headers are relabelled and the rows are cleared. The grid
-            ' must already have at least six columns.
+            ' With no data, only the headers are relabelled and the rows are cleared. A grid left
+            ' narrower by a smaller data set gets its six columns back first.
             If array Is Nothing Then
+                If dgv.ColumnCount < 6 Then dgv.ColumnCount = 6
                 dgv.Columns(1).HeaderText = "X"
                 dgv.Columns(2).HeaderText = "Y"
                 dgv.Columns(3).HeaderText = "Value"

@@ -563,6 +563,7 @@ Partial Public Class frmKT3D
         If mXY Is Nothing OrElse mXY.IsDisposed Then
             mXY = New frmXY
         End If
+        activefrm = -1
         mXY.Show()
     End Sub
 End Class

@@ -417,11 +417,11 @@ Partial Public Module mPublics
             dgv = mTheis_st.dgv_well
         End If
         If dlg Is Nothing OrElse dlg.IsDisposed Then Exit Sub
+        dlg.Show()
         row = dgv.Rows.Add()
         dgv.Rows(row).Cells(0).Value = True
         dgv.Rows(row).Cells(1).Value = x
         dgv.Rows(row).Cells(2).Value = y
-        dlg.Show()
     End Sub
 #End Region
 

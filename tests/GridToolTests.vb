@@ -24,8 +24,7 @@ Public Class GridToolTests
                 If f.Visible AndAlso Not m_done.Contains(f) AndAlso (f.Text.Contains(st.Item1) OrElse f.GetType().Name.Contains(st.Item1)) Then
                     m_done.Add(f)
                     Steps.Dequeue()
-                    Dim fld = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    Seen.Add(f.Text & ": " & If(fld Is Nothing, "", CStr(fld.GetValue(f))))
+                    Seen.Add(f.Text & ": " & MsgText(f))
                     f.BeginInvoke(New MethodInvoker(Sub()
                                                         Try
                                                             st.Item2.Invoke(f)
@@ -54,6 +53,7 @@ Public Class GridToolTests
         UI.Run(Sub()
                    a.Tm = New System.Windows.Forms.Timer With {.Interval = 100}
                    AddHandler a.Tm.Tick, Sub() a.Tick()
+                   KeepTimer(a.Tm)
                    a.Tm.Start()
                End Sub)
         Return a
@@ -63,22 +63,9 @@ Public Class GridToolTests
         Return Tuple.Create(key, act)
     End Function
 
-    Private Shared Iterator Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        For Each x As Control In c.Controls
-            Yield x
-            For Each y In AllControls(x)
-                Yield y
-            Next
-        Next
-    End Function
-
     ''' <summary>Types the path into the (Mono, managed) open/save file dialog and presses its button.</summary>
     Private Shared Function FileAns(ByVal file As String) As Tuple(Of String, Action(Of Form))
-        Return Dlg("DialogForm", Sub(f)
-                                     Dim box = AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList)
-                                     box.Text = file
-                                     AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Save") OrElse b.Text.Contains("Open")).PerformClick()
-                                 End Sub)
+        Return Dlg("DialogForm", ChooseFile(file))
     End Function
 
     Private Shared Function Box(ByVal result As DialogResult) As Tuple(Of String, Action(Of Form))
@@ -87,28 +74,18 @@ Public Class GridToolTests
 
     ''' <summary>Opens the main window and makes a new single-event project in a new folder.</summary>
     Private Shared Function NewProject(ByVal name As String, ByRef dir As String) As frmKT3D
-        Dim f = Host.Open()
-        dir = Host.NewFolder(name)
-        Dim a = Answers(FileAns(Path.Combine(dir, name & ".xpar")))
+        Dim f = FileNew(name & ".xpar")
+        dir = Host.Folder
+        Assert.Equal(Path.Combine(dir, name & ".xpar"), xparfile)
         UI.Run(Sub()
-                   Assert.True(f.Do_New())
                    f.cb_overwrite.Checked = False
                    f.cb_add2Map.Checked = True
                End Sub)
-        a.Finish()
         Return f
     End Function
 
     Private Shared Function HasLayer(ByVal file As String) As Boolean
-        Dim found As Boolean
-        UI.Run(Sub()
-                   With Host.Main.Layers
-                       For i = 0 To .NumLayers - 1
-                           If String.Compare(Path.GetFullPath(.Item(.GetHandle(i)).FileName), Path.GetFullPath(file), True) = 0 Then found = True
-                       Next
-                   End With
-               End Sub)
-        Return found
+        Return LayerFiles().Contains(Path.GetFullPath(file))
     End Function
 
     Private Shared Function ReadShp(ByVal file As String, ByVal type As MapWinGIS.ShpfileType) As MapWinGIS.Shapefile

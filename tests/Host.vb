@@ -1,18 +1,37 @@
+Imports System.Globalization
+
 ''' <summary>
 ''' The program's start, as the README's start command runs it: the host stand-in's main window,
-''' which loads the plug-in; its menu "KT3D_H2O" opens the plug-in's main window.
+''' which loads the plug-in; its menu "KT3D_H2O" opens the plug-in's main window. Also the steps
+''' and files the job tests share.
 ''' </summary>
 Public Module Host
     Public Main As MapWindow.MainForm
+    ''' <summary>The folder NewFolder made last.</summary>
+    Public Folder As String
 
-    ''' <summary>Starts the host (once) and opens frmKT3D through the plug-in's menu.</summary>
+    ''' <summary>
+    ''' Starts the host (once) and opens frmKT3D through the plug-in's menu, from a clean start: what
+    ''' the last test left open is closed, the map emptied, and the plug-in's window (with nothing to
+    ''' save) closed, so the menu opens a new one, whose data and drift arrays are emptied.
+    ''' </summary>
     Public Function Open() As KT3D_H2O.frmKT3D
+        UI.CloseLeftovers()
         UI.Run(Sub()
                    If Main Is Nothing OrElse Main.IsDisposed Then
                        Main = New MapWindow.MainForm()
                        Main.Show()
                    End If
+                   While Main.Layers.NumLayers > 0
+                       Main.Layers.Remove(Main.Layers.GetHandle(0))
+                   End While
+                   If KT3D_H2O.mKT3D IsNot Nothing AndAlso Not KT3D_H2O.mKT3D.IsDisposed Then
+                       KT3D_H2O.xparfile = "noparfile"
+                       KT3D_H2O.mKT3D.Close()
+                       KT3D_H2O.mKT3D.Dispose()
+                   End If
                    Main.ClickMenu("mwKT3D_H2O")
+                   KT3D_H2O.mKT3D.clean_arrays()
                End Sub)
         Return KT3D_H2O.mKT3D
     End Function
@@ -23,6 +42,74 @@ Public Module Host
         If Directory.Exists(d) Then Directory.Delete(d, True)
         Directory.CreateDirectory(d)
         Directory.SetCurrentDirectory(d)
+        Folder = d
         Return d
+    End Function
+
+    ''' <summary>File > New: a new project file (name, with or without extension) in a new folder of that name.</summary>
+    Public Function FileNew(ByVal name As String) As KT3D_H2O.frmKT3D
+        Dim f As KT3D_H2O.frmKT3D = Open()
+        Dim d As String = NewFolder(name)
+        UI.Answer("Enter name of KT3D Parameter File", UI.ChooseFile(Path.Combine(d, name)))
+        UI.Run(Sub() f.mnu_New.PerformClick())
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' A new project name &amp; ext (.xpar or .xpars) in a new folder, made as a user with no project
+    ''' open makes it: by opening a data file (name.txt, the given lines).
+    ''' </summary>
+    Public Function NewProjectFromData(ByVal name As String, ByVal ext As String, ByVal lines As IEnumerable(Of String)) As KT3D_H2O.frmKT3D
+        Dim f As KT3D_H2O.frmKT3D = Open()
+        Dim d As String = NewFolder(name)
+        File.WriteAllLines(Path.Combine(d, name & ".txt"), lines)
+        UI.Answer("Select Data File", UI.ChooseFile(Path.Combine(d, name & ".txt")))
+        UI.Answer("Enter name of KT3D Parameter File", UI.ChooseFile(Path.Combine(d, name & ext)))
+        UI.Run(Sub()
+                   f.open_datafile()
+                   Assert.Equal(Path.Combine(d, name & ext), KT3D_H2O.xparfile)
+               End Sub)
+        Return f
+    End Function
+
+    ''' <summary>The files of the host's layers, with "/".</summary>
+    Public Function LayerFiles() As List(Of String)
+        Dim l As New List(Of String)
+        UI.Run(Sub()
+                   For i As Integer = 0 To Main.Layers.NumLayers - 1
+                       l.Add(Main.Layers.Item(Main.Layers.GetHandle(i)).FileName.Replace("\"c, "/"c))
+                   Next
+               End Sub)
+        Return l
+    End Function
+
+    ''' <summary>A number as written to the input files.</summary>
+    Public Function Fmt(ByVal v As Double) As String
+        Return v.ToString("R", CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>An ESRI ASCII grid in the test's folder: nc x nr nodes of d from (0, 0), values h(x, y).</summary>
+    Public Sub WriteGrid(ByVal name As String, ByVal h As Func(Of Double, Double, Double), Optional ByVal nc As Integer = 51, Optional ByVal nr As Integer = 51, Optional ByVal d As Double = 20)
+        Dim sb As New Text.StringBuilder("NCOLS " & nc & vbLf & "NROWS " & nr & vbLf & "XLLCENTER 0" & vbLf & "YLLCENTER 0" & vbLf & "DX " & Fmt(d) & vbLf & "DY " & Fmt(d) & vbLf & "NODATA_VALUE -9999" & vbLf)
+        For r As Integer = nr - 1 To 0 Step -1
+            sb.Append(String.Join(" ", Enumerable.Range(0, nc).Select(Function(c) Fmt(h(d * c, d * r))))).Append(vbLf)
+        Next
+        File.WriteAllText(Path.Combine(Folder, name), sb.ToString())
+    End Sub
+
+    ''' <summary>An ESRI ASCII grid read back: its header keys (upper case) and the value at (x, y).</summary>
+    Public Function ReadAsc(ByVal file As String, ByRef h As Dictionary(Of String, Double)) As Func(Of Double, Double, Double)
+        Dim t() As String = IO.File.ReadAllText(file).Split(New Char() {" "c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+        Dim hd As New Dictionary(Of String, Double)
+        Dim k As Integer = 0
+        While Char.IsLetter(t(k)(0))
+            hd(t(k).ToUpper()) = Double.Parse(t(k + 1), CultureInfo.InvariantCulture)
+            k += 2
+        End While
+        h = hd
+        Dim nc As Integer = CInt(hd("NCOLS")), nr As Integer = CInt(hd("NROWS"))
+        Dim v As Double() = t.Skip(k).Take(nc * nr).Select(Function(s1) Double.Parse(s1, CultureInfo.InvariantCulture)).ToArray()
+        Assert.Equal(nc * nr, v.Length)
+        Return Function(x, y) v((nr - 1 - CInt(Math.Round((y - hd("YLLCENTER")) / hd("DY")))) * nc + CInt(Math.Round((x - hd("XLLCENTER")) / hd("DX"))))
     End Function
 End Module

@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports KT3D_H2O
 
 ''' <summary>
@@ -17,12 +16,9 @@ Public Class KrigingTests
     Private Shared Function Y(ByVal k As Integer) As Double
         Return 2000 + 50 * Lat(k, 1)
     End Function
-    Private Shared Function S(ByVal v As Double) As String
-        Return v.ToString("R", CultureInfo.InvariantCulture)
-    End Function
     ' A data row "x,y,value,well".
     Private Shared Function Row(ByVal k As Integer, ByVal v As Double) As String
-        Return S(X(k)) & "," & S(Y(k)) & "," & S(v) & ",W" & k
+        Return Fmt(X(k)) & "," & Fmt(Y(k)) & "," & Fmt(v) & ",W" & k
     End Function
 
     ' The project folder of the running test.
@@ -36,42 +32,15 @@ Public Class KrigingTests
         Return w
     End Function
 
-    ' A mono FileDialog form: type the file into its name box and press Save/Open.
-    Private Shared Function PickFile(ByVal file As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim all As New List(Of Control)
-                   Dim walk As Action(Of Control) = Nothing
-                   walk = Sub(c)
-                              all.Add(c)
-                              For Each ch As Control In c.Controls : walk(ch) : Next
-                          End Sub
-                   walk(f)
-                   all.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
-                   all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
-               End Sub
-    End Function
-
     ''' <summary>
     ''' A new project named name (.xpar or .xpars) in a new folder, made by opening the data file
     ''' (rows "x,y,value,well[,date]") from a window with no project; then a 21 x 21 grid of 50 m
     ''' from (1000, 2000) and a spherical variogram (sill 1.5, range 800, no nugget).
     ''' </summary>
     Private Function NewProject(ByVal name As String, ByVal ext As String, ByVal rows As IEnumerable(Of String)) As frmKT3D
-        Dim f As frmKT3D = Host.Open()
-        Dim d As String = Host.NewFolder(name)
-        dir = d
-        Dim hdr As String = If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")
-        File.WriteAllLines(Path.Combine(d, name & ".txt"), {hdr}.Concat(rows))
-        ' the state of a window just opened: no project, no data, no drift features
+        Dim f As frmKT3D = NewProjectFromData(name, ext, {If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")}.Concat(rows))
+        dir = Host.Folder
         UI.Run(Sub()
-                   f.clean_arrays()
-                   mPublics.xparfile = "noparfile"
-               End Sub)
-        UI.Answer("Select Data File", PickFile(Path.Combine(d, name & ".txt")))
-        UI.Answer("Enter name of KT3D Parameter File", PickFile(Path.Combine(d, name & ext)))
-        UI.Run(Sub()
-                   f.open_datafile()
-                   Assert.Equal(Path.Combine(d, name & ext), mPublics.xparfile)
                    f.nx_box.Text = "21" : f.ny_box.Text = "21"
                    f.tb_xmn.Text = "1000" : f.tb_ymn.Text = "2000"
                    f.tb_xsiz.Text = "50" : f.tb_ysiz.Text = "50"
@@ -85,43 +54,17 @@ Public Class KrigingTests
         Return f
     End Function
 
-    ' ESRI ASCII grid as written: value of node (ix, iy), iy = 0 the southern row.
-    Private Shared Function ReadAsc(ByVal file As String) As Double(,)
-        Dim t() As String = IO.File.ReadAllText(file).Split(New Char() {" "c, ControlChars.Lf, ControlChars.Cr}, StringSplitOptions.RemoveEmptyEntries)
-        Dim nx As Integer = CInt(t(1)), ny As Integer = CInt(t(3))
-        Assert.Equal("1000", t(5)) : Assert.Equal("2000", t(7))
-        Dim v(nx - 1, ny - 1) As Double
-        For r As Integer = 0 To ny - 1
-            For c As Integer = 0 To nx - 1
-                v(c, ny - 1 - r) = Double.Parse(t(14 + r * nx + c), CultureInfo.InvariantCulture)
-            Next
-        Next
-        Return v
-    End Function
-
-    Private Shared Function LayerFiles() As List(Of String)
-        Dim l As New List(Of String)
-        UI.Run(Sub()
-                   For i As Integer = 0 To Host.Main.Layers.NumLayers - 1
-                       l.Add(Host.Main.Layers.Item(Host.Main.Layers.GetHandle(i)).FileName.Replace("\"c, "/"c))
-                   Next
-               End Sub)
-        Return l
-    End Function
-
-    ' Answers the next message box with OK; the list gets its text.
-    Private Shared Function AnswerMsg() As List(Of String)
-        Dim l As New List(Of String)
-        UI.Answer("MessageBox", Sub(m)
-                                    l.Add(CStr(m.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m)))
-                                    m.DialogResult = DialogResult.OK
-                                End Sub)
-        Return l
+    ' The grid written, read back: value of node (ix, iy), iy = 0 the southern row.
+    Private Shared Function Nodes(ByVal file As String) As Func(Of Double, Double, Double)
+        Dim hd As Dictionary(Of String, Double) = Nothing
+        Dim v = ReadAsc(file, hd)
+        Assert.Equal({1000.0, 2000.0, 50.0, 50.0}, {hd("XLLCENTER"), hd("YLLCENTER"), hd("DX"), hd("DY")})
+        Return Function(ix, iy) v(1000 + 50 * ix, 2000 + 50 * iy)
     End Function
 
     ' Runs btn_krig, answering the output-file dialog with the proposed grid.
     Private Sub Krige(ByVal f As frmKT3D, ByVal asc As String)
-        UI.Answer("Select the output File", PickFile(asc))
+        UI.Answer("Select the output File", ChooseFile(asc))
         UI.Run(Sub() f.btn_krig.PerformClick())
     End Sub
 
@@ -133,7 +76,7 @@ Public Class KrigingTests
         Dim asc As String = Path.Combine(dir, "ok1.asc")
         Krige(f, asc)
         Assert.True(File.Exists(Path.Combine(dir, "ok1.in")) And File.Exists(Path.Combine(dir, "ok1.par")))
-        Dim g = ReadAsc(asc)
+        Dim g = Nodes(asc)
         For k As Integer = 0 To 14
             Assert.Equal(h(k), g(Lat(k, 0), Lat(k, 1)), 6)
         Next
@@ -153,7 +96,7 @@ Public Class KrigingTests
                End Sub)
         Dim asc As String = Path.Combine(dir, "uk1.asc")
         Krige(f, asc)
-        Dim g = ReadAsc(asc)
+        Dim g = Nodes(asc)
         For ix As Integer = 0 To 20
             For iy As Integer = 0 To 20
                 Assert.Equal(h(1000 + 50 * ix, 2000 + 50 * iy), g(ix, iy), 6)
@@ -170,7 +113,7 @@ Public Class KrigingTests
         Dim f = NewProject("wd1", ".xpar", Enumerable.Range(0, 15).Select(Function(k) Row(k, h(X(k), Y(k)))))
         Dim asc As String = Path.Combine(dir, "wd1.asc")
         Krige(f, asc)
-        Dim plain As Double = ReadAsc(asc)(10, 10)
+        Dim plain As Double = Nodes(asc)(10, 10)
         File.Delete(asc)
         UI.Run(Sub()
                    mPublics.weldriftdata = OneWell(wx, wy)
@@ -178,7 +121,7 @@ Public Class KrigingTests
                End Sub)
         Krige(f, asc)
         Assert.StartsWith("1", File.ReadAllText(Path.Combine(dir, "wd1_WD.txt")).TrimStart())
-        Dim drift As Double = ReadAsc(asc)(10, 10)
+        Dim drift As Double = Nodes(asc)(10, 10)
         ' node (10, 10) is (1500, 2500), 17.7 m from the well
         Assert.Equal(h(1500, 2500), drift, 4)
         Assert.True(drift < plain - 2, "with drift " & drift & ", without " & plain)
@@ -221,23 +164,20 @@ Public Class KrigingTests
         Dim h = Function(k As Integer, ev As Integer) 80 + 2 * Math.Cos(k) + 5 * ev
         Dim rows = Enumerable.Range(0, 30).Select(Function(i) Row(i Mod 15, h(i Mod 15, i \ 15)) & "," & If(i < 15, "2020-01-15", "2020-06-15"))
         Dim f = NewProject("st1", ".xpars", rows)
-                UI.Run(Sub()
+        UI.Run(Sub()
                    Assert.True(mPublics.stochastic)
                    f.cb_overwrite.Checked = True : f.cb_add2Map.Checked = True
                End Sub)
         ' frmEvOpt shows while its Load still fills the events; pick them once the list is complete
         UI.Answer("frmEvOpt", Sub(ev)
                                   Dim e = CType(ev, frmEvOpt)
-                                  Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
-                                  AddHandler tm.Tick, Sub()
-                                                          If e.DGV_grdfiles.AllowUserToAddRows Then Exit Sub
-                                                          tm.Stop()
-                                                          For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
-                                                              r.Selected = r.Cells(0).Value IsNot Nothing
-                                                          Next
-                                                          e.btn_OK.PerformClick()
-                                                      End Sub
-                                  tm.Start()
+                                  WhenReady(Function() Not e.DGV_grdfiles.AllowUserToAddRows,
+                                            Sub()
+                                                For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
+                                                    r.Selected = r.Cells(0).Value IsNot Nothing
+                                                Next
+                                                e.btn_OK.PerformClick()
+                                            End Sub)
                               End Sub)
         UI.Run(Sub() f.btn_krig.PerformClick())
         Dim layers = LayerFiles()
@@ -245,7 +185,7 @@ Public Class KrigingTests
         For ev As Integer = 0 To 1
             Dim asc As String = Path.Combine(dir, "st1_" & events(ev) & ".asc")
             Assert.Contains(asc, layers)
-            Dim g = ReadAsc(asc)
+            Dim g = Nodes(asc)
             For k As Integer = 0 To 14
                 Assert.Equal(h(k, ev), g(Lat(k, 0), Lat(k, 1)), 6)
             Next
@@ -259,7 +199,7 @@ Public Class KrigingTests
                    Assert.Equal("pnl_info", LCase(f.PM_Tabs.SelectedPanel.Name))
                    Assert.Contains("st1_15-Jun-2020.asc created successfully", f.RTB_summry.Text)
                End Sub)
-        UI.Answer("DialogForm", PickFile(log))
+        UI.Answer("DialogForm", ChooseFile(log))
         UI.Run(Sub() f.btn_savelog.PerformClick())
         Assert.Contains("Total Number of Events selected: 2", File.ReadAllText(log))
     End Sub
@@ -272,14 +212,14 @@ Public Class KrigingTests
         rows.Add(Row(4, 99))
         Dim f = NewProject("co1", ".xpar", rows)
         Dim asc As String = Path.Combine(dir, "co1.asc")
-        Dim box = AnswerMsg()
+        Dim box = AnswerText()
         UI.Run(Sub() f.btn_krig.PerformClick())
         Assert.Contains("Colocated data found at X = " & X(4), String.Join(" ", box))
         Assert.False(File.Exists(asc))
 
         UI.Run(Sub() f.DGV_excel.Rows(15).Cells(0).Value = False)
         Krige(f, asc)
-        Assert.Equal(104.0, ReadAsc(asc)(Lat(4, 0), Lat(4, 1)), 6)
+        Assert.Equal(104.0, Nodes(asc)(Lat(4, 0), Lat(4, 1)), 6)
         File.Delete(asc)
         Dim n As Integer = LayerFiles().Count
 
@@ -287,7 +227,7 @@ Public Class KrigingTests
                    mPublics.weldriftdata = OneWell(X(2), Y(2))
                    f.idrif10_box.Text = "1"
                End Sub)
-        box = AnswerMsg()
+        box = AnswerText()
         UI.Run(Sub() f.btn_krig.PerformClick())
         Assert.Contains("drift well PW1", String.Join(" ", box))
         Assert.False(File.Exists(asc))

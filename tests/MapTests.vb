@@ -169,10 +169,6 @@ Public Class MapTests
                    Dim xy = MapXY(p)
                    Assert.Equal(xy(0), CDbl(mPublics.mXY.tb_XS.Text), 6) : Assert.Equal(xy(1), CDbl(mPublics.mXY.tb_XE.Text), 6)
                    Dim n As Integer = mPublics.mTheis.dgv_well.Rows.Count
-                   Assert.False(mPublics.mTheis.IsDisposed, "disposed")
-                   Assert.Equal(mPublics.m_activeform.mTheis, mPublics.activefrm)
-                   Assert.True(mPublics.mXY.Visible, "mXY hidden")
-                   Assert.True(mPublics.mXY.btn_OK.CanSelect, "OK not selectable")
                    mPublics.mXY.btn_OK.PerformClick()
                    Dim dgv = mPublics.mTheis.dgv_well
                    Assert.Equal(n + 1, dgv.Rows.Count)

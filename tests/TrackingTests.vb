@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports KT3D_H2O
 
 ''' <summary>
@@ -12,10 +11,6 @@ Public Class TrackingTests
     ' The project folder of the running test.
     Private dir As String
 
-    Private Shared Function S(ByVal v As Double) As String
-        Return v.ToString("R", CultureInfo.InvariantCulture)
-    End Function
-
     ' The regional gradient: 0.001 down to the east.
     Private Shared Function Uniform(ByVal x As Double, ByVal y As Double) As Double
         Return 100 - 0.001 * x
@@ -27,15 +22,6 @@ Public Class TrackingTests
         Return Uniform(x, y) + 0.05 * Math.Log(Math.Max(Math.Sqrt((x - 500) ^ 2 + (y - 500) ^ 2), 1))
     End Function
 
-    ' A head grid as the kriging writes it, in the project folder.
-    Private Sub WriteGrid(ByVal name As String, ByVal h As Func(Of Double, Double, Double))
-        Dim sb As New Text.StringBuilder("NCOLS 51" & vbLf & "NROWS 51" & vbLf & "XLLCENTER 0" & vbLf & "YLLCENTER 0" & vbLf & "DX 20" & vbLf & "DY 20" & vbLf & "NODATA_VALUE -9999" & vbLf)
-        For r As Integer = 50 To 0 Step -1
-            sb.Append(String.Join(" ", Enumerable.Range(0, 51).Select(Function(c) S(h(20 * c, 20 * r))))).Append(vbLf)
-        Next
-        File.WriteAllText(Path.Combine(dir, name), sb.ToString())
-    End Sub
-
     ' weldriftdata as the well drift dialog fills it: the recovery well W1 at (500, 500).
     Private Shared Function OneWell(Optional ByVal ev As String = Nothing) As Object(,)
         Dim w(If(ev Is Nothing, 7, 8), 0) As Object
@@ -43,37 +29,6 @@ Public Class TrackingTests
         w(4, 0) = 2.5 : w(5, 0) = 1 : w(6, 0) = "R" : w(7, 0) = "W1"
         If ev IsNot Nothing Then w(8, 0) = ev
         Return w
-    End Function
-
-    ' A mono FileDialog form: type the file into its name box and press Save/Open.
-    Private Shared Function PickFile(ByVal file As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim all As New List(Of Control)
-                   Dim walk As Action(Of Control) = Nothing
-                   walk = Sub(c)
-                              all.Add(c)
-                              For Each ch As Control In c.Controls : walk(ch) : Next
-                          End Sub
-                   walk(f)
-                   all.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
-                   all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
-               End Sub
-    End Function
-
-    ' Grid value at (x, y) of an ESRI ASCII grid file, and the cell area.
-    Private Shared Function ReadAsc(ByVal file As String, ByRef area As Double) As Func(Of Double, Double, Double)
-        Dim t() As String = IO.File.ReadAllText(file).Split(New Char() {" "c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
-        Dim h As New Dictionary(Of String, Double)
-        Dim k As Integer = 0
-        While Char.IsLetter(t(k)(0))
-            h(t(k).ToUpper()) = Double.Parse(t(k + 1), CultureInfo.InvariantCulture)
-            k += 2
-        End While
-        Dim nc As Integer = CInt(h("NCOLS")), nr As Integer = CInt(h("NROWS"))
-        area = h("DX") * h("DY")
-        Dim v As Double() = t.Skip(k).Take(nc * nr).Select(Function(s1) Double.Parse(s1, CultureInfo.InvariantCulture)).ToArray()
-        Assert.Equal(nc * nr, v.Length)
-        Return Function(x, y) v((nr - 1 - CInt(Math.Round((y - h("YLLCENTER")) / h("DY")))) * nc + CInt(Math.Round((x - h("XLLCENTER")) / h("DX"))))
     End Function
 
     ' The points of every shape of a shapefile.
@@ -111,18 +66,6 @@ Public Class TrackingTests
         File.WriteAllText(Path.Combine(dir, name), "NCOLS 3" & vbLf & "NROWS 3" & vbLf & "XLLCENTER 0" & vbLf & "YLLCENTER 0" & vbLf & "DX 100" & vbLf & "DY 100" & vbLf & "NODATA_VALUE -9999" & vbLf & String.Join(vbLf, rows) & vbLf)
     End Sub
 
-    ' Runs act on the UI thread once cond holds (a dialog that fills itself in its Load lets the
-    ' answer's timer run from there).
-    Private Shared Sub WhenReady(ByVal cond As Func(Of Boolean), ByVal act As Action)
-        Dim tm As New Timer With {.Interval = 200}
-        AddHandler tm.Tick, Sub()
-                                If Not cond() Then Exit Sub
-                                tm.Stop()
-                                act()
-                            End Sub
-        tm.Start()
-    End Sub
-
     ' Answers frmEvOpt, once its Load has filled it, with every event row selected (the transient
     ' tracker's end-time row left out and set to endtime).
     Private Shared Sub SelectEvents(Optional ByVal endtime As Object = Nothing)
@@ -139,16 +82,6 @@ Public Class TrackingTests
                               End Sub)
     End Sub
 
-    Private Shared Function LayerFiles() As List(Of String)
-        Dim l As New List(Of String)
-        UI.Run(Sub()
-                   For i As Integer = 0 To Host.Main.Layers.NumLayers - 1
-                       l.Add(Host.Main.Layers.Item(Host.Main.Layers.GetHandle(i)).FileName.Replace("\"c, "/"c))
-                   Next
-               End Sub)
-        Return l
-    End Function
-
     ''' <summary>
     ''' A new project named name (.xpar, or .xpars with the events 15-Jan-2020 and 15-Jun-2020) in a
     ''' new folder, made by opening a head data file from a window with no project; its grid over
@@ -156,19 +89,13 @@ Public Class TrackingTests
     ''' porosity 0.2, forward, polyline tracks, results overwritten and added to the map, no drift.
     ''' </summary>
     Private Function NewProject(ByVal name As String, Optional ByVal ext As String = ".xpar") As frmKT3D
-        Dim f As frmKT3D = Host.Open()
-        dir = Host.NewFolder(name)
         Dim rows As New List(Of String) From {If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")}
         For Each ev As String In If(ext = ".xpars", {",2020-01-15", ",2020-06-15"}, {""})
             rows.Add("100,100,100.2,A" & ev) : rows.Add("900,100,99.4,B" & ev) : rows.Add("100,900,100.1,C" & ev) : rows.Add("900,900,99.3,D" & ev)
         Next
-        File.WriteAllLines(Path.Combine(dir, name & ".txt"), rows)
-        UI.Run(Sub() mPublics.xparfile = "noparfile")
-        UI.Answer("Select Data File", PickFile(Path.Combine(dir, name & ".txt")))
-        UI.Answer("Enter name of KT3D Parameter File", PickFile(Path.Combine(dir, name & ext)))
+        Dim f As frmKT3D = NewProjectFromData(name, ext, rows)
+        dir = Host.Folder
         UI.Run(Sub()
-                   f.open_datafile()
-                   Assert.Equal(Path.Combine(dir, name & ext), mPublics.xparfile)
                    f.nx_box.Text = "51" : f.ny_box.Text = "51"
                    f.tb_xmn.Text = "0" : f.tb_ymn.Text = "0" : f.tb_xmx.Text = "1000" : f.tb_ymx.Text = "1000"
                    f.tb_xsiz.Text = "20" : f.tb_ysiz.Text = "20"
@@ -176,8 +103,7 @@ Public Class TrackingTests
                    f.transmis_box.Text = "100" : f.porosity_box.Text = "0.2" : f.nptp_box.Text = "1000"
                    f.track_type.SelectedIndex = 0 : f.cb_shapetype.SelectedIndex = 0
                    f.cb_overwrite.Checked = True : f.cb_add2Map.Checked = True
-                   mPublics.weldriftdata = Nothing : f.idrif10_box.Text = "0"
-                   mPublics.m_customPL = False
+                   f.idrif10_box.Text = "0"
                End Sub)
         Return f
     End Function
@@ -206,9 +132,9 @@ Public Class TrackingTests
         Dim t = Tracks(shp)
         Assert.Equal(25, t.Count)
         Assert.Equal(300, t(0)(0).x, 6) : Assert.Equal(300, t(0)(0).y, 6)
-        Dim area As Double
-        Dim c = ReadAsc(cap, area)
-        Assert.Equal(10000, area)
+        Dim hd As Dictionary(Of String, Double) = Nothing
+        Dim c = ReadAsc(cap, hd)
+        Assert.Equal(10000, hd("DX") * hd("DY"))
         Assert.Equal(11, c(500, 500)) : Assert.Equal(11, c(400, 500)) : Assert.Equal(11, c(300, 500))
         Assert.Equal(1, c(300, 300)) : Assert.Equal(1, c(600, 500))
         ' the track from (400, 500) ends at the well
@@ -218,7 +144,7 @@ Public Class TrackingTests
         Assert.Contains(shp, layers) : Assert.Contains(cap, layers)
 
         ' J31
-        UI.Answer("Select ASCII Grid File", PickFile(cap))
+        UI.Answer("Select ASCII Grid File", ChooseFile(cap))
         UI.Run(Sub() f.tsm_CaptureZones.PerformClick())
         Assert.Equal(layers.Where(Function(l) l = cap).Count() + 1, LayerFiles().Where(Function(l) l = cap).Count())
 
@@ -226,7 +152,7 @@ Public Class TrackingTests
         Dim n11 As Integer = Enumerable.Range(0, 5).Sum(Function(i) Enumerable.Range(0, 5).Count(Function(j) c(300 + 100 * i, 300 + 100 * j) = 11))
         Dim rows As New Dictionary(Of String, String)
         Dim total As String = ""
-        UI.Answer("Select ASCII Grid File", PickFile(cap))
+        UI.Answer("Select ASCII Grid File", ChooseFile(cap))
         UI.Answer("dlg_CaptureStat", Sub(d)
                                          Dim st = CType(d, dlg_CaptureStat)
                                          For Each r As DataGridViewRow In st.DGV_excel.Rows
@@ -315,7 +241,7 @@ Public Class TrackingTests
                    Next
                End Sub)
         Dim shp As String = Path.Combine(dir, "PL_points.shp")
-        UI.Answer("Select the output File", PickFile(shp))
+        UI.Answer("Select the output File", ChooseFile(shp))
         UI.Run(Sub() mPublics.mPL.btn_createshape.PerformClick())
         Dim t = Tracks(shp)
         Assert.Equal(3, t.Count)
@@ -353,11 +279,11 @@ Public Class TrackingTests
                End Sub)
         SelectEvents()
         Dim warn = UI.AnswerBox(DialogResult.OK)
-        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "me1_frequency.asc")))
+        UI.Answer("Select the output File", ChooseFile(Path.Combine(dir, "me1_frequency.asc")))
         UI.Run(Sub() f.btn_track.PerformClick())
         ' the code's warning that the second event has no pumping well, answered OK to go on
         Assert.StartsWith("Warning", warn.Single())
-        Dim a As Double
+        Dim a As Dictionary(Of String, Double) = Nothing
         Dim c1 = ReadAsc(Path.Combine(dir, "me1_15-Jan-2020_capture.asc"), a)
         Dim c2 = ReadAsc(Path.Combine(dir, "me1_15-Jun-2020_capture.asc"), a)
         Dim fr = ReadAsc(Path.Combine(dir, "me1_frequency.asc"), a)
@@ -409,10 +335,10 @@ Public Class TrackingTests
                    Next
                    mPublics.weldriftdata = w
                End Sub)
-        Dim a As Double
+        Dim a As Dictionary(Of String, Double) = Nothing
         ' J32
         SelectEvents()
-        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "fq1_frequency.asc")))
+        UI.Answer("Select the output File", ChooseFile(Path.Combine(dir, "fq1_frequency.asc")))
         UI.Run(Sub() f.TSM_FreqMap.PerformClick())
         Dim fr = ReadAsc(Path.Combine(dir, "fq1_frequency.asc"), a)
         Assert.Equal({1, 0.5, 0, 1, 0.5, 0, 0, 0, 0}, {fr(0, 200), fr(100, 200), fr(200, 200), fr(0, 100), fr(100, 100), fr(200, 100), fr(0, 0), fr(100, 0), fr(200, 0)})
@@ -427,7 +353,7 @@ Public Class TrackingTests
                                         s.OK_Button.PerformClick()
                                     End Sub)
         SelectEvents()
-        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "fq1_combined_frequency.asc")))
+        UI.Answer("Select the output File", ChooseFile(Path.Combine(dir, "fq1_combined_frequency.asc")))
         UI.Run(Sub() f.FrequencyMapperWellToolStripMenuItem.PerformClick())
         Dim w2 = ReadAsc(Path.Combine(dir, "fq1_combined_frequency.asc"), a)
         Assert.Equal({0, 0, 1, 0.5}, {w2(0, 200), w2(100, 200), w2(0, 100), w2(100, 100)})
@@ -448,7 +374,7 @@ Public Class TrackingTests
                                                 e.btn_OK.PerformClick()
                                             End Sub)
                               End Sub)
-        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "fq1_target.asc")))
+        UI.Answer("Select the output File", ChooseFile(Path.Combine(dir, "fq1_target.asc")))
         UI.Run(Sub() f.tsm_CompositeTZ.PerformClick())
         Dim ct = ReadAsc(Path.Combine(dir, "fq1_target.asc"), a)
         Assert.Equal({1, 1, 0, 1, 1, 0, 0, 0, 0}, {ct(0, 200), ct(100, 200), ct(200, 200), ct(0, 100), ct(100, 100), ct(200, 100), ct(0, 0), ct(100, 0), ct(200, 0)})
