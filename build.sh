@@ -11,7 +11,7 @@ mkdir -p ~/Desktop  # Mono's file dialog opens there
 cd tests/bin/Debug
 rm -f results.xml
 # the result is read from results.xml: Mono may stumble while unloading after the last test
-MONO_IOMAP=all xvfb-run -a mono "$runner" KT3DH2O.Tests.dll -parallel none -noshadow -xml results.xml || true
+MONO_IOMAP=all timeout 2400 xvfb-run -a mono "$runner" KT3DH2O.Tests.dll -parallel none -noshadow -noappdomain -xml results.xml || true
 python3 - <<'PY'
 import sys, xml.etree.ElementTree as E
 a = E.parse("results.xml").getroot().find("assembly")
