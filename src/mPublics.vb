@@ -114,7 +114,7 @@ Partial Public Module mPublics
 #End Region
 
 #Region "Project and file names"
-    Public xparfile As String
+    Public xparfile As String = "noparfile"
     Public parfile As String
     Public defaultpath As String
     Public gridfile As String

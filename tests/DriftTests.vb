@@ -2,14 +2,14 @@ Public Class DriftTests
     ''' <summary>Clicks menu; the drift dialog dlg opens its "Select Data File." picker, which gets data,
     ''' then OK is pressed on the filled table.</summary>
     Private Sub RunDialog(ByVal menu As ToolStripItem, ByVal dlg As String, ByVal data As String)
-        PickFile("Select Data File", data, Sub() PressWhenFilled(dlg, "OK_Button"))
+        UI.Answer("Select Data File", ChooseFile(data, Sub() PressWhenFilled(dlg, "OK_Button")))
         UI.Run(Sub() menu.PerformClick())
     End Sub
 
     ' J14: well drift from a text file: table filled, weldriftdata set, <project>_WD.txt written.
     <Fact>
     Public Sub WellDriftWritesWD()
-        Dim f = NewProject("j14")
+        Dim f = FileNew("j14")
         KT3D_H2O.weldriftdata = Nothing
         RunDialog(f.mnu_2wd, "dlg_2DWellDrift", WriteFile("w.txt", "X,Y,Q,Name,Drift,Type", "100,200,50,W1,1,R", "300,400,60,W2,1,N"))
         Assert.Equal(300.0, CDbl(KT3D_H2O.weldriftdata(1, 1)))
@@ -24,7 +24,7 @@ Public Class DriftTests
     ' J14 (append entry): "new well drift data" with no wells yet shows the dialog once.
     <Fact>
     Public Sub NewWellDriftSetAsksOnce()
-        Dim f = NewProject("j14b")
+        Dim f = FileNew("j14b")
         KT3D_H2O.weldriftdata = Nothing
         RunDialog(f.tsm_NewWellDriftData, "dlg_2DWellDrift", WriteFile("w.txt", "X,Y,Q,Name,Drift,Type", "100,200,50,W1,1,R"))
         Assert.Equal(0, KT3D_H2O.weldriftdata.GetUpperBound(1))
@@ -34,7 +34,7 @@ Public Class DriftTests
     ' J15: line-sink drift: two points of one line; the run writes <project>_LD.txt from the table.
     <Fact>
     Public Sub LineDriftFillsTable()
-        Dim f = NewProject("j15")
+        Dim f = FileNew("j15")
         KT3D_H2O.Linedriftdata = Nothing
         RunDialog(f.mnu_2dl, "dlg_2dLineDrift", WriteFile("l.txt", "X,Y,LineID,Drift,Head", "0,0,L1,1,10", "100,0,L1,1,12"))
         Assert.Equal(12.0, CDbl(KT3D_H2O.Linedriftdata(5, 1)))
@@ -46,7 +46,7 @@ Public Class DriftTests
     ' J16: circular pond drift: table filled, p2dfile named <project>_PD.txt and written by the run's writer.
     <Fact>
     Public Sub PondDriftFillsTable()
-        Dim f = NewProject("j16")
+        Dim f = FileNew("j16")
         KT3D_H2O.Ponddriftdata = Nothing
         RunDialog(f.mnu_2dp, "dlg_2DPond", WriteFile("p.txt", "X,Y,PondID,Drift,Strength,Radius", "50,60,P1,1,0.5,10", "150,160,P2,1,0.7,20"))
         Assert.Equal(20.0, CDbl(KT3D_H2O.Ponddriftdata(6, 1)))
@@ -58,7 +58,7 @@ Public Class DriftTests
     ' J17: irregular pond drift: one pond outline of three points, <project>_IRRP.txt.
     <Fact>
     Public Sub IrregularPondDriftFillsTable()
-        Dim f = NewProject("j17")
+        Dim f = FileNew("j17")
         KT3D_H2O.IRRPonddriftdata = Nothing
         RunDialog(f.mnu_IRRP, "dlg_IRRPondDrift", WriteFile("i.txt", "X,Y,PondID,Drift,Strength", "0,0,P1,1,0.5", "10,0,P1,1,0.5", "10,10,P1,1,0.5"))
         Assert.Equal(10.0, CDbl(KT3D_H2O.IRRPonddriftdata(2, 2)))
@@ -70,7 +70,7 @@ Public Class DriftTests
     ' J18: Theis "ADD" wells: the table fills theiswelldata, a negative rate is an extraction well.
     <Fact>
     Public Sub TheisWellsFillData()
-        Dim f = NewProject("j18")
+        Dim f = FileNew("j18")
         KT3D_H2O.theiswelldata = Nothing
         RunDialog(f.TheisWellsToolStripMenuItem, "dlg_Theis", WriteFile("t.txt", "X,Y,Q,Name,Type", "500,600,-250,T1,N", "700,800,100,T2,N"))
         Assert.Equal(700.0, CDbl(KT3D_H2O.theiswelldata(1, 1)))

@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports System.Reflection
 Imports KT3D_H2O
 
@@ -13,22 +12,6 @@ Public Class MapTests
     ' The project folder of the running test.
     Private dir As String
 
-    Private Shared Function S(ByVal v As Double) As String
-        Return v.ToString("R", CultureInfo.InvariantCulture)
-    End Function
-
-    Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
-    ' A mono FileDialog form: type the file into its name box and press Save/Open.
-    Private Shared Function PickFile(ByVal file As String) As Action(Of Form)
-        Return Sub(f)
-                   AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
-                   AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
-               End Sub
-    End Function
-
     ''' <summary>
     ''' A new project named name (.xpar, or .xpars with the events 15-Jan-2020 and 15-Jun-2020) in a
     ''' new folder, made by opening a head data file (h = 100 - 0.001 x) from a window with no
@@ -36,20 +19,14 @@ Public Class MapTests
     ''' porosity 0.2, forward, results overwritten and added to the map.
     ''' </summary>
     Private Function NewProject(ByVal name As String, Optional ByVal ext As String = ".xpar") As frmKT3D
-        Dim f As frmKT3D = Host.Open()
-        dir = Host.NewFolder(name)
         Dim rows As New List(Of String) From {If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")}
         For Each ev As String In If(ext = ".xpars", {",2020-01-15", ",2020-06-15"}, {""})
             rows.Add("100,100,99.9,A" & ev) : rows.Add("900,100,99.1,B" & ev) : rows.Add("100,900,99.9,C" & ev)
             rows.Add("900,900,99.1,D" & ev) : rows.Add("500,500,99.5,E" & ev)
         Next
-        File.WriteAllLines(Path.Combine(dir, name & ".txt"), rows)
-        UI.Run(Sub() mPublics.xparfile = "noparfile")
-        UI.Answer("Select Data File", PickFile(Path.Combine(dir, name & ".txt")))
-        UI.Answer("Enter name of KT3D Parameter File", PickFile(Path.Combine(dir, name & ext)))
+        Dim f As frmKT3D = NewProjectFromData(name, ext, rows)
+        dir = Host.Folder
         UI.Run(Sub()
-                   f.open_datafile()
-                   Assert.Equal(Path.Combine(dir, name & ext), mPublics.xparfile)
                    f.nx_box.Text = "51" : f.ny_box.Text = "51"
                    f.tb_xmn.Text = "0" : f.tb_ymn.Text = "0" : f.tb_xmx.Text = "1000" : f.tb_ymx.Text = "1000"
                    f.tb_xsiz.Text = "20" : f.tb_ysiz.Text = "20"
@@ -61,35 +38,9 @@ Public Class MapTests
                    f.transmis_box.Text = "100" : f.porosity_box.Text = "0.2" : f.nptp_box.Text = "1000"
                    f.track_type.SelectedIndex = 0 : f.cb_shapetype.SelectedIndex = 0
                    f.cb_overwrite.Checked = True : f.cb_add2Map.Checked = True
-                   mPublics.weldriftdata = Nothing : f.idrif10_box.Text = "0"
-                   mPublics.m_customPL = False
+                   f.idrif10_box.Text = "0"
                End Sub)
         Return f
-    End Function
-
-    ' An ESRI ASCII grid in the project folder: nc x nr nodes of d from (0, 0), values h(x, y).
-    Private Sub WriteGrid(ByVal name As String, ByVal h As Func(Of Double, Double, Double), Optional ByVal nc As Integer = 51, Optional ByVal nr As Integer = 51, Optional ByVal d As Double = 20)
-        Dim sb As New Text.StringBuilder("NCOLS " & nc & vbLf & "NROWS " & nr & vbLf & "XLLCENTER 0" & vbLf & "YLLCENTER 0" & vbLf & "DX " & S(d) & vbLf & "DY " & S(d) & vbLf & "NODATA_VALUE -9999" & vbLf)
-        For r As Integer = nr - 1 To 0 Step -1
-            sb.Append(String.Join(" ", Enumerable.Range(0, nc).Select(Function(c) S(h(d * c, d * r))))).Append(vbLf)
-        Next
-        File.WriteAllText(Path.Combine(dir, name), sb.ToString())
-    End Sub
-
-    ' An ESRI ASCII grid read back: its header keys and the value at (x, y).
-    Private Shared Function ReadAsc(ByVal file As String, ByRef h As Dictionary(Of String, Double)) As Func(Of Double, Double, Double)
-        Dim t() As String = IO.File.ReadAllText(file).Split(New Char() {" "c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
-        Dim hd As New Dictionary(Of String, Double)
-        Dim k As Integer = 0
-        While Char.IsLetter(t(k)(0))
-            hd(t(k).ToUpper()) = Double.Parse(t(k + 1), CultureInfo.InvariantCulture)
-            k += 2
-        End While
-        h = hd
-        Dim nc As Integer = CInt(hd("NCOLS")), nr As Integer = CInt(hd("NROWS"))
-        Dim v As Double() = t.Skip(k).Take(nc * nr).Select(Function(s1) Double.Parse(s1, CultureInfo.InvariantCulture)).ToArray()
-        Assert.Equal(nc * nr, v.Length)
-        Return Function(x, y) v((nr - 1 - CInt(Math.Round((y - hd("YLLCENTER")) / hd("DY")))) * nc + CInt(Math.Round((x - hd("XLLCENTER")) / hd("DX"))))
     End Function
 
     ' The pixel of the map point (x, y) on the host's map.
@@ -104,26 +55,6 @@ Public Class MapTests
         Dim x, y As Double
         Host.Main.View.PixelToProj(p.X, p.Y, x, y)
         Return {x, y}
-    End Function
-
-    ' Answers the next message box with result; the list gets its text.
-    Private Shared Function AnswerMsg(ByVal result As DialogResult) As List(Of String)
-        Dim l As New List(Of String)
-        UI.Answer("MessageBox", Sub(m)
-                                    l.Add(CStr(m.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m)))
-                                    m.DialogResult = result
-                                End Sub)
-        Return l
-    End Function
-
-    Private Shared Function LayerFiles() As List(Of String)
-        Dim l As New List(Of String)
-        UI.Run(Sub()
-                   For i As Integer = 0 To Host.Main.Layers.NumLayers - 1
-                       l.Add(Host.Main.Layers.Item(Host.Main.Layers.GetHandle(i)).FileName.Replace("\"c, "/"c))
-                   Next
-               End Sub)
-        Return l
     End Function
 
     ' J12: the grid extent button hides the main window and shows frmGridExtent with the current
@@ -196,7 +127,7 @@ Public Class MapTests
         Dim f = NewProject("bl")
         WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
         Dim a, b As Double()
-        UI.Answer("Select the output File", PickFile(Path.Combine(dir, "bl_BL.shp")))
+        UI.Answer("Select the output File", ChooseFile(Path.Combine(dir, "bl_BL.shp")))
         UI.Run(Sub()
                    Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
                    f.tsm_drift.PerformClick()
@@ -284,7 +215,7 @@ Public Class MapTests
                    f.cb_clip2.SelectedIndex = f.cb_clip2.Items.IndexOf("tri")
                End Sub)
         Dim asc As String = Path.Combine(dir, "cl.asc")
-        UI.Answer("Select the output File", PickFile(asc))
+        UI.Answer("Select the output File", ChooseFile(asc))
         UI.Run(Sub() f.btn_krig.PerformClick())
         Dim hd As Dictionary(Of String, Double) = Nothing
         Dim g = ReadAsc(asc, hd)
@@ -372,7 +303,7 @@ Public Class MapTests
                                                                End Sub)
         Dim mean As String = Path.Combine(dir, "av_mean.asc")
         sel(False)
-        UI.Answer("Select the output File", PickFile(mean))
+        UI.Answer("Select the output File", ChooseFile(mean))
         UI.Run(Sub() f.AveragingGridsToolStripMenuItem.PerformClick())
         Dim hd As Dictionary(Of String, Double) = Nothing
         Dim g = ReadAsc(mean, hd)
@@ -386,7 +317,7 @@ Public Class MapTests
 
         WriteGrid("av_15-Jun-2020.asc", Function(x, y) 3 * x, 50)
         File.Delete(mean)
-        Dim box = AnswerMsg(DialogResult.OK)
+        Dim box = AnswerText(DialogResult.OK)
         sel(True)
         UI.Run(Sub() f.AveragingGridsToolStripMenuItem.PerformClick())
         Assert.Contains("Incorrect number of columns in file 'av_15-Jun-2020.asc'", String.Join(" ", box))

@@ -1,68 +1,17 @@
 Imports System.Xml
 
-''' <summary>Steps the project, data and drift tests share: answer a file dialog, make a project.</summary>
+''' <summary>Steps the project, data and drift tests share: press a dialog's button, load a data file.</summary>
 Friend Module ProjSteps
-    Private Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
-    ''' <summary>On the UI thread (test thread: through UI.Run; answer actions: directly): once a window
-    ''' whose caption or type name contains key is up, runs act on it. (UI.Answer cannot be called from
-    ''' an answer, which runs on the UI thread.)</summary>
-    Public Sub Arm(ByVal key As String, ByVal act As Action(Of Form))
-        Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler tm.Tick, Sub()
-                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                    If f.Visible AndAlso (f.Text.Contains(key) OrElse f.GetType().Name.Contains(key)) Then
-                                        tm.Stop()
-                                        act(f)
-                                        Exit For
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
-    End Sub
-
-    ''' <summary>Answers the next file dialog titled key with the file p (Mono's dialog is a managed form:
-    ''' its file-name box and Open/Save button). then, if given, runs on the UI thread (to arm the next
-    ''' answer) before the click.</summary>
-    Public Sub PickFile(ByVal key As String, ByVal p As String, Optional ByVal [then] As Action = Nothing)
-        UI.Run(Sub() Arm(key, Sub(f)
-                                  AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = p
-                                  If [then] IsNot Nothing Then [then]()
-                                  AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Open") OrElse b.Text.Contains("Save")).PerformClick()
-                              End Sub))
-    End Sub
-
-    ''' <summary>A new project (File > New) named name in a new folder; returns the main window.</summary>
-    Public Function NewProject(ByVal name As String) As KT3D_H2O.frmKT3D
-        Dim f As KT3D_H2O.frmKT3D = Host.Open()
-        Dim d As String = Host.NewFolder(name)
-        PickFile("Enter name of KT3D Parameter File", Path.Combine(d, name))
-        UI.Run(Sub() f.mnu_New.PerformClick())
-        Return f
-    End Function
-
-    ''' <summary>Answers the next message box with result; the list gets its message text.</summary>
-    Public Function AnswerMsg(ByVal result As DialogResult) As List(Of String)
-        Dim texts As New List(Of String)
-        UI.Answer("MessageBox", Sub(f)
-                                    texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
-                                    f.DialogResult = result
-                                End Sub)
-        Return texts
-    End Function
-
     ''' <summary>UI thread: once the dialog key is up with its table filled (its Load reads the file
     ''' first), clicks its button named button.</summary>
     Public Sub PressWhenFilled(ByVal key As String, ByVal button As String)
-        Arm(key, Sub(d)
-                     If AllControls(d).OfType(Of DataGridView).Any(Function(g) g.Rows.Count > 1) Then
-                         Press(d, button)
-                     Else
-                         PressWhenFilled(key, button)
-                     End If
-                 End Sub)
+        WhenOpen(key, Sub(d)
+                          If AllControls(d).OfType(Of DataGridView).Any(Function(g) g.Rows.Count > 1) Then
+                              Press(d, button)
+                          Else
+                              PressWhenFilled(key, button)
+                          End If
+                      End Sub)
     End Sub
 
     ''' <summary>Clicks the button named name on form f.</summary>
@@ -78,7 +27,7 @@ Friend Module ProjSteps
 
     ''' <summary>Loads the data file p through the data button (File dialog answered).</summary>
     Public Sub LoadData(ByVal f As KT3D_H2O.frmKT3D, ByVal p As String)
-        PickFile("Select Data File", p)
+        UI.Answer("Select Data File", ChooseFile(p))
         UI.Run(Sub() f.btn_datafl.PerformClick())
     End Sub
 
@@ -93,7 +42,7 @@ Public Class ProjectTests
     ' J03: File > New writes the single-event project file and names its data and output files.
     <Fact>
     Public Sub NewProjectWritesXpar()
-        Dim f = NewProject("j03")
+        Dim f = FileNew("j03")
         Dim x As New XmlDocument
         x.Load("j03.xpar")
         Assert.Equal(KT3D_H2O.fltype.KT3D_parfile, x.SelectSingleNode("/KT3D_H2O/FileProperties/FileType").InnerText)
@@ -106,13 +55,13 @@ Public Class ProjectTests
     ' J04: File > Open reads a project back into the globals and the form.
     <Fact>
     Public Sub OpenProjectFillsForm()
-        Dim f = NewProject("j04")
+        Dim f = FileNew("j04")
         Dim x As New XmlDocument
         x.Load("j04.xpar")
         x.SelectSingleNode("//X_Grid_Def").Attributes("nx").Value = "33"
         x.Save("j04.xpar")
         UI.Run(Sub() f.nx_box.Text = "5")
-        PickFile("Select the PARAMETER File", Path.GetFullPath("j04.xpar"))
+        UI.Answer("Select the PARAMETER File", ChooseFile(Path.GetFullPath("j04.xpar")))
         UI.Run(Sub() f.mnu_Open.PerformClick())
         Assert.Equal(33, KT3D_H2O.nx)
         UI.Run(Sub() Assert.Equal("33", f.nx_box.Text))
@@ -122,9 +71,9 @@ Public Class ProjectTests
     ' J05: File > Save as .xpars switches to the multi-event mode and writes the edited boxes.
     <Fact>
     Public Sub SaveAsXparsWritesBoxes()
-        Dim f = NewProject("j05")
+        Dim f = FileNew("j05")
         UI.Run(Sub() f.nx_box.Text = "40")
-        PickFile("DialogForm", Path.GetFullPath("j05b.xpars"))
+        UI.Answer("DialogForm", ChooseFile(Path.GetFullPath("j05b.xpars")))
         UI.Run(Sub() f.mnu_Save.PerformClick())
         Assert.True(KT3D_H2O.stochastic)
         Assert.Equal("40", XmlAttr("j05b.xpars", "//X_Grid_Def", "nx"))
@@ -133,8 +82,8 @@ Public Class ProjectTests
     ' J06: closing asks to save; Cancel keeps the window open, Exit with No asks once and closes it.
     <Fact>
     Public Sub CloseAsksToSave()
-        Dim f = NewProject("j06")
-        Dim seen = AnswerMsg(DialogResult.Cancel)
+        Dim f = FileNew("j06")
+        Dim seen = AnswerText(DialogResult.Cancel)
         UI.Run(Sub() f.Close())
         Assert.Contains("Do you want to save parameter file", String.Join(" ", seen))
         UI.Run(Sub() Assert.False(f.IsDisposed))
@@ -149,12 +98,12 @@ Public Class ProjectTests
     ' J07: import settings from a grid's .xasc sidecar (written by the code's own writer).
     <Fact>
     Public Sub ImportXascSidecar()
-        Dim f = NewProject("j07")
+        Dim f = FileNew("j07")
         KT3D_H2O.nx = 27
         KT3D_H2O.XmlProjectFile.CreateXMLPar("", KT3D_H2O.parfile, "grid", "grid.asc", KT3D_H2O.fltype.KT3D_ASCII_grid)
         KT3D_H2O.nx = 5
         UI.Run(Sub() f.nx_box.Text = "5")
-        PickFile("Select XML Data File", Path.GetFullPath("grid.xasc"))
+        UI.Answer("Select XML Data File", ChooseFile(Path.GetFullPath("grid.xasc")))
         UI.Run(Sub() f.XMLDataToolStripMenuItem.PerformClick())
         UI.Run(Sub() Assert.Equal("27", f.nx_box.Text))
     End Sub
@@ -162,7 +111,7 @@ Public Class ProjectTests
     ' J08: with "refresh" ticked, a click on a grid layer in the legend refills the form from its .xasc.
     <Fact>
     Public Sub LegendClickRefreshesFromGridLayer()
-        Dim f = NewProject("j08")
+        Dim f = FileNew("j08")
         KT3D_H2O.nx = 19
         KT3D_H2O.XmlProjectFile.CreateXMLPar("", KT3D_H2O.parfile, "g8", "g8.asc", KT3D_H2O.fltype.KT3D_ASCII_grid)
         KT3D_H2O.nx = 5
@@ -180,7 +129,7 @@ Public Class ProjectTests
     ' J09: .in, .txt and point .shp data files each fill the data array and the data sheet.
     <Fact>
     Public Sub LoadDataFiles()
-        Dim f = NewProject("j09")
+        Dim f = FileNew("j09")
         LoadData(f, WriteFile("d.in", "wells", "3", "X", "Y", "Head", "10 20 5.5", "30 40 6.5"))
         Assert.Equal(2, KT3D_H2O.lrow)
         Assert.Equal(6.5, CDbl(KT3D_H2O.marray(3, 2)))
@@ -210,7 +159,7 @@ Public Class ProjectTests
     ' J10: a non-numeric grid box gets the code's message; the grid boxes keep each other consistent.
     <Fact>
     Public Sub GridBoxesValidateAndAgree()
-        Dim f = NewProject("j10")
+        Dim f = FileNew("j10")
         UI.Run(Sub()
                    f.Activate()
                    f.click_tab("pnl_grid")
@@ -231,10 +180,10 @@ Public Class ProjectTests
     ' J11: multi-event project: new variable data from a text file are appended to the data array.
     <Fact>
     Public Sub AppendVariableData()
-        Dim f = NewProject("j11.xpars")
+        Dim f = FileNew("j11.xpars")
         LoadData(f, WriteFile("d.txt", "X,Y,Head,Name,Event", "1,2,3,A,2020-01-15", "4,5,6,B,2020-01-15"))
         Dim add = WriteFile("add.txt", "X,Y,Head,Name,Event", "1,2,7,A,2020-02-15")
-        PickFile("Select Data File", add, Sub() PressWhenFilled("dlg_Append_st", "OK_Button"))
+        UI.Answer("Select Data File", ChooseFile(add, Sub() PressWhenFilled("dlg_Append_st", "OK_Button")))
         UI.Run(Sub() f.tsm_NewVariableData.PerformClick())
         Assert.Equal(3, KT3D_H2O.marray.GetUpperBound(1))
         Assert.Equal(7.0, CDbl(KT3D_H2O.marray(3, 3)))
@@ -244,7 +193,7 @@ Public Class ProjectTests
     ' J49: the event selector returns the events picked in its list.
     <Fact>
     Public Sub EventSelectorReturnsSelection()
-        Dim f = NewProject("j49.xpars")
+        Dim f = FileNew("j49.xpars")
         LoadData(f, WriteFile("d.txt", "X,Y,Head,Name,Event", "1,2,3,A,2020-01-15", "4,5,6,B,2020-02-15", "7,8,9,C,2020-03-15"))
         KT3D_H2O.m_event_type = KT3D_H2O.event_type.Kriging
         KT3D_H2O.Find_events(KT3D_H2O.tot_num_event, KT3D_H2O.m_events, 5)
@@ -252,12 +201,12 @@ Public Class ProjectTests
         Dim pick As Action(Of Form) = Nothing
         pick = Sub(d)   ' the list is filled with DoEvents inside Load: wait till it is complete
                    Dim g As DataGridView = d.Controls.Find("DGV_grdfiles", True)(0)
-                   If g.AllowUserToAddRows Then Arm("frmEvOpt", pick) : Return
+                   If g.AllowUserToAddRows Then WhenOpen("frmEvOpt", pick) : Return
                    g.ClearSelection()
                    g.Rows(1).Selected = True
                    Press(d, "btn_OK")
                End Sub
-        UI.Run(Sub() Arm("frmEvOpt", pick))
+        UI.Run(Sub() WhenOpen("frmEvOpt", pick))
         Dim ok As Boolean
         UI.Run(Sub() ok = KT3D_H2O.event_selector(KT3D_H2O.selected_events, KT3D_H2O.tot_num_event, KT3D_H2O.m_events, KT3D_H2O.num_selected_events, KT3D_H2O.breaktimes, KT3D_H2O.maxtime))
         Assert.True(ok)
@@ -286,14 +235,15 @@ Public Class ProjectTests
     ' vmodel; OK brings the edited model back to the variogram panel.
     <Fact>
     Public Sub VariogramFormRunsAndAppliesModel()
-        Dim f = NewProject("j51")
+        Dim f = FileNew("j51")
         LoadData(f, WriteFile("d.txt", "X,Y,Head", "0,0,1", "10,0,2", "20,0,3", "0,10,2", "10,10,3", "20,10,4", "0,20,3", "10,20,4", "20,20,5"))
-        UI.Answer("frmVar", Sub(v)
-                                Assert.True(File.Exists("gamv.out"))
-                                Assert.True(File.Exists("modelv.out"))
-                                v.Controls.Find("cc_box", True)(0).Text = "2.5"
-                                Press(v, "btn_OK")
-                            End Sub)
+        ' frmVar shows while its Load (which lets events run) still runs the model: answer once it has
+        UI.Answer("frmVar", Sub(v) WhenReady(Function() File.Exists("modelv.out"),
+                                             Sub()
+                                                 Assert.True(File.Exists("gamv.out"))
+                                                 v.Controls.Find("cc_box", True)(0).Text = "2.5"
+                                                 Press(v, "btn_OK")
+                                             End Sub))
         UI.Run(Sub()
                    f.click_tab("pnl_var")
                    f.btn_EditVar.PerformClick()
