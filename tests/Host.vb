@@ -21,6 +21,7 @@ Public Module Host
                    If Main Is Nothing OrElse Main.IsDisposed Then
                        Main = New MapWindow.MainForm()
                        Main.Show()
+                       AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf Quit
                    End If
                    While Main.Layers.NumLayers > 0
                        Main.Layers.Remove(Main.Layers.GetHandle(0))
@@ -35,6 +36,18 @@ Public Module Host
                End Sub)
         Return KT3D_H2O.mKT3D
     End Function
+
+    ''' <summary>
+    ''' At the end of the run the plug-in's window is closed with nothing to save and the UI
+    ''' thread's loop ends (so the exit finds no window that asks to save the last project).
+    ''' </summary>
+    Private Sub Quit(ByVal sender As Object, ByVal e As EventArgs)
+        UI.CloseLeftovers()
+        UI.Run(Sub()
+                   KT3D_H2O.xparfile = "noparfile"
+                   Application.ExitThread()
+               End Sub)
+    End Sub
 
     ''' <summary>A new empty folder for a test's files; it becomes the current folder.</summary>
     Public Function NewFolder(ByVal name As String) As String
