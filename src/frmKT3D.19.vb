@@ -105,7 +105,7 @@ Partial Public Class frmKT3D
         nst = 1
         c0 = 0.0
 
-        ' These copies must follow the loop above. They read rows 1 to 12, so a row is cleared
+        ' These copies must follow the loop above. They read rows 1 to 13, so a row is cleared
         ' only if ndrift reaches it.
         idrif1 = idrif(1, 1)
         idrif2 = idrif(2, 1)
@@ -119,6 +119,7 @@ Partial Public Class frmKT3D
         idrif10 = idrif(10, 1)
         idrif11 = idrif(11, 1)
         idrif12 = idrif(12, 1)
+        idrif13 = idrif(13, 1)
         ' nst was just set to 1, so this block always runs. ReDim discards earlier variogram
         ' structures, and each array gets slots 0 to nst with slot 0 unused.
         If nst > 0 Then

@@ -301,19 +301,6 @@ Partial Public Class frmKT3D
                     do_groups(gridfile, parfile)
                 End If
             Next
-        ElseIf koption = 1 Then
-            Dim dlg As New dlg_cross ' display the results in the cross-validation form.
-            dlg.inputfile = outfl
-            If dlg.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-                Exit Sub
-            End If
-
-            If header_exists Then
-                popul_dgv_w_header(marray)
-            Else
-                popul_dgv_n_header(marray)
-            End If
-            fill_combos()
         ElseIf koption = 2 Then
             'do nothing
         Else

@@ -50,7 +50,7 @@ Partial Module mTools
 				For j = 0 To mdat
 					selected_lines(j, kcount) = Linedriftdata(j, i)
 				Next j
-				maxdrift_l_s = Math.Max(maxdrift_l_s, Linedriftdata(4, i))
+				maxdrift_l_s = Math.Max(maxdrift_l_s, CInt(Linedriftdata(4, i)))
 				kcount = kcount + 1
 			End If
 		Next i
@@ -73,7 +73,7 @@ Partial Module mTools
 				For j = 0 To 6
 					selected_IRRPonds(j, nwell) = IRRPonddriftdata(j, i)
 				Next j
-				maxdrift_IRRP_s = Math.Max(maxdrift_IRRP_s, IRRPonddriftdata(4, i))
+				maxdrift_IRRP_s = Math.Max(maxdrift_IRRP_s, CInt(IRRPonddriftdata(4, i)))
 				nwell = nwell + 1
 			End If
 		Next i
@@ -95,7 +95,7 @@ Partial Module mTools
 				For j = 0 To 6
 					selected_Ponds(j, nwell) = Ponddriftdata(j, i)
 				Next j
-				maxdrift_IRRP_s = Math.Max(maxdrift_IRRP_s, Ponddriftdata(4, i))
+				maxdrift_IRRP_s = Math.Max(maxdrift_IRRP_s, CInt(Ponddriftdata(4, i)))
 				nwell = nwell + 1
 			End If
 		Next i
@@ -118,7 +118,7 @@ Partial Module mTools
 				For j = 0 To mdat
 					selected_lines(j, kcount) = lindedriftdata(j, i)
 				Next j
-				maxdrift_l_s = Math.Max(maxdrift_l_s, lindedriftdata(4, i))
+				maxdrift_l_s = Math.Max(maxdrift_l_s, CInt(lindedriftdata(4, i)))
 				kcount = kcount + 1
 			End If
 		Next i
@@ -135,7 +135,7 @@ Partial Module mTools
 		' An array with no records gives -1.
 		ntotal = -1
 		For i As Integer = 0 To array.GetUpperBound(1)
-			ntotal = Math.Max(ntotal, array(driftcol, i))
+			ntotal = Math.Max(ntotal, CInt(array(driftcol, i)))
 		Next i
 		find_maxdrift = ntotal
 

@@ -1,11 +1,4 @@
 Public Class DriftTests
-    ''' <summary>Clicks menu; the drift dialog dlg opens its "Select Data File." picker, which gets data,
-    ''' then OK is pressed on the filled table.</summary>
-    Private Sub RunDialog(ByVal menu As ToolStripItem, ByVal dlg As String, ByVal data As String)
-        UI.Answer("Select Data File", ChooseFile(data, Sub() PressWhenFilled(dlg, "OK_Button")))
-        UI.Run(Sub() menu.PerformClick())
-    End Sub
-
     ' J14: well drift from a text file: table filled, weldriftdata set, <project>_WD.txt written.
     <Fact>
     Public Sub WellDriftWritesWD()

@@ -104,8 +104,9 @@ Public Class KrigingTests
         Next
     End Sub
 
-    ' J20: a pumping well as drift (idrif10) bends the surface down to the well; ordinary kriging
-    ' without it stays at the level of the surrounding wells.
+    ' J20 + J14: a pumping well entered in the well-drift dialog (idrif10) bends the surface down to
+    ' the well; ordinary kriging without it stays at the level of the surrounding wells. The run
+    ' gives the same after the project is saved and opened again (the table then read back as text).
     <Fact>
     Public Sub WellDriftBendsSurfaceTowardPumpingWell()
         Dim wx As Double = 1512.5, wy As Double = 2512.5
@@ -114,21 +115,53 @@ Public Class KrigingTests
         Dim asc As String = Path.Combine(dir, "wd1.asc")
         Krige(f, asc)
         Dim plain As Double = Nodes(asc)(10, 10)
-        File.Delete(asc)
+        RunDialog(f.mnu_2wd, "dlg_2DWellDrift", WriteFile("w.txt", "X,Y,Q,Name,Drift,Type", Fmt(wx) & "," & Fmt(wy) & ",500,PW1,1,N"))
         UI.Run(Sub()
-                   mPublics.weldriftdata = OneWell(wx, wy)
                    f.idrif10_box.Text = "1" : f.ListViewDrift.Items(9).Checked = True
                End Sub)
-        Krige(f, asc)
-        Assert.StartsWith("1", File.ReadAllText(Path.Combine(dir, "wd1_WD.txt")).TrimStart())
-        Dim drift As Double = Nodes(asc)(10, 10)
-        ' node (10, 10) is (1500, 2500), 17.7 m from the well
-        Assert.Equal(h(1500, 2500), drift, 4)
-        Assert.True(drift < plain - 2, "with drift " & drift & ", without " & plain)
+        For Each name As String In {"wd1", "wd1b"}
+            If name = "wd1b" Then SaveAndOpen(f, "wd1b.xpar")
+            File.Delete(asc)
+            Krige(f, asc)
+            Assert.StartsWith("1", File.ReadAllText(Path.Combine(dir, name & "_WD.txt")).TrimStart())
+            Dim drift As Double = Nodes(asc)(10, 10)
+            ' node (10, 10) is (1500, 2500), 17.7 m from the well
+            Assert.Equal(h(1500, 2500), drift, 4)
+            Assert.True(drift < plain - 2, "with drift " & drift & ", without " & plain)
+        Next
+    End Sub
+
+    ' J20 + J15-J17: a line sink, a circular pond and an irregular pond entered in their dialogs
+    ' reach the run: it writes <project>_LD.txt, _PD.txt and _IRP.txt and a grid that honours the
+    ' data; the same after the project is saved and opened again. A new project made next has none.
+    <Fact>
+    Public Sub LinePondAndIrregularPondDriftsReachTheGrid()
+        Dim f = NewProject("ld1", ".xpar", Enumerable.Range(0, 15).Select(Function(k) Row(k, 100 + 0.01 * X(k) + Math.Sin(k))))
+        RunDialog(f.mnu_2dl, "dlg_2dLineDrift", WriteFile("l.txt", "X,Y,LineID,Drift,Head", "1025,2975,L1,1,10", "1975,2975,L1,1,12"))
+        RunDialog(f.mnu_2dp, "dlg_2DPond", WriteFile("p.txt", "X,Y,PondID,Drift,Strength,Radius", "1525,2275,P1,1,0.5,20"))
+        RunDialog(f.mnu_IRRP, "dlg_IRRPondDrift", WriteFile("i.txt", "X,Y,PondID,Drift,Strength", "1225,2725,P1,1,0.5", "1275,2725,P1,1,0.5", "1250,2775,P1,1,0.5"))
+        UI.Run(Sub()
+                   f.idrif11_box.Text = "1" : f.idrif12_box.Text = "1" : f.idrif13_box.Text = "1"
+                   For i As Integer = 10 To 12
+                       f.ListViewDrift.Items(i).Checked = True
+                   Next
+               End Sub)
+        For Each name As String In {"ld1", "ld1b"}
+            If name = "ld1b" Then SaveAndOpen(f, "ld1b.xpar")
+            Dim asc As String = Path.Combine(dir, name & ".asc")
+            Krige(f, asc)
+            Assert.All({"_LD.txt", "_PD.txt", "_IRP.txt"}, Sub(w) Assert.True(File.Exists(Path.Combine(dir, name & w)), name & w))
+            Assert.Equal(100 + 0.01 * X(5) + Math.Sin(5), Nodes(asc)(Lat(5, 0), Lat(5, 1)), 6)
+        Next
+        ' a new project made after it starts with none of these drift terms
+        f = NewProject("ld2", ".xpar", Enumerable.Range(0, 15).Select(Function(k) Row(k, 100.0 + k)))
+        Krige(f, Path.Combine(dir, "ld2.asc"))
+        Assert.Equal(105.0, Nodes(Path.Combine(dir, "ld2.asc"))(Lat(5, 0), Lat(5, 1)), 6)
     End Sub
 
     ' J22: cross-validation (koption 1) opens dlg_cross with an estimate and error per datum; under
-    ' a linear drift the leave-one-out estimate of a linear field is exact. OK loads them into the sheet.
+    ' a linear drift the leave-one-out estimate of a linear field is exact. OK loads them into the sheet
+    ' and keeps the column picks, so the next run kriges the grid.
     <Fact>
     Public Sub CrossValidationShowsEstimateAndErrorPerDatum()
         Dim h = Function(xx As Double, yy As Double) 10 + 0.02 * xx - 0.01 * yy
@@ -155,6 +188,9 @@ Public Class KrigingTests
         Next
         Dim est As Integer = Enumerable.Range(0, mPublics.marray.GetUpperBound(0) + 1).First(Function(i) "Estimate".Equals(mPublics.marray(i, 0)))
         Assert.Equal(h(X(3), Y(3)), CDbl(mPublics.marray(est, 4)), 6)
+        UI.Run(Sub() f.cb_koption.SelectedIndex = 0)
+        Krige(f, Path.Combine(dir, "cv1.asc"))
+        Assert.Equal(h(1000, 2000), Nodes(Path.Combine(dir, "cv1.asc"))(0, 0), 6)
     End Sub
 
     ' J21 + J23: a multi-event (.xpars) project with two events writes one grid per event (each

@@ -14,6 +14,22 @@ Friend Module ProjSteps
                       End Sub)
     End Sub
 
+    ''' <summary>Clicks menu; the drift dialog dlg opens its "Select Data File." picker, which gets data,
+    ''' then OK is pressed on the filled table.</summary>
+    Public Sub RunDialog(ByVal menu As ToolStripItem, ByVal dlg As String, ByVal data As String)
+        UI.Answer("Select Data File", ChooseFile(data, Sub() PressWhenFilled(dlg, "OK_Button")))
+        UI.Run(Sub() menu.PerformClick())
+    End Sub
+
+    ''' <summary>File > Save as name (in the project's folder), then File > Open of that file.</summary>
+    Public Sub SaveAndOpen(ByVal f As KT3D_H2O.frmKT3D, ByVal name As String)
+        Dim p As String = Path.Combine(Host.Folder, name)
+        UI.Answer("DialogForm", ChooseFile(p))
+        UI.Run(Sub() f.mnu_Save.PerformClick())
+        UI.Answer("Select the PARAMETER File", ChooseFile(p))
+        UI.Run(Sub() f.mnu_Open.PerformClick())
+    End Sub
+
     ''' <summary>Clicks the button named name on form f.</summary>
     Public Sub Press(ByVal f As Form, ByVal name As String)
         CType(f.Controls.Find(name, True)(0), Button).PerformClick()

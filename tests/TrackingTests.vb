@@ -397,4 +397,27 @@ Public Class TrackingTests
         Assert.Contains("50.0=20,000", areas) : Assert.Contains("100.0=20,000", areas)
         Assert.Equal("40,000", areas.Last())
     End Sub
+
+    ' J24 + J14: the recovery well entered in the well-drift dialog captures the particle released at
+    ' it (code 11), before and after the project is saved and opened again.
+    <Fact>
+    Public Sub WellFromDialogCapturesAfterReopen()
+        Dim f = NewProject("pt9")
+        WriteGrid("head.asc", AddressOf Cone)
+        RunDialog(f.mnu_2wd, "dlg_2DWellDrift", WriteFile("w.txt", "X,Y,Q,Name,Drift,Type", "500,500,-1000,W1,1,R"))
+        Dim cap As String = Path.Combine(dir, "head_capture.asc")
+        For Each reopen As Boolean In {False, True}
+            If reopen Then SaveAndOpen(f, "pt9b.xpar")
+            File.Delete(cap)
+            UI.Run(Sub()
+                       Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                       f.idrif10_box.Text = "1" : f.cb_partloc_type.SelectedIndex = 3 : f.cb_generateshapes.Checked = True
+                       f.tb_rxmn.Text = "400" : f.tb_rxmx.Text = "500" : f.tb_rymn.Text = "500" : f.tb_rymx.Text = "500"
+                       f.tb_dr.Text = "100"
+                       f.btn_track.PerformClick()
+                   End Sub)
+            Dim hd As Dictionary(Of String, Double) = Nothing
+            Assert.Equal(11, ReadAsc(cap, hd)(500, 500))
+        Next
+    End Sub
 End Class
