@@ -32,9 +32,9 @@ Partial Module mTools
         check = False
         unique = New Object(bc) {}
         tot_num = 1
-        ' Row 0 is skipped when header_exists equals the header argument. Otherwise every row from
-        ' 0 to bc is read.
-        If header_exists = header Then
+        ' Row 0 is skipped only when both header_exists and the header argument are True. Otherwise
+        ' every row from 0 to bc is read.
+        If header_exists And header Then
             unique_sort = New Object(bc - 1) {}
             ' Column 2 is converted to Integer so the sort and the comparisons below are numeric.
             If col = 2 Then

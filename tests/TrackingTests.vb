@@ -31,6 +31,37 @@ Public Class TrackingTests
         Return w
     End Function
 
+    ' Three recovery wells PA, PB, PC at (500, 200), (500, 500), (500, 800) and the regional
+    ' gradient with their three cones.
+    Private Shared Function ThreeWells() As Object(,)
+        Dim w(7, 2) As Object
+        For i As Integer = 0 To 2
+            w(0, i) = True : w(1, i) = 500.0 : w(2, i) = 200.0 + 300 * i : w(3, i) = -1000.0
+            w(4, i) = 2.5 : w(5, i) = 1 : w(6, i) = "R" : w(7, i) = "P" & "ABC"(i)
+        Next
+        Return w
+    End Function
+
+    Private Shared Function Cones(ByVal x As Double, ByVal y As Double) As Double
+        Return Uniform(x, y) + 0.05 * Enumerable.Range(0, 3).Sum(Function(i) Math.Log(Math.Max(Math.Sqrt((x - 500) ^ 2 + (y - 200 - 300 * i) ^ 2), 1)))
+    End Function
+
+    ' The capture run of ThreeWells on head.asc from the release grid 300..700 x 200..800 (100 m);
+    ' returns the capture grid written.
+    Private Function CaptureThreeWells(ByVal f As frmKT3D) As String
+        WriteGrid("head.asc", AddressOf Cones)
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   mPublics.weldriftdata = ThreeWells()
+                   f.idrif10_box.Text = "1"
+                   f.cb_partloc_type.SelectedIndex = 3
+                   f.tb_rxmn.Text = "300" : f.tb_rxmx.Text = "700" : f.tb_rymn.Text = "200" : f.tb_rymx.Text = "800"
+                   f.tb_dr.Text = "100"
+                   f.btn_track.PerformClick()
+               End Sub)
+        Return Path.Combine(dir, "head_capture.asc")
+    End Function
+
     ' The points of every shape of a shapefile.
     Private Shared Function Tracks(ByVal file As String) As List(Of MapWinGIS.Point())
         Dim sf As New MapWinGIS.Shapefile
@@ -88,14 +119,16 @@ Public Class TrackingTests
     ''' (0, 0)-(1000, 1000), the tracking panel opened from its toolbar button and set: K 100,
     ''' porosity 0.2, forward, polyline tracks, results overwritten and added to the map, no drift.
     ''' </summary>
-    Private Function NewProject(ByVal name As String, Optional ByVal ext As String = ".xpar") As frmKT3D
+    Private Function NewProject(ByVal name As String, Optional ByVal ext As String = ".xpar", Optional ByVal header As Boolean = True) As frmKT3D
         Dim rows As New List(Of String) From {If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")}
+        If Not header Then rows.Clear()
         For Each ev As String In If(ext = ".xpars", {",2020-01-15", ",2020-06-15"}, {""})
             rows.Add("100,100,100.2,A" & ev) : rows.Add("900,100,99.4,B" & ev) : rows.Add("100,900,100.1,C" & ev) : rows.Add("900,900,99.3,D" & ev)
         Next
         Dim f As frmKT3D = NewProjectFromData(name, ext, rows)
         dir = Host.Folder
         UI.Run(Sub()
+                   If Not header Then f.rb_noheader.PerformClick()
                    f.nx_box.Text = "51" : f.ny_box.Text = "51"
                    f.tb_xmn.Text = "0" : f.tb_ymn.Text = "0" : f.tb_xmx.Text = "1000" : f.tb_ymx.Text = "1000"
                    f.tb_xsiz.Text = "20" : f.tb_ysiz.Text = "20"
@@ -107,6 +140,16 @@ Public Class TrackingTests
                End Sub)
         Return f
     End Function
+
+    ' A data file without a header row (the "No header" choice): the capture run of the three wells
+    ' PA, PB, PC gives each well's zone its own code, 11, 12 and 13 in the order of their names.
+    <Fact>
+    Public Sub WellsKeepTheirCodesWithoutHeader()
+        Dim f = NewProject("pt5", header:=False)
+        Dim hd As Dictionary(Of String, Double) = Nothing
+        Dim c = ReadAsc(CaptureThreeWells(f), hd)
+        Assert.Equal({11.0, 12, 13}, {c(400, 200), c(400, 500), c(400, 800)})
+    End Sub
 
     ' J24, J31, J35: single-event tracking from a regular release grid (300..700, 100 m) on a head
     ' grid with a recovery well: btn_track writes <grid>_PT.shp and <grid>_capture.asc and adds both
