@@ -195,8 +195,9 @@ Public Class frmCaptureColors
                     'Store legend information on the color scheme object 
                     ColoringSchemeTools.ImportScheme(cScheme, legendFN)
 
-                    ' The legend is exported from the layer to legendFN, then re-imported into a
-                    ' fresh scheme, which is assigned to the layer.
+                    ' The layer's scheme is rebuilt from the colours above and exported to
+                    ' legendFN, then re-imported into a fresh scheme, which is assigned to the layer.
+                    Setcolors(layerHandle)
                     ColoringSchemeTools.ExportScheme(g_MW.Layers(layerHandle), legendFN)
 
                     Dim cScheme2 As New MapWinGIS.GridColorScheme

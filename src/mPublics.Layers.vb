@@ -94,10 +94,32 @@ Partial Public Module mPublics
     End Function
 
     ''' <summary>
-    ''' Shows the size and point style of the selected layer on the main window's style buttons.
+    ''' Shows the size and point style of the selected layer on the main window's style buttons. A
+    ''' capture grid (its .xasc says KT3D_capture_grid) gets a colour scheme with one break per
+    ''' capture code: the captions' codes in their colours, well i's code 10 + i + 1 in its colour.
     ''' </summary>
     Public Sub Setcolors(ByVal handle As Integer)
         If mKT3D Is Nothing OrElse mKT3D.IsDisposed Then Exit Sub
+        If LayerIsGridfile(handle) Then
+            Dim grid As String = g_MW.Layers.Item(handle).FileName
+            If Not XmlProjectFile.check_filetype(Path.ChangeExtension(grid, ".xasc"), fltype.KT3D_capture_grid, "") Then Exit Sub
+            If WellsNames Is Nothing AndAlso Not get_uniquewells() Then Exit Sub
+            Dim scheme As New MapWinGIS.GridColorScheme
+            Dim brk As MapWinGIS.GridColorBreak
+            Dim caption As String = ""
+            For code As Integer = 0 To 11 + WellsNames.GetUpperBound(1)
+                If code = 2 Then Continue For ' no caption has code 2
+                get_caption_unique(code, caption)
+                brk = New MapWinGIS.GridColorBreak
+                brk.LowValue = code
+                brk.HighValue = code
+                brk.LowColor = If(code > 10, get_wellcolori(caption), CUInt(ColorTranslator.ToOle(get_capDesColor(caption))))
+                brk.HighColor = brk.LowColor
+                brk.Caption = caption
+                scheme.InsertBreak(brk)
+            Next
+            g_MW.Layers.Item(handle).ColoringScheme = scheme
+        End If
         If Not LayerIsShapefile(handle) Then Exit Sub
         mKT3D.LineWidthButton1.LineWidth = CInt(g_MW.Layers.Item(handle).LineOrPointSize)
         If g_MW.Layers.Item(handle).LayerType = eLayerType.PointShapefile Then

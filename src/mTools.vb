@@ -75,11 +75,12 @@ Partial Module mTools
     Function get_wellcolori(ByVal name As String) As UInteger
         Dim temprColor As UInteger
 
-        ' Returns 0 when the name has no entry in WellsColors.
+        ' Returns 0 when the name has no entry in WellsColors. The Color held there is given as
+        ' red + 256 green + 65536 blue.
         temprColor = 0
         For i = 0 To WellsColors.GetUpperBound(1)
             If WellsColors(0, i) = name Then
-                temprColor = CType(WellsColors(1, i), UInteger)
+                temprColor = CUInt(ColorTranslator.ToOle(WellsColors(1, i)))
                 Exit For
             End If
         Next

@@ -151,6 +151,54 @@ Public Class TrackingTests
         Assert.Equal({11.0, 12, 13}, {c(400, 200), c(400, 500), c(400, 800)})
     End Sub
 
+    ' The capture run of the three wells leaves on the capture layer a colour scheme with a break
+    ' for each well's code in its colour (PA 11, PB 12, PC 13) and for each caption's code (Boundary
+    ' 1), and writes it to <capture>.mwleg; a colour chosen for PB in Edit Capture Colors and
+    ' applied reaches the layer and the legend.
+    <Fact>
+    Public Sub CaptureLayerTakesWellColours()
+        Dim f = NewProject("pt6")
+        Dim cap As String = CaptureThreeWells(f), leg As String = Path.ChangeExtension(cap, ".mwleg")
+        Dim layer As Integer = LayerFiles().LastIndexOf(cap)
+        Dim ole = Function(c As Object) CUInt(Drawing.ColorTranslator.ToOle(c))
+        Dim breaks = Function(sc As MapWinGIS.GridColorScheme) Enumerable.Range(0, sc.NumBreaks).ToDictionary(Function(i) sc.Break(i).LowValue, Function(i) sc.Break(i).LowColor)
+        Dim legend = Function()
+                         Dim sc As New MapWinGIS.GridColorScheme
+                         Assert.True(MapWinUtility.ColoringSchemeTools.ImportScheme(sc, leg))
+                         Return breaks(sc)
+                     End Function
+        Dim want As New Dictionary(Of Double, UInteger)
+        UI.Run(Sub()
+                   For i As Integer = 0 To 2
+                       Assert.Equal("P" & "ABC"(i), CStr(mPublics.WellsColors(0, i)))
+                       want(11 + i) = ole(mPublics.WellsColors(1, i))
+                   Next
+                   want(1) = ole(mPublics.capDescColors(1, Array.IndexOf(mPublics.captDesc, "Boundary")))
+               End Sub)
+        For Each b In {breaks(Host.Main.Layers.Item(Host.Main.Layers.GetHandle(layer)).ColoringScheme), legend()}
+            Assert.Equal(want, want.Keys.ToDictionary(Function(k) k, Function(k) b(k)))
+        Next
+
+        UI.Answer("dlgColorP", Sub(d)
+                                   CType(d, dlgColorP).btn_choose.PerformClick()
+                                   CType(d, dlgColorP).OK_Button.PerformClick()
+                               End Sub)
+        UI.Answer("DialogForm", Sub(d)
+                                    CType(d.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d), ColorDialog).Color = Drawing.Color.FromArgb(23, 145, 201)
+                                    AllControls(d).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                                End Sub)
+        UI.Run(Sub()
+                   f.EditCaptureColorsToolStripMenuItem.PerformClick()
+                   GetType(DataGridView).GetMethod("OnCellMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(mPublics.mCaptCol.DGV_grdfiles,
+                       {New DataGridViewCellMouseEventArgs(1, 1, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))})
+                   mPublics.mCaptCol.btn_apply.PerformClick()
+               End Sub)
+        want(12) = 23 + 145 * 256 + 201 * 65536
+        For Each b In {breaks(Host.Main.Layers.Item(Host.Main.Layers.GetHandle(layer)).ColoringScheme), legend()}
+            Assert.Equal(want, want.Keys.ToDictionary(Function(k) k, Function(k) b(k)))
+        Next
+    End Sub
+
     ' J24, J31, J35: single-event tracking from a regular release grid (300..700, 100 m) on a head
     ' grid with a recovery well: btn_track writes <grid>_PT.shp and <grid>_capture.asc and adds both
     ' to the map; the particles released at and 100 m upgradient of the well are captured by it

@@ -1,13 +1,13 @@
 ' Stand-in for MapWinGIS: GridColorScheme, the colour breaks of a grid legend.
-Imports System.Drawing
 
 Namespace MapWinGIS
 
     Public Class GridColorBreak
         Public Property LowValue As Double
         Public Property HighValue As Double
-        Public Property LowColor As Color
-        Public Property HighColor As Color
+        ' Colours as MapWinGIS takes them: red + 256 green + 65536 blue.
+        Public Property LowColor As UInteger
+        Public Property HighColor As UInteger
         Public Property Caption As String = ""
     End Class
 

@@ -1,7 +1,6 @@
 ' Stand-in for MapWinUtility: ColoringSchemeTools, grid legends written to and read from a
 ' legend file (XML: root <ColoringScheme>, one <Break LowValue HighValue LowColor HighColor Caption>
-' per colour break; colours as ARGB integers).
-Imports System.Drawing
+' per colour break; colours as the breaks hold them).
 Imports System.Globalization
 Imports System.Xml
 Imports MapWinGIS
@@ -22,8 +21,8 @@ Namespace MapWinUtility
                     Dim brk As New GridColorBreak
                     brk.LowValue = Double.Parse(el.GetAttribute("LowValue"), Inv)
                     brk.HighValue = Double.Parse(el.GetAttribute("HighValue"), Inv)
-                    brk.LowColor = Color.FromArgb(Integer.Parse(el.GetAttribute("LowColor"), Inv))
-                    brk.HighColor = Color.FromArgb(Integer.Parse(el.GetAttribute("HighColor"), Inv))
+                    brk.LowColor = UInteger.Parse(el.GetAttribute("LowColor"), Inv)
+                    brk.HighColor = UInteger.Parse(el.GetAttribute("HighColor"), Inv)
                     brk.Caption = el.GetAttribute("Caption")
                     scheme.InsertBreak(brk)
                 Next
@@ -47,8 +46,8 @@ Namespace MapWinUtility
                     Dim el = doc.CreateElement("Break")
                     el.SetAttribute("LowValue", brk.LowValue.ToString("R", Inv))
                     el.SetAttribute("HighValue", brk.HighValue.ToString("R", Inv))
-                    el.SetAttribute("LowColor", brk.LowColor.ToArgb().ToString(Inv))
-                    el.SetAttribute("HighColor", brk.HighColor.ToArgb().ToString(Inv))
+                    el.SetAttribute("LowColor", brk.LowColor.ToString(Inv))
+                    el.SetAttribute("HighColor", brk.HighColor.ToString(Inv))
                     el.SetAttribute("Caption", brk.Caption)
                     root.AppendChild(el)
                 Next
