@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Toolbar drop-down button that lets the user choose a colour in a colour dialog and keeps it in
 ''' Color.

@@ -1,5 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
 ''' <summary>
 ''' Borderless pop-up window that hosts a picker control under its tool strip button. It hides
 ''' itself when it loses focus.

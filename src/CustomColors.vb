@@ -1,4 +1,3 @@
-Imports System.Drawing
 ''' <summary>
 ''' Colours the line, width and point pickers draw with.
 ''' </summary>

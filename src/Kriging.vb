@@ -99,22 +99,48 @@ Public Module mKriging
 
     ' A number as write_parf or the data writers put it: current-culture text, so a comma can
     ' only be the decimal separator.
-    Private Function knum(ByVal s As String) As Double
+    Friend Function knum(ByVal s As String) As Double
         Return Double.Parse(s.Trim.Replace(","c, "."c), NumberStyles.Float, CultureInfo.InvariantCulture)
     End Function
 
-    Private Function ktok(ByVal s As String) As String()
+    Friend Function ktok(ByVal s As String) As String()
         Return s.Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
     ' Non-empty lines of a text file, as tokens.
-    Private Function klines(ByVal file As String) As List(Of String())
+    Friend Function klines(ByVal file As String) As List(Of String())
         Dim l As New List(Of String())
         For Each s As String In IO.File.ReadAllLines(file)
             Dim t() As String = ktok(s)
             If t.Length > 0 Then l.Add(t)
         Next
         Return l
+    End Function
+
+    ' Well file: a count line, then "X Y Q Radius DriftTerm R|N Name" per well; the wells' tokens.
+    Friend Function read_wellfile(ByVal file As String) As List(Of String())
+        Dim l As List(Of String()) = klines(file)
+        If l.Count = 0 Then Return l
+        Return l.GetRange(1, Math.Min(CInt(knum(l(0)(0))), l.Count - 1))
+    End Function
+
+    ' Line-sink file: a line count, then per line "n DriftTerm" and its n vertex lines
+    ' "X Y Head LineID"; the segments between neighbouring vertices as x1, y1, x2, y2, s, dt with
+    ' s the mean head of their ends.
+    Friend Function read_sinkfile(ByVal file As String) As List(Of Double())
+        Dim l As List(Of String()) = klines(file)
+        Dim segs As New List(Of Double())
+        Dim r As Integer = 1
+        For k As Integer = 1 To CInt(knum(l(0)(0)))
+            Dim n As Integer = CInt(knum(l(r)(0)))
+            Dim dt As Double = knum(l(r)(1))
+            For j As Integer = r + 1 To r + n - 1
+                Dim a() As String = l(j), b() As String = l(j + 1)
+                segs.Add(New Double() {knum(a(0)), knum(a(1)), knum(b(0)), knum(b(1)), (knum(a(2)) + knum(b(2))) / 2, dt})
+            Next
+            r += n + 1
+        Next
+        Return segs
     End Function
 
     Private Sub read_kpar(ByVal file As String)
@@ -255,25 +281,11 @@ Public Module mKriging
         Dim l As List(Of String())
         Dim k As Integer
         If p.idrif(10) > 0 Then
-            l = klines(q2dfile)
-            For k = 1 To CInt(knum(l(0)(0)))
-                Dim t() As String = l(k)
+            For Each t() As String In read_wellfile(q2dfile)
                 p.wells.Add(New Double() {knum(t(0)), knum(t(1)), knum(t(2)), knum(t(3)), knum(t(4))})
             Next
         End If
-        If p.idrif(11) > 0 Then
-            l = klines(ls2dfile)
-            Dim r As Integer = 1
-            For k = 1 To CInt(knum(l(0)(0)))
-                Dim n As Integer = CInt(knum(l(r)(0)))
-                Dim dt As Double = knum(l(r)(1))
-                For j As Integer = r + 1 To r + n - 1
-                    Dim a() As String = l(j), b() As String = l(j + 1)
-                    p.segs.Add(New Double() {knum(a(0)), knum(a(1)), knum(b(0)), knum(b(1)), (knum(a(2)) + knum(b(2))) / 2, dt})
-                Next
-                r += n + 1
-            Next
-        End If
+        If p.idrif(11) > 0 Then p.segs = read_sinkfile(ls2dfile)
         If p.idrif(12) > 0 Then
             l = klines(p2dfile)
             For k = 1 To CInt(knum(l(0)(0)))
@@ -307,17 +319,12 @@ Public Module mKriging
         Dim v(n - 1) As Double
         Dim first() As String = ktok(IO.File.ReadAllLines(p.extfl)(0))
         If first.Length > 0 AndAlso first(0).ToUpper = "NCOLS" Then
-            Dim l As List(Of String()) = klines(p.extfl)
-            Dim hdr As Integer = 0
-            While Not Double.TryParse(l(hdr)(0), NumberStyles.Float, CultureInfo.InvariantCulture, Nothing) : hdr += 1 : End While
-            Dim vals As New List(Of Double)
-            For j As Integer = hdr To l.Count - 1
-                For Each s As String In l(j) : vals.Add(knum(s)) : Next
-            Next
-            ' rows run north to south in the file
+            Dim nc, nr As Integer
+            Dim x0, y0, dx, dy, nodata As Double
+            Dim a(,) As Double = pt_read_asc(p.extfl, nc, nr, x0, y0, dx, dy, nodata)
             For iy As Integer = 0 To p.ny - 1
                 For ix As Integer = 0 To p.nx - 1
-                    v(ix + iy * p.nx) = vals((p.ny - 1 - iy) * p.nx + ix)
+                    v(ix + iy * p.nx) = a(ix, iy)
                 Next
             Next
         Else

@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Toolbar drop-down button that opens a LineStylePicker below itself for the map's current layer.
 ''' </summary>

@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Shows the colour in selec_color and lets the user choose another. OK puts the shown colour
 ''' back into selec_color; Cancel leaves it as it was.

@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Lists the wells in WellsNames (row 1) with check boxes. OK writes each check into row 0 of
 ''' WellsNames; cb_CombWels asks for one combined map instead of one map per well.

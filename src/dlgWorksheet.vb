@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Lists the sheet names in listsheets. OK returns the chosen one in selected_sheet, counted from
 ''' 1 (0 when none is chosen).

@@ -57,7 +57,7 @@ Partial Public Class frmKT3D
             Dim i As Integer
             'pad the weldriftdata array with a new data line for the new bore
             i = weldriftdata.GetUpperBound(0)
-            ' ReDim Preserve can only resize the last dimension. When get_welldrift returns False,
+            ' ReDim Preserve can only resize the last dimension. When append_welldrift returns False,
             ' the well dimension is set back to its bound from before the append, and the first
             ' dimension keeps bound i.
             ReDim Preserve weldriftdata(i, oldwellnumber)

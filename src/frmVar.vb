@@ -11,8 +11,8 @@ Public Class frmVar
     ''' Both native routines take the name of a parameter file plus its length. The file must be
     ''' written before the call, and results come back through the output file named inside it.
     ''' </summary>
-    Declare Sub gamvdll Lib "kt3ddll" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal test As String, ByVal len As Integer)
-    Declare Sub vmodel Lib "kt3ddll" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal test As String, ByVal len As Integer)
+    Declare Sub gamvdll Lib "kt3ddll" (ByVal test As String, ByVal len As Integer)
+    Declare Sub vmodel Lib "kt3ddll" (ByVal test As String, ByVal len As Integer)
 
 #Region "Declarations"
     Public dis(1, 1) As Double

@@ -44,8 +44,8 @@ Partial Public Class frmVar_st
     ''' A ByVal String in a Declare is passed as an ANSI character pointer with no length, so the
     ''' length goes alongside it.
     ''' </summary>
-    Declare Sub gamvdll Lib "kt3ddll" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal test As String, ByVal len As Integer)
-    Declare Sub vmodel Lib "kt3ddll" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal test As String, ByVal len As Integer)
+    Declare Sub gamvdll Lib "kt3ddll" (ByVal test As String, ByVal len As Integer)
+    Declare Sub vmodel Lib "kt3ddll" (ByVal test As String, ByVal len As Integer)
 
     Public Sub New()
         InitializeComponent()

@@ -57,30 +57,30 @@ Public Module mParticleTracking
             If sec.Count < 4 Then Throw New Exception("Incomplete particle tracking input file: " & fin)
 
             ' Tracking information.
-            Dim tk() As String = pt_tokens(sec(2)(0))
-            Dim t_iback As Integer = CInt(pt_val(tk(0)))
-            Dim t_nptp As Integer = CInt(pt_val(tk(1)))
-            Dim t_cond As Double = pt_val(tk(2))
-            Dim t_por As Double = pt_val(tk(3))
-            Dim t_step As Double = pt_val(tk(4))
-            Dim t_nout As Integer = CInt(pt_val(tk(8)))
-            Dim t_maxtime As Double = pt_val(tk(9))
+            Dim tk() As String = ktok(sec(2)(0))
+            Dim t_iback As Integer = CInt(knum(tk(0)))
+            Dim t_nptp As Integer = CInt(knum(tk(1)))
+            Dim t_cond As Double = knum(tk(2))
+            Dim t_por As Double = knum(tk(3))
+            Dim t_step As Double = knum(tk(4))
+            Dim t_nout As Integer = CInt(knum(tk(8)))
+            Dim t_maxtime As Double = knum(tk(9))
             Dim li As Integer = 1
             Dim t_condfile As String = ""
             If t_cond <= 0 Then
                 t_condfile = sec(2)(li)
                 li += 1
             End If
-            tk = pt_tokens(sec(2)(li))
-            Dim t_alpl As Double = pt_val(tk(0))
-            Dim t_alpt As Double = pt_val(tk(1))
-            tk = pt_tokens(sec(2)(li + 1))
-            Dim t_tiny As Double = pt_val(tk(1))
-            Dim t_safety As Double = pt_val(tk(2))
-            Dim t_eps As Double = pt_val(tk(3))
-            Dim t_vsmall As Double = pt_val(tk(4))
+            tk = ktok(sec(2)(li))
+            Dim t_alpl As Double = knum(tk(0))
+            Dim t_alpt As Double = knum(tk(1))
+            tk = ktok(sec(2)(li + 1))
+            Dim t_tiny As Double = knum(tk(1))
+            Dim t_safety As Double = knum(tk(2))
+            Dim t_eps As Double = knum(tk(3))
+            Dim t_vsmall As Double = knum(tk(4))
             Dim t_sinks As Double = 0
-            If tk.Length > 6 Then t_sinks = pt_val(tk(6))
+            If tk.Length > 6 Then t_sinks = knum(tk(6))
             If t_por <= 0 Then Throw New Exception("Porosity must be greater than 0")
             If t_nout < 1 Then t_nout = 1
             ' iback = -1 is forward tracking, 1 backward (the form's "Forward" sets -1, and
@@ -98,13 +98,13 @@ Public Module mParticleTracking
             Dim ngrd As Integer = sec(1).Count
             Dim per(ngrd - 1) As PTPeriod
             For s As Integer = 0 To ngrd - 1
-                tk = pt_tokens(sec(1)(s))
+                tk = ktok(sec(1)(s))
                 Dim k As Integer = 0
                 Dim fgrid As String = pt_name(tk, k)
                 Dim fwell As String = pt_name(tk, k)
                 Dim fsink As String = pt_name(tk, k)
                 Dim p As New PTPeriod
-                p.tend = Math.Min(pt_val(tk(tk.Length - 1)), t_maxtime)
+                p.tend = Math.Min(knum(tk(tk.Length - 1)), t_maxtime)
                 If Not File.Exists(fgrid) Then Throw New Exception("Head grid not found: " & fgrid)
                 Dim hnod As Double
                 Dim h(,) As Double = pt_read_asc(fgrid, p.nx, p.ny, p.xmn, p.ymn, p.dx, p.dy, hnod)
@@ -144,19 +144,19 @@ Public Module mParticleTracking
             Dim ps As List(Of String) = sec(3)
             Dim px As New List(Of Double), py As New List(Of Double)
             Dim released As New List(Of Boolean)
-            Dim regular As Boolean = pt_tokens(ps(0))(0).ToLower() = "space"
+            Dim regular As Boolean = ktok(ps(0))(0).ToLower() = "space"
             Dim gnx, gny As Integer, gsp, gx0, gy0 As Double
             If regular Then
                 Dim gx1, gy1 As Double
                 For Each l As String In ps
-                    tk = pt_tokens(l)
+                    tk = ktok(l)
                     If tk.Length >= 2 Then
                         Select Case tk(0).ToLower()
-                            Case "space" : gsp = pt_val(tk(1))
-                            Case "xmn" : gx0 = pt_val(tk(1))
-                            Case "xmx" : gx1 = pt_val(tk(1))
-                            Case "ymn" : gy0 = pt_val(tk(1))
-                            Case "ymx" : gy1 = pt_val(tk(1))
+                            Case "space" : gsp = knum(tk(1))
+                            Case "xmn" : gx0 = knum(tk(1))
+                            Case "xmx" : gx1 = knum(tk(1))
+                            Case "ymn" : gy0 = knum(tk(1))
+                            Case "ymx" : gy1 = knum(tk(1))
                         End Select
                     End If
                 Next
@@ -184,7 +184,7 @@ Public Module mParticleTracking
                 ' "nparticles n" and then one "x y" line per particle; lines without two numbers
                 ' (an empty row 0 of the caller's array, the mask name) are not particles.
                 For i As Integer = 1 To ps.Count - 1
-                    tk = pt_tokens(ps(i))
+                    tk = ktok(ps(i))
                     Dim x, y As Double
                     If tk.Length >= 2 AndAlso pt_isnum(tk(0), x) AndAlso pt_isnum(tk(1), y) Then
                         px.Add(x) : py.Add(y) : released.Add(True)
@@ -506,10 +506,11 @@ Public Module mParticleTracking
     End Sub
 
     ''' <summary>
-    ''' Reads an ESRI ASCII grid (ENGINE.md 5.1; XLLCORNER/CELLSIZE are accepted too) into
-    ''' a(ix, iy) with iy = 0 the southern row; x0, y0 are the centre of the south-west cell.
+    ''' Reads an ESRI ASCII grid (cell centres or corners, CELLSIZE or DX and DY) into a(ix, iy)
+    ''' with iy = 0 the southern row; x0, y0 are the centre of the south-west cell. The kriging
+    ''' engine reads its external drift grids with it too.
     ''' </summary>
-    Private Function pt_read_asc(ByVal fname As String, ByRef nc As Integer, ByRef nr As Integer, ByRef x0 As Double, ByRef y0 As Double, _
+    Friend Function pt_read_asc(ByVal fname As String, ByRef nc As Integer, ByRef nr As Integer, ByRef x0 As Double, ByRef y0 As Double, _
                                  ByRef dx As Double, ByRef dy As Double, ByRef nodata As Double) As Double(,)
         Dim tok() As String
         Using sr As New StreamReader(fname)
@@ -519,7 +520,7 @@ Public Module mParticleTracking
         Dim xc, yc As Boolean
         dx = 0 : dy = 0 : nodata = Double.NaN
         Do While k < tok.Length - 1 AndAlso Char.IsLetter(tok(k)(0))
-            Dim v As Double = pt_val(tok(k + 1))
+            Dim v As Double = knum(tok(k + 1))
             Select Case tok(k).ToUpper()
                 Case "NCOLS" : nc = CInt(v)
                 Case "NROWS" : nr = CInt(v)
@@ -542,7 +543,7 @@ Public Module mParticleTracking
         Dim a(nc - 1, nr - 1) As Double
         For r As Integer = nr - 1 To 0 Step -1
             For c As Integer = 0 To nc - 1
-                a(c, r) = pt_val(tok(k))
+                a(c, r) = knum(tok(k))
                 k += 1
             Next
         Next
@@ -570,58 +571,30 @@ Public Module mParticleTracking
         Return 0
     End Function
 
-    ''' <summary>
-    ''' Well file (ENGINE.md 3.2): a count line, then "X Y Q Radius DriftTerm R|N Name" per well.
-    ''' "nowells.dat" stands for none.
-    ''' </summary>
+    ' Wells of a well file (see read_wellfile); "nowells.dat" stands for none.
     Private Sub pt_read_wells(ByVal fname As String, ByVal p As PTPeriod)
         If fname = "" OrElse Path.GetFileName(fname).ToLower() = "nowells.dat" Then Exit Sub
         If Not File.Exists(fname) Then Throw New Exception("Well file not found: " & fname)
-        Dim ls As New List(Of String)
-        For Each l As String In File.ReadAllLines(fname)
-            If l.Trim() <> "" Then ls.Add(l)
-        Next
-        Dim n As Integer = 0
-        If ls.Count > 0 Then n = Math.Min(CInt(pt_val(pt_tokens(ls(0))(0))), ls.Count - 1)
+        Dim ws As List(Of String()) = read_wellfile(fname)
+        Dim n As Integer = ws.Count
         If n <= 0 Then Exit Sub
         ReDim p.wx(n - 1), p.wy(n - 1), p.wq(n - 1), p.wr(n - 1), p.wrec(n - 1)
         For i As Integer = 0 To n - 1
-            Dim tk() As String = pt_tokens(ls(i + 1))
-            p.wx(i) = pt_val(tk(0)) : p.wy(i) = pt_val(tk(1)) : p.wq(i) = pt_val(tk(2))
-            If tk.Length > 3 Then p.wr(i) = pt_val(tk(3))
+            Dim tk() As String = ws(i)
+            p.wx(i) = knum(tk(0)) : p.wy(i) = knum(tk(1)) : p.wq(i) = knum(tk(2))
+            If tk.Length > 3 Then p.wr(i) = knum(tk(3))
             p.wrec(i) = tk.Length > 5 AndAlso tk(5).ToUpper() = "R"
         Next
     End Sub
 
-    ''' <summary>
-    ''' Line-sink file (ENGINE.md 3.2): a line count, then per line "n DriftTerm" and n vertex lines
-    ''' "X Y HeadOrFlux LineID". "nosinks.dat" stands for none.
-    ''' </summary>
+    ' Segments of a line-sink file (see read_sinkfile); "nosinks.dat" stands for none.
     Private Sub pt_read_sinks(ByVal fname As String, ByVal p As PTPeriod)
         If fname = "" OrElse Path.GetFileName(fname).ToLower() = "nosinks.dat" Then Exit Sub
         If Not File.Exists(fname) Then Throw New Exception("Line sink file not found: " & fname)
-        Dim ls As New List(Of String)
-        For Each l As String In File.ReadAllLines(fname)
-            If l.Trim() <> "" Then ls.Add(l)
-        Next
-        Dim sx1, sy1, sx2, sy2 As New List(Of Double)
-        Dim k As Integer = 1
-        Dim nl As Integer = CInt(pt_val(pt_tokens(ls(0))(0)))
-        For m As Integer = 1 To nl
-            Dim nv As Integer = CInt(pt_val(pt_tokens(ls(k))(0)))
-            k += 1
-            For v As Integer = 0 To nv - 1
-                Dim tk() As String = pt_tokens(ls(k + v))
-                If v > 0 Then
-                    Dim tp0() As String = pt_tokens(ls(k + v - 1))
-                    sx1.Add(pt_val(tp0(0))) : sy1.Add(pt_val(tp0(1)))
-                    sx2.Add(pt_val(tk(0))) : sy2.Add(pt_val(tk(1)))
-                End If
-            Next
-            k += nv
-        Next
-        If sx1.Count = 0 Then Exit Sub
-        p.sx1 = sx1.ToArray() : p.sy1 = sy1.ToArray() : p.sx2 = sx2.ToArray() : p.sy2 = sy2.ToArray()
+        Dim sg As List(Of Double()) = read_sinkfile(fname)
+        If sg.Count = 0 Then Exit Sub
+        p.sx1 = sg.Select(Function(g) g(0)).ToArray() : p.sy1 = sg.Select(Function(g) g(1)).ToArray()
+        p.sx2 = sg.Select(Function(g) g(2)).ToArray() : p.sy2 = sg.Select(Function(g) g(3)).ToArray()
     End Sub
 
     ' A file name from tokens(k...) of a grid line; names with spaces are joined up to the first
@@ -638,18 +611,6 @@ Public Module mParticleTracking
         s = tk(k)
         k += 1
         Return s
-    End Function
-
-    Private Function pt_tokens(ByVal l As String) As String()
-        Return l.Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
-    End Function
-
-    ' Numbers in the input files: the grids carry "." decimals, the files the form writes use the
-    ' current culture.
-    Private Function pt_val(ByVal s As String) As Double
-        Dim v As Double
-        If Double.TryParse(s, NumberStyles.Float, CultureInfo.InvariantCulture, v) Then Return v
-        Return CDbl(s)
     End Function
 
     Private Function pt_isnum(ByVal s As String, ByRef v As Double) As Boolean

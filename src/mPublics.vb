@@ -1,4 +1,3 @@
-Imports System.Drawing
 ''' <summary>
 ''' Globals shared by the plug-in, its forms and its modules.
 ''' </summary>
