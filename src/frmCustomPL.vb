@@ -73,6 +73,7 @@ Public Class frmCustomPL
         MeasuringCurrently = True
         PolyX = New System.Collections.ArrayList
         PolyY = New ArrayList
+        m_start = False
         g_MW.View.Draw.ClearDrawing(m_hDraw)
         g_MW.View.CursorMode = tkCursorMode.cmSelection
         PM1.SelectedIndex = 0

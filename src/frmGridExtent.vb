@@ -52,6 +52,7 @@ Public Class frmGridExtent
         mPublics.MeasuringCurrently = True
         mPublics.PolyX = New ArrayList
         mPublics.PolyY = New ArrayList
+        mPublics.m_start = False
 
         mPublics.g_MW.View.Draw.ClearDrawing(mPublics.m_hDraw)
         mPublics.g_MW.View.CursorMode = MapWinGIS.tkCursorMode.cmSelection

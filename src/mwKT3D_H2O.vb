@@ -265,18 +265,44 @@ Public Class mwKT3D_H2O
 
     End Sub
 
+    ' While a shape is started (m_start), the moves draw it so far: the grid extent and the custom
+    ' rectangle from the start point to the pointer, the regular polygon round the start point.
     Public Sub MapMouseMove(ByVal ScreenX As Integer, ByVal ScreenY As Integer, ByRef Handled As Boolean) Implements MapWindow.Interfaces.IPlugin.MapMouseMove
         Dim xxd, yyd As Double
+        If m_start And m_GetGridExtend Then
+            draw_Rectangle(ScreenX, ScreenY, MeasuringStartX, MeasuringStartY)
+            RectangleDrawPreviousSegments()
+        ElseIf m_start And m_customPL Then
+            Select Case mPL.PM1.SelectedPanel.Name
+                Case "MP_Polyline" : PolylineDrawPreviousSegments()
+                Case "MP_Polygon" : PolygoneDrawPreviousSegments()
+                Case "MP_RegPolygon" : draw_RegPolygon(ScreenX, ScreenY, MeasuringStartX, MeasuringStartY) : PolygoneDrawPreviousSegments()
+                Case "MP_Rectangle" : draw_Rectangle(ScreenX, ScreenY, MeasuringStartX, MeasuringStartY) : PolygoneDrawPreviousSegments()
+            End Select
+        End If
         If mKT3D Is Nothing OrElse mKT3D.IsDisposed Then Exit Sub
         g_MW.View.PixelToProj(ScreenX, ScreenY, xxd, yyd)
         mKT3D.show_Z(xxd, yyd)
     End Sub
 
-    ' A bound line runs from the mouse-down point to the mouse-up point.
+    ' A bound line runs from the mouse-down point to the mouse-up point. A left click starts a grid
+    ' extent or a custom shape when none is started and, on the polyline and polygon pages, adds a
+    ' vertex. MapMouseDown ends the shape at a right-click; the grid extent at any press, so a left
+    ' one starts the next extent at its release and a right-click keeps the one drawn.
     Public Sub MapMouseUp(ByVal Button As Integer, ByVal Shift As Integer, ByVal x As Integer, ByVal y As Integer, ByRef Handled As Boolean) Implements MapWindow.Interfaces.IPlugin.MapMouseUp
         If m_GetBoundLine = True And g_MW.View.CursorMode = tkCursorMode.cmSelection Then
             MeasuringScreenPointFinish = New System.Drawing.Point(x, y)
             DrawBoundLines()
+        ElseIf Button = 1 And g_MW.View.CursorMode = tkCursorMode.cmSelection And (m_GetGridExtend Or m_customPL AndAlso mPL.PM1.SelectedPanel.Name <> "MP_Select") Then
+            If Not m_start Then
+                m_start = True
+                MeasuringStartX = x
+                MeasuringStartY = y
+            End If
+            If m_customPL AndAlso (mPL.PM1.SelectedPanel.Name = "MP_Polyline" Or mPL.PM1.SelectedPanel.Name = "MP_Polygon") Then
+                PolyX.Add(x)
+                PolyY.Add(y)
+            End If
         End If
     End Sub
 
