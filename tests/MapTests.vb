@@ -57,11 +57,21 @@ Public Class MapTests
         Return {x, y}
     End Function
 
+    ' The host's map panel gets the mouse events evs ("Down Up", "Move") of button b at the map
+    ' point (x, y), as from the user's mouse.
+    Private Shared Sub Mouse(ByVal evs As String, ByVal b As MouseButtons, ByVal x As Double, ByVal y As Double)
+        Dim p = Pixel(x, y)
+        For Each ev As String In evs.Split(" "c)
+            GetType(Control).GetMethod("OnMouse" & ev, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Host.Main.Controls("pnlMap"), {New MouseEventArgs(b, 1, p.X, p.Y, 0)})
+        Next
+    End Sub
+
     ' J12: the grid extent button hides the main window and shows frmGridExtent with the current
-    ' extent outlined on the map and in its boxes; the extent typed there goes back to the main
-    ' window on OK, with the cell sizes for its nodes.
+    ' extent outlined on the map and in its boxes; on the map a left click starts a rectangle, the
+    ' moves draw it and put its corners in the boxes, a right-click ends it (later moves leave the
+    ' boxes); OK writes the extent to the main window, with the cell sizes for its nodes.
     <Fact>
-    Public Sub GridExtentShownAndWrittenBack()
+    Public Sub GridExtentDrawnOnMapAndWrittenBack()
         Dim f = NewProject("ge")
         WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
         UI.Run(Sub()
@@ -72,12 +82,77 @@ Public Class MapTests
                    Assert.False(f.Visible)
                    Assert.Equal(0, CDbl(ge.tb_left.Text), 6) : Assert.Equal(1000, CDbl(ge.tb_right.Text), 6)
                    Assert.Equal(0, CDbl(ge.tb_bot.Text), 6) : Assert.Equal(1000, CDbl(ge.tb_top.Text), 6)
-                   Dim p = Pixel(500, 500)
-                   Host.Main.Plugin.MapMouseDown(1, 0, p.X, p.Y, False)
-                   ge.tb_left.Text = "100" : ge.tb_right.Text = "900" : ge.tb_bot.Text = "200" : ge.tb_top.Text = "800"
+                   Mouse("Down Up", MouseButtons.Left, 100, 800)
+                   Mouse("Move", MouseButtons.None, 900, 200)
+                   Mouse("Down Up", MouseButtons.Right, 900, 200)
+                   Mouse("Move", MouseButtons.None, 500, 500)
+                   Dim a = MapXY(Pixel(100, 800)), b = MapXY(Pixel(900, 200))
+                   Dim t = {ge.tb_left.Text, ge.tb_right.Text, ge.tb_bot.Text, ge.tb_top.Text}
+                   Dim e = {a(0), b(0), b(1), a(1)}
+                   For i = 0 To 3 : Assert.Equal(e(i), CDbl(t(i)), 6) : Next
                    ge.btn_OK.PerformClick()
                    Assert.True(f.Visible)
-                   Assert.Equal({"100", "900", "200", "800", "16", "12"}, {f.tb_xmn.Text, f.tb_xmx.Text, f.tb_ymn.Text, f.tb_ymx.Text, f.tb_xsiz.Text, f.tb_ysiz.Text})
+                   Assert.Equal(t, {f.tb_xmn.Text, f.tb_xmx.Text, f.tb_ymn.Text, f.tb_ymx.Text})
+                   Assert.Equal((b(0) - a(0)) / 50, CDbl(f.tb_xsiz.Text), 6) : Assert.Equal((a(1) - b(1)) / 50, CDbl(f.tb_ysiz.Text), 6)
+               End Sub)
+    End Sub
+
+    ' J27: custom start locations drawn on the map (frmCustomPL): a left click starts a shape, a
+    ' right-click ends it. Polyline: three left clicks and a right-click give 3 segments, and with
+    ' 1 particle per segment Add keeps the 4 vertices and the 3 midpoints. Polygon: the same clicks
+    ' give its 4 vertices. Regular polygon (3 sides): a left click at the centre and a move give
+    ' the vertices round it through the pointer. Rectangle: a left click at one corner and a move
+    ' to the other give its 4 corners.
+    <Fact>
+    Public Sub CustomShapesDrawnOnMap()
+        Dim f = NewProject("cs")
+        WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   f.cb_partloc_type.SelectedIndex = 2
+                   Dim pl = mPublics.mPL
+                   Dim pts = {({200.0, 200.0}), ({200.0, 800.0}), ({800.0, 800.0}), ({800.0, 200.0})}
+                   Dim v = pts.Select(Function(p) MapXY(Pixel(p(0), p(1)))).ToArray()
+                   Dim clicks = Sub()
+                                    For i = 0 To 3
+                                        Mouse("Down Up", If(i < 3, MouseButtons.Left, MouseButtons.Right), pts(i)(0), pts(i)(1))
+                                    Next
+                                End Sub
+                   ' the vertices of the shape ended last are the map points p
+                   Dim vertices = Sub(p As Double()())
+                                      Assert.Equal(p.Length, mPublics.m_polyline_points)
+                                      For i = 0 To p.Length - 1
+                                          Assert.Equal(p(i)(0), mPublics.m_polyline(i, 0), 6) : Assert.Equal(p(i)(1), mPublics.m_polyline(i, 1), 6)
+                                      Next
+                                  End Sub
+                   clicks()
+                   Assert.Equal("3", pl.tb_segm.Text)
+                   pl.tb_pps.Text = "1"
+                   pl.btn_add.PerformClick()
+                   Assert.Equal(6, mPublics.all_part.GetUpperBound(1))
+                   For k = 0 To 6
+                       Dim a = v(k \ 2), b = v((k + 1) \ 2)
+                       Assert.Equal((a(0) + b(0)) / 2, mPublics.all_part(0, k), 6) : Assert.Equal((a(1) + b(1)) / 2, mPublics.all_part(1, k), 6)
+                   Next
+
+                   pl.TSBtn_polygon.PerformClick()
+                   clicks()
+                   vertices(v)
+
+                   pl.TSBtn_RegPolygon.PerformClick()
+                   Mouse("Down Up", MouseButtons.Left, 500, 500)
+                   Mouse("Move", MouseButtons.None, 700, 500)
+                   Mouse("Down Up", MouseButtons.Right, 700, 500)
+                   Dim c = MapXY(Pixel(500, 500)), r = MapXY(Pixel(700, 500))
+                   Dim t = {0, 240, 120}.Select(Function(d) New Double() {c(0) + (r(0) - c(0)) * Math.Cos(d * Math.PI / 180), c(1) + (r(0) - c(0)) * Math.Sin(d * Math.PI / 180)})
+                   vertices(t.ToArray())
+
+                   pl.TSBtn_Rectangle.PerformClick()
+                   Mouse("Down Up", MouseButtons.Left, 300, 700)
+                   Mouse("Move", MouseButtons.None, 600, 200)
+                   Mouse("Down Up", MouseButtons.Right, 600, 200)
+                   Dim g = MapXY(Pixel(300, 700)), h = MapXY(Pixel(600, 200))
+                   vertices({g, ({h(0), g(1)}), h, ({g(0), h(1)})})
                End Sub)
     End Sub
 
