@@ -132,7 +132,7 @@ Public Class frmContour
                     Return False
                 End If
             Else
-                ReDim dblArr(n)
+                ReDim dblArr(n - 1)
                 For i = 0 To n - 1
                     dblArr(i) = CDbl(tb_min.Text) + CDbl(Interval_box.Text) * i
                 Next

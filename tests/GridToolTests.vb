@@ -132,7 +132,8 @@ Public Class GridToolTests
     End Function
 #End Region
 
-    ' J39: Plot > Contours on a grid whose value is its x coordinate: the 25 line is x = 25.
+    ' J39: Plot > Contours on a grid whose value is its x coordinate: the 25 line is x = 25; levels
+    ' from 20 to 100 by 40 on a grid of -10 to 110 give those three lines and no other.
     <Fact>
     Public Sub J39_ContoursOfAGrid()
         Dim dir As String = Nothing
@@ -162,6 +163,22 @@ Public Class GridToolTests
         sf.Close()
         Assert.True(File.Exists(Path.ChangeExtension(shp, ".xshp")))
         Assert.True(HasLayer(shp))
+
+        Dim grd2 = Path.Combine(dir, "i.asc"), shp2 = Path.Combine(dir, "i_contour.shp")
+        WriteAsc(grd2, 0, 0, 10, "-10 30 70 110", "-10 30 70 110", "-10 30 70 110")
+        a = Answers(FileAns(grd2), FileAns(shp2),
+                    Dlg("frmContour", Sub(c)
+                                          Dim fc = DirectCast(c, frmContour)
+                                          fc.rdCI.Checked = True
+                                          fc.tb_min.Text = "20" : fc.tb_max.Text = "100" : fc.Interval_box.Text = "40"
+                                          fc.Button2.PerformClick()
+                                      End Sub),
+                    Box(DialogResult.OK))
+        UI.Run(Sub() f.TSM_Contours.PerformClick())
+        a.Finish()
+        sf = ReadShp(shp2, MapWinGIS.ShpfileType.SHP_POLYLINE)
+        Assert.Equal({20.0, 60.0, 100.0}, Enumerable.Range(0, sf.NumShapes).Select(Function(k) CDbl(sf.CellValue(FieldIndex(sf, "ELEV"), k))).OrderBy(Function(v) v))
+        sf.Close()
     End Sub
 
     ' J40: Plot > Well Drift, ADD Wells, Line Drift, Pond Drift, Kriged Nodes and Color Flood.
