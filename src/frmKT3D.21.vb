@@ -79,7 +79,7 @@ Partial Public Class frmKT3D
 		For a = 0 To max - 1
 			shape = New MapWinGIS.Shape
 			shape.ShapeType = MapWinGIS.ShpfileType.SHP_POLYGON
-			For b = 0 To array.GetUpperBound(1) - 1 'loop through number of rows
+			For b = 0 To array.GetUpperBound(1) 'loop through number of rows
 				' Row tol (3) holds the pond id, and it is also written to PondID. Every row whose
 				' id equals arr(a) becomes one vertex of polygon a, in row order.
 				If array(tol, b) = arr(a) Then

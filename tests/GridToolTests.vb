@@ -181,7 +181,8 @@ Public Class GridToolTests
         sf.Close()
     End Sub
 
-    ' J40: Plot > Well Drift, ADD Wells, Line Drift, Pond Drift, Kriged Nodes and Color Flood.
+    ' J40: Plot > Well Drift, ADD Wells, Line Drift, Pond Drift, Irregular Ponds, Kriged Nodes and
+    ' Color Flood.
     <Fact>
     Public Sub J40_DriftFeaturesNodesAndFlood()
         Dim dir As String = Nothing
@@ -193,10 +194,13 @@ Public Class GridToolTests
                    theiswelldata = New Object(,) {{True}, {150.0}, {250.0}, {-100.0}, {"A1"}, {"R"}, {"Extraction"}}
                    Linedriftdata = New Object(,) {{True, True, True}, {0.0, 50.0, 100.0}, {10.0, 10.0, 60.0}, {"L1", "L1", "L1"}, {1, 1, 1}, {"H", "H", "H"}}
                    Ponddriftdata = New Object(,) {{True}, {500.0}, {600.0}, {"P1"}, {1}, {2.5}, {40.0}}
+                   ' two outlines, of 4 and 3 vertices (rows: selected, x, y, pond id, drift, strength)
+                   IRRPonddriftdata = New Object(,) {{True, True, True, True, True, True, True}, {0.0, 10.0, 10.0, 0.0, 50.0, 60.0, 55.0},
+                                                     {0.0, 0.0, 10.0, 10.0, 0.0, 0.0, 9.0}, {1, 1, 1, 1, 2, 2, 2}, {1, 1, 1, 1, 1, 1, 1}, {2.0, 2.0, 2.0, 2.0, 3.0, 3.0, 3.0}}
                    f.TSM_Plot.PerformClick()
                End Sub)
         For Each item In {Tuple.Create(f.TSM_WellDrif, "_WD"), Tuple.Create(f.tsm_Addwells, "_AW"), Tuple.Create(f.TSM_LineDriftData, "_LD"),
-                          Tuple.Create(f.TSM_PondDriftData, "_PD"), Tuple.Create(f.TSM_KrigedNod, "-kriged_points")}
+                          Tuple.Create(f.TSM_PondDriftData, "_PD"), Tuple.Create(f.TSM_IRRPondDriftData, "_IRRP"), Tuple.Create(f.TSM_KrigedNod, "-kriged_points")}
             Dim a = Answers(FileAns(p & item.Item2 & ".shp"))
             UI.Run(Sub()
                        ' as kriging leaves them: a 3 x 2 grid, iy = 0 the southern row
@@ -233,6 +237,10 @@ Public Class GridToolTests
         Assert.Equal(640.0, sf.Shape(0).Point(25).y, 6)
         Assert.Equal(40.0, CDbl(sf.CellValue(FieldIndex(sf, "Radius"), 0)))
         sf.Close()
+        sf = ReadShp(p & "_IRRP.shp", MapWinGIS.ShpfileType.SHP_POLYGON)
+        Assert.Equal({4, 3}, {sf.Shape(0).numPoints, sf.Shape(1).numPoints})
+        Assert.Equal(55.0, sf.Shape(1).Point(2).x)
+        sf.Close()
         sf = ReadShp(p & "-kriged_points.shp", MapWinGIS.ShpfileType.SHP_POINT)
         Assert.Equal(6, sf.NumShapes)
         For k = 0 To 5
@@ -240,7 +248,7 @@ Public Class GridToolTests
             Assert.Equal(pt.x / 10 + 1 + 3 * pt.y / 10, CDbl(sf.CellValue(FieldIndex(sf, "KrigVal"), k)))
         Next
         sf.Close()
-        For Each s In {"_WD", "_AW", "_LD", "_PD", "-kriged_points"}
+        For Each s In {"_WD", "_AW", "_LD", "_PD", "_IRRP", "-kriged_points"}
             Assert.True(HasLayer(p & s & ".shp"), s)
         Next
         Assert.True(HasLayer(Path.Combine(dir, "h.asc")))
