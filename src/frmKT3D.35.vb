@@ -461,6 +461,14 @@ Start:
                 If msg <> "OK                                                                                            " Then MsgBox(Trim(msg)) : GoTo Start
 
                 Dim ll, mm As Integer
+                ' The file gives the rows north first; the writer takes iy = 0 as the southern row.
+                For ll = 0 To r - 1
+                    For mm = 0 To i \ 2 - 1
+                        Dim v As Double = grid(ll, mm, 0)
+                        grid(ll, mm, 0) = grid(ll, i - mm - 1, 0)
+                        grid(ll, i - mm - 1, 0) = v
+                    Next
+                Next
 
                 ' x and y hold r - 1 and i - 1 copies of the spacing values read back into xmin
                 ' and ymin. The non-stochastic branch fills the same arguments with xsiz and ysiz.

@@ -396,6 +396,30 @@ Public Class GridToolTests
         Next
     End Sub
 
+    ' J45, multi-event: File > Export .kbf of an .xpars project writes each selected event's grid
+    ' north row first, as the single-event export does.
+    <Fact>
+    Public Sub J45_ExportEventGrids()
+        Dim f = NewProjectFromData("j45m", ".xpars", {"X,Y,Head,Well,Date", "0,0,1,A,2020-01-15", "20,10,2,A,2020-06-15"})
+        Dim out = Path.Combine(Host.Folder, "ev.kbf")
+        WriteGrid("j45m_15-Jan-2020.asc", Function(x, y) x + 10 * y, 3, 2, 10)
+        WriteGrid("j45m_15-Jun-2020.asc", Function(x, y) 2 * x + 10 * y, 3, 2, 10)
+        Dim a = Answers(FileAns(out), Dlg("frmEvOpt", Sub(d)
+                                                           Dim e = DirectCast(d, frmEvOpt)
+                                                           WhenReady(Function() Not e.DGV_grdfiles.AllowUserToAddRows,
+                                                                     Sub()
+                                                                         e.DGV_grdfiles.SelectAll()
+                                                                         e.btn_OK.PerformClick()
+                                                                     End Sub)
+                                                       End Sub))
+        UI.Run(Sub() f.BinaryFileTSM.PerformClick())
+        a.Finish()
+        Dim days() As Integer = Nothing
+        Dim v = ReadPbf(out, days)
+        Assert.Equal(2, days.Length)
+        Assert.Equal({100.0, 20.0, 140.0, 0.0}, {v(0, 0, 0), v(2, 1, 0), v(2, 0, 1), v(0, 1, 1)})   ' NW, SE of the first; NE, SW of the second
+    End Sub
+
     ' J46: two one-slice .kbf files combined into a new two-slice file.
     <Fact>
     Public Sub J46_CombineBinaryFiles()
