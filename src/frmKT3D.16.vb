@@ -222,25 +222,21 @@ Partial Public Class frmKT3D
 
 
         'get the new xparfile 'make one up
-        If Len(parfl_loc) > 0 Then
-            xparfile = parfl_loc
-            ' xparfile is already replaced here, even if the extension check below rejects it.
-            parfile = Path.ChangeExtension(xparfile, "par")
-        Else
-            Return False
-        End If
+        If Len(parfl_loc) = 0 Then Return False
 
         'not stochastic
-        If Path.GetExtension(xparfile) = ".xpar" Then
+        If Path.GetExtension(parfl_loc) = ".xpar" Then
             stochastic = False
             cb_PTType.Enabled = False
-        ElseIf Path.GetExtension(xparfile) = ".xpars" Then
+        ElseIf Path.GetExtension(parfl_loc) = ".xpars" Then
             stochastic = True
             cb_PTType.Enabled = True
         Else
             MsgBox("Bad File extension", MsgBoxStyle.Critical)
             Return False
         End If
+        xparfile = parfl_loc
+        parfile = Path.ChangeExtension(xparfile, "par")
 
         'organize the pt btns
         set_PT_options()

@@ -39,7 +39,8 @@ Friend Module ProjSteps
 End Module
 
 Public Class ProjectTests
-    ' J03: File > New writes the single-event project file and names its data and output files.
+    ' J03: File > New writes the single-event project file and names its data and output files; a
+    ' second New with a refused name (oops.txt) leaves the open project's names as they were.
     <Fact>
     Public Sub NewProjectWritesXpar()
         Dim f = FileNew("j03")
@@ -50,6 +51,11 @@ Public Class ProjectTests
         Assert.Equal("j03.in", KT3D_H2O.datafl)
         Assert.Equal("j03.out", KT3D_H2O.outfl)
         UI.Run(Sub() Assert.Contains("j03", f.lbl_kt3d.Text))
+        Dim box = AnswerText()
+        UI.Answer("Enter name of KT3D Parameter File", ChooseFile(Path.GetFullPath("oops.txt")))
+        UI.Run(Sub() f.mnu_New.PerformClick())
+        Assert.Equal({"Bad File extension"}, box)
+        Assert.Equal({Path.GetFullPath("j03.xpar"), Path.GetFullPath("j03.par")}, {KT3D_H2O.xparfile, KT3D_H2O.parfile})
     End Sub
 
     ' J04: File > Open reads a project back into the globals and the form.
