@@ -264,7 +264,10 @@ Partial Public Class frmKT3D
             ' The text parameter path sits beside the project, e.g. site.xpar gives site.par.
             parfile = Path.ChangeExtension(xparfile, "par")
 
+            ' Filling the sheet sets Min and Max data to the row count; the project's values stay.
+            Dim nd() As Integer = {ndmin, ndmax}
             popul_dgv_w_header(marray)
+            ndmin = nd(0) : ndmax = nd(1)
             set_PT_options()
 
             refresh_form()

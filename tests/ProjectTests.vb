@@ -58,20 +58,28 @@ Public Class ProjectTests
         Assert.Equal({Path.GetFullPath("j03.xpar"), Path.GetFullPath("j03.par")}, {KT3D_H2O.xparfile, KT3D_H2O.parfile})
     End Sub
 
-    ' J04: File > Open reads a project back into the globals and the form.
+    ' J04: File > Open reads a project back into the globals and the form; Min and Max data as
+    ' saved (3 and 6), not the number of data rows (7).
     <Fact>
     Public Sub OpenProjectFillsForm()
         Dim f = FileNew("j04")
+        LoadData(f, WriteFile("d.txt", {"X,Y,Head,Name"}.Concat(Enumerable.Range(1, 7).Select(Function(i) i & "," & 2 * i & ",1,W" & i)).ToArray()))
+        UI.Run(Sub()
+                   f.ndmin_box.Text = "3"
+                   f.ndmax_box.Text = "6"
+               End Sub)
+        UI.Answer("DialogForm", ChooseFile(Path.GetFullPath("j04b.xpar")))
+        UI.Run(Sub() f.mnu_Save.PerformClick())
         Dim x As New XmlDocument
-        x.Load("j04.xpar")
+        x.Load("j04b.xpar")
         x.SelectSingleNode("//X_Grid_Def").Attributes("nx").Value = "33"
-        x.Save("j04.xpar")
+        x.Save("j04b.xpar")
         UI.Run(Sub() f.nx_box.Text = "5")
-        UI.Answer("Select the PARAMETER File", ChooseFile(Path.GetFullPath("j04.xpar")))
+        UI.Answer("Select the PARAMETER File", ChooseFile(Path.GetFullPath("j04b.xpar")))
         UI.Run(Sub() f.mnu_Open.PerformClick())
-        Assert.Equal(33, KT3D_H2O.nx)
-        UI.Run(Sub() Assert.Equal("33", f.nx_box.Text))
-        Assert.EndsWith("j04.par", KT3D_H2O.parfile)
+        Assert.Equal({33, 3, 6}, {KT3D_H2O.nx, KT3D_H2O.ndmin, KT3D_H2O.ndmax})
+        UI.Run(Sub() Assert.Equal({"33", "3", "6"}, {f.nx_box.Text, f.ndmin_box.Text, f.ndmax_box.Text}))
+        Assert.EndsWith("j04b.par", KT3D_H2O.parfile)
     End Sub
 
     ' J05: File > Save as .xpars switches to the multi-event mode and writes the edited boxes.
