@@ -566,6 +566,7 @@ Partial Public Class frmKT3D
     End Sub
 
     Private Sub btn_updgrd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_updgrd.Click
+        If marray Is Nothing Then Exit Sub
         setgrid()
         refresh_form()
     End Sub

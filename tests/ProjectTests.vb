@@ -170,7 +170,8 @@ Public Class ProjectTests
         UI.Run(Sub() Assert.Equal("201", CStr(f.DGV_excel.Rows(1).Cells(2).Value)))
     End Sub
 
-    ' J10: a non-numeric grid box gets the code's message; the grid boxes keep each other consistent.
+    ' J10: a non-numeric grid box gets the code's message; the grid boxes keep each other consistent;
+    ' "Update grid" with no data leaves them as they are.
     <Fact>
     Public Sub GridBoxesValidateAndAgree()
         Dim f = FileNew("j10")
@@ -188,6 +189,8 @@ Public Class ProjectTests
                    f.tb_xsiz.Focus()
                    f.tb_xsiz.Text = "50"
                    Assert.Equal("21", f.nx_box.Text)
+                   f.btn_updgrd.PerformClick()
+                   Assert.Equal({"0", "1000", "50"}, {f.tb_xmn.Text, f.tb_xmx.Text, f.tb_xsiz.Text})
                End Sub)
     End Sub
 
