@@ -281,31 +281,7 @@ Partial Public Class frmKT3D
             Label90.Text = "<<"
             Label91.Text = "<<"
             showdata = True
-
-            ' The data panel and particle panel alternate through showeddata. Tab 0 shows the data
-            ' panel, tab 4 the particle panel, and the header radio follows the matching header
-            ' flag.
-            If showeddata = False And PM_Tabs.SelectedIndex = 0 Then
-                If header_exists = False Then
-                    rb_noheader.Checked = True
-                Else
-                    rb_header.Checked = True
-                End If
-
-                PM1.SelectedIndex = pnl_Index("pnl_kt3D_data", PM1)
-                showeddata = True
-
-            End If
-            If showeddata = True And PM_Tabs.SelectedIndex = 4 Then
-                If pheader_exists = False Then
-                    rb_noheader.Checked = True
-                Else
-                    rb_header.Checked = True
-                End If
-                PM1.SelectedIndex = pnl_Index("pnl_PT", PM1)
-                showeddata = False
-
-            End If
+            show_sheet()
 
         Else
             If SmallFonts() = True Then
@@ -320,6 +296,36 @@ Partial Public Class frmKT3D
             showdata = False
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' While the data sheet is shown it follows the panel. The data panel and particle panel
+    ''' alternate through showeddata. Tab 0 shows the data panel, tab 4 the particle panel, and the
+    ''' header radio follows the matching header flag.
+    ''' </summary>
+    Sub show_sheet() Handles PM_Tabs.SelectedIndexChanged
+        If showdata = False Then Exit Sub
+        If showeddata = False And PM_Tabs.SelectedIndex = 0 Then
+            If header_exists = False Then
+                rb_noheader.Checked = True
+            Else
+                rb_header.Checked = True
+            End If
+
+            PM1.SelectedIndex = pnl_Index("pnl_kt3D_data", PM1)
+            showeddata = True
+
+        End If
+        If showeddata = True And PM_Tabs.SelectedIndex = 4 Then
+            If pheader_exists = False Then
+                rb_noheader.Checked = True
+            Else
+                rb_header.Checked = True
+            End If
+            PM1.SelectedIndex = pnl_Index("pnl_PT", PM1)
+            showeddata = False
+
+        End If
     End Sub
 
     Private Sub frmKT3D_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed

@@ -12,6 +12,21 @@ Public Class StartTests
                    Next
                End Sub)
     End Sub
+
+    ' The data sheet (open after File > New, on the Grid panel) follows the panel: the particle
+    ' table with the Tracking panel, the data table again with the Grid panel.
+    <Fact>
+    Public Sub DataSheetFollowsPanel()
+        Dim f As KT3D_H2O.frmKT3D = Host.FileNew("sheet")
+        UI.Run(Sub()
+                   Assert.True(KT3D_H2O.showdata)
+                   For Each p In {Tuple.Create("pnl_partrack", "pnl_PT", CBool(KT3D_H2O.pheader_exists)), Tuple.Create("pnl_grid", "pnl_kt3D_data", KT3D_H2O.header_exists)}
+                       f.click_tab(p.Item1)
+                       Assert.Equal(p.Item2, f.PM1.SelectedPanel.Name)
+                       Assert.Equal(p.Item3, f.rb_header.Checked)
+                   Next
+               End Sub)
+    End Sub
 End Class
 
 Public Class StartLayerTests

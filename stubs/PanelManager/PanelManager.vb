@@ -1,6 +1,7 @@
 ' Stand-in for the PanelManager.Controls library (tab-less panel switcher control).
 ' Only the members KT3D_H2O uses: a PanelManager holds ManagedPanels (added with Controls.Add)
-' and shows one of them at a time, chosen by SelectedIndex or SelectedPanel.
+' and shows one of them at a time, chosen by SelectedIndex or SelectedPanel; a change of the
+' choice raises SelectedIndexChanged.
 Namespace Controls
 
     Public Class PanelManager
@@ -8,6 +9,8 @@ Namespace Controls
 
         Private m_panels As New ManagedPanelCollection
         Private m_index As Integer = -1
+
+        Public Event SelectedIndexChanged As EventHandler
 
         Public ReadOnly Property ManagedPanels() As ManagedPanelCollection
             Get
@@ -20,8 +23,10 @@ Namespace Controls
                 Return m_index
             End Get
             Set(ByVal value As Integer)
+                Dim changed As Boolean = value <> m_index
                 m_index = value
                 ShowSelected()
+                If changed Then RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
