@@ -132,7 +132,8 @@ Public Class GridToolTests
     End Function
 #End Region
 
-    ' J39: Plot > Contours on a grid whose value is its x coordinate: the 25 line is x = 25.
+    ' J39: Plot > Contours on a grid whose value is its x coordinate: the 25 line is x = 25; levels
+    ' from 20 to 100 by 40 on a grid of -10 to 110 give those three lines and no other.
     <Fact>
     Public Sub J39_ContoursOfAGrid()
         Dim dir As String = Nothing
@@ -162,9 +163,26 @@ Public Class GridToolTests
         sf.Close()
         Assert.True(File.Exists(Path.ChangeExtension(shp, ".xshp")))
         Assert.True(HasLayer(shp))
+
+        Dim grd2 = Path.Combine(dir, "i.asc"), shp2 = Path.Combine(dir, "i_contour.shp")
+        WriteAsc(grd2, 0, 0, 10, "-10 30 70 110", "-10 30 70 110", "-10 30 70 110")
+        a = Answers(FileAns(grd2), FileAns(shp2),
+                    Dlg("frmContour", Sub(c)
+                                          Dim fc = DirectCast(c, frmContour)
+                                          fc.rdCI.Checked = True
+                                          fc.tb_min.Text = "20" : fc.tb_max.Text = "100" : fc.Interval_box.Text = "40"
+                                          fc.Button2.PerformClick()
+                                      End Sub),
+                    Box(DialogResult.OK))
+        UI.Run(Sub() f.TSM_Contours.PerformClick())
+        a.Finish()
+        sf = ReadShp(shp2, MapWinGIS.ShpfileType.SHP_POLYLINE)
+        Assert.Equal({20.0, 60.0, 100.0}, Enumerable.Range(0, sf.NumShapes).Select(Function(k) CDbl(sf.CellValue(FieldIndex(sf, "ELEV"), k))).OrderBy(Function(v) v))
+        sf.Close()
     End Sub
 
-    ' J40: Plot > Well Drift, ADD Wells, Line Drift, Pond Drift, Kriged Nodes and Color Flood.
+    ' J40: Plot > Well Drift, ADD Wells, Line Drift, Pond Drift, Irregular Ponds, Kriged Nodes and
+    ' Color Flood.
     <Fact>
     Public Sub J40_DriftFeaturesNodesAndFlood()
         Dim dir As String = Nothing
@@ -176,10 +194,13 @@ Public Class GridToolTests
                    theiswelldata = New Object(,) {{True}, {150.0}, {250.0}, {-100.0}, {"A1"}, {"R"}, {"Extraction"}}
                    Linedriftdata = New Object(,) {{True, True, True}, {0.0, 50.0, 100.0}, {10.0, 10.0, 60.0}, {"L1", "L1", "L1"}, {1, 1, 1}, {"H", "H", "H"}}
                    Ponddriftdata = New Object(,) {{True}, {500.0}, {600.0}, {"P1"}, {1}, {2.5}, {40.0}}
+                   ' two outlines, of 4 and 3 vertices (rows: selected, x, y, pond id, drift, strength)
+                   IRRPonddriftdata = New Object(,) {{True, True, True, True, True, True, True}, {0.0, 10.0, 10.0, 0.0, 50.0, 60.0, 55.0},
+                                                     {0.0, 0.0, 10.0, 10.0, 0.0, 0.0, 9.0}, {1, 1, 1, 1, 2, 2, 2}, {1, 1, 1, 1, 1, 1, 1}, {2.0, 2.0, 2.0, 2.0, 3.0, 3.0, 3.0}}
                    f.TSM_Plot.PerformClick()
                End Sub)
         For Each item In {Tuple.Create(f.TSM_WellDrif, "_WD"), Tuple.Create(f.tsm_Addwells, "_AW"), Tuple.Create(f.TSM_LineDriftData, "_LD"),
-                          Tuple.Create(f.TSM_PondDriftData, "_PD"), Tuple.Create(f.TSM_KrigedNod, "-kriged_points")}
+                          Tuple.Create(f.TSM_PondDriftData, "_PD"), Tuple.Create(f.TSM_IRRPondDriftData, "_IRRP"), Tuple.Create(f.TSM_KrigedNod, "-kriged_points")}
             Dim a = Answers(FileAns(p & item.Item2 & ".shp"))
             UI.Run(Sub()
                        ' as kriging leaves them: a 3 x 2 grid, iy = 0 the southern row
@@ -216,6 +237,10 @@ Public Class GridToolTests
         Assert.Equal(640.0, sf.Shape(0).Point(25).y, 6)
         Assert.Equal(40.0, CDbl(sf.CellValue(FieldIndex(sf, "Radius"), 0)))
         sf.Close()
+        sf = ReadShp(p & "_IRRP.shp", MapWinGIS.ShpfileType.SHP_POLYGON)
+        Assert.Equal({4, 3}, {sf.Shape(0).numPoints, sf.Shape(1).numPoints})
+        Assert.Equal(55.0, sf.Shape(1).Point(2).x)
+        sf.Close()
         sf = ReadShp(p & "-kriged_points.shp", MapWinGIS.ShpfileType.SHP_POINT)
         Assert.Equal(6, sf.NumShapes)
         For k = 0 To 5
@@ -223,7 +248,7 @@ Public Class GridToolTests
             Assert.Equal(pt.x / 10 + 1 + 3 * pt.y / 10, CDbl(sf.CellValue(FieldIndex(sf, "KrigVal"), k)))
         Next
         sf.Close()
-        For Each s In {"_WD", "_AW", "_LD", "_PD", "-kriged_points"}
+        For Each s In {"_WD", "_AW", "_LD", "_PD", "_IRRP", "-kriged_points"}
             Assert.True(HasLayer(p & s & ".shp"), s)
         Next
         Assert.True(HasLayer(Path.Combine(dir, "h.asc")))
@@ -369,6 +394,30 @@ Public Class GridToolTests
             Assert.Equal(0.0, g.Header.XllCenter, 6)
             Assert.Equal(10.0, g.Header.dY, 6)
         Next
+    End Sub
+
+    ' J45, multi-event: File > Export .kbf of an .xpars project writes each selected event's grid
+    ' north row first, as the single-event export does.
+    <Fact>
+    Public Sub J45_ExportEventGrids()
+        Dim f = NewProjectFromData("j45m", ".xpars", {"X,Y,Head,Well,Date", "0,0,1,A,2020-01-15", "20,10,2,A,2020-06-15"})
+        Dim out = Path.Combine(Host.Folder, "ev.kbf")
+        WriteGrid("j45m_15-Jan-2020.asc", Function(x, y) x + 10 * y, 3, 2, 10)
+        WriteGrid("j45m_15-Jun-2020.asc", Function(x, y) 2 * x + 10 * y, 3, 2, 10)
+        Dim a = Answers(FileAns(out), Dlg("frmEvOpt", Sub(d)
+                                                           Dim e = DirectCast(d, frmEvOpt)
+                                                           WhenReady(Function() Not e.DGV_grdfiles.AllowUserToAddRows,
+                                                                     Sub()
+                                                                         e.DGV_grdfiles.SelectAll()
+                                                                         e.btn_OK.PerformClick()
+                                                                     End Sub)
+                                                       End Sub))
+        UI.Run(Sub() f.BinaryFileTSM.PerformClick())
+        a.Finish()
+        Dim days() As Integer = Nothing
+        Dim v = ReadPbf(out, days)
+        Assert.Equal(2, days.Length)
+        Assert.Equal({100.0, 20.0, 140.0, 0.0}, {v(0, 0, 0), v(2, 1, 0), v(2, 0, 1), v(0, 1, 1)})   ' NW, SE of the first; NE, SW of the second
     End Sub
 
     ' J46: two one-slice .kbf files combined into a new two-slice file.
