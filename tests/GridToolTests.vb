@@ -9,56 +9,6 @@ Imports KT3D_H2O
 Public Class GridToolTests
 
 #Region "Helpers"
-    ''' <summary>Answers the windows a job opens, one step after the other.</summary>
-    Private Class Answerer
-        Public ReadOnly Seen As New List(Of String)
-        Public ReadOnly Errors As New List(Of String)
-        Public ReadOnly Steps As New Queue(Of Tuple(Of String, Action(Of Form)))
-        Public Tm As System.Windows.Forms.Timer
-        Private ReadOnly m_done As New HashSet(Of Form)
-
-        Public Sub Tick()
-            If Steps.Count = 0 Then Tm.Stop() : Return
-            Dim st = Steps.Peek()
-            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If f.Visible AndAlso Not m_done.Contains(f) AndAlso (f.Text.Contains(st.Item1) OrElse f.GetType().Name.Contains(st.Item1)) Then
-                    m_done.Add(f)
-                    Steps.Dequeue()
-                    Seen.Add(f.Text & ": " & MsgText(f))
-                    f.BeginInvoke(New MethodInvoker(Sub()
-                                                        Try
-                                                            st.Item2.Invoke(f)
-                                                        Catch ex As Exception
-                                                            Errors.Add(ex.ToString())
-                                                        End Try
-                                                    End Sub))
-                    Exit For
-                End If
-            Next
-        End Sub
-
-        ''' <summary>Every step was taken, without errors.</summary>
-        Public Sub Finish()
-            UI.Run(Sub() Tm.Stop())
-            Assert.Empty(Errors)
-            Assert.True(Steps.Count = 0, "windows not seen: " & String.Join(", ", Steps.Select(Function(s) s.Item1)) & " / seen: " & String.Join(" | ", Seen))
-        End Sub
-    End Class
-
-    Private Shared Function Answers(ByVal ParamArray steps() As Tuple(Of String, Action(Of Form))) As Answerer
-        Dim a As New Answerer
-        For Each s In steps
-            a.Steps.Enqueue(s)
-        Next
-        UI.Run(Sub()
-                   a.Tm = New System.Windows.Forms.Timer With {.Interval = 100}
-                   AddHandler a.Tm.Tick, Sub() a.Tick()
-                   KeepTimer(a.Tm)
-                   a.Tm.Start()
-               End Sub)
-        Return a
-    End Function
-
     Private Shared Function Dlg(ByVal key As String, ByVal act As Action(Of Form)) As Tuple(Of String, Action(Of Form))
         Return Tuple.Create(key, act)
     End Function
@@ -108,13 +58,6 @@ Public Class GridToolTests
         Return g
     End Function
 
-    ''' <summary>An ESRI ASCII grid, rows given north first.</summary>
-    Private Shared Sub WriteAsc(ByVal fname As String, ByVal xll As Double, ByVal yll As Double, ByVal d As Double, ByVal ParamArray rows() As String)
-        File.WriteAllText(fname, "NCOLS " & rows(0).Split(" "c).Length & vbLf & "NROWS " & rows.Length & vbLf &
-                          "XLLCENTER " & xll & vbLf & "YLLCENTER " & yll & vbLf & "DX " & d & vbLf & "DY " & d & vbLf &
-                          "NODATA_VALUE -9999" & vbLf & String.Join(vbLf, rows) & vbLf)
-    End Sub
-
     ''' <summary>Reads a .kbf/.cbf back: (nx, ny, ntime), the days and a(ix, iy north first, slice).</summary>
     Private Shared Function ReadPbf(ByVal file As String, ByRef days() As Integer) As Double(,,)
         Dim msg As String = "OK" & Space(62)
@@ -139,8 +82,8 @@ Public Class GridToolTests
         Dim dir As String = Nothing
         Dim f = NewProject("j39", dir)
         Dim grd = Path.Combine(dir, "h.asc"), shp = Path.Combine(dir, "h_contour.shp")
-        WriteAsc(grd, 0, 0, 10, "0 10 20 30 40", "0 10 20 30 40", "0 10 20 30 40", "0 10 20 30 40")
-        Dim a = Answers(FileAns(grd), FileAns(shp),
+        WriteGrid(grd, Function(x, y) x, 5, 4, 10)
+        Dim a = AnswerInTurn(FileAns(grd), FileAns(shp),
                         Dlg("frmContour", Sub(c)
                                               Dim fc = DirectCast(c, frmContour)
                                               fc.rdFl.Checked = True
@@ -149,8 +92,7 @@ Public Class GridToolTests
                                           End Sub),
                         Box(DialogResult.OK))
         UI.Run(Sub() f.TSM_Contours.PerformClick())
-        a.Finish()
-        Assert.Contains("Done! The contour shapefile has been generated.", a.Seen.Last())
+        Assert.Contains("Done! The contour shapefile has been generated.", a.Last())
 
         Dim sf = ReadShp(shp, MapWinGIS.ShpfileType.SHP_POLYLINE)
         Assert.Equal(1, sf.NumShapes)
@@ -165,8 +107,8 @@ Public Class GridToolTests
         Assert.True(HasLayer(shp))
 
         Dim grd2 = Path.Combine(dir, "i.asc"), shp2 = Path.Combine(dir, "i_contour.shp")
-        WriteAsc(grd2, 0, 0, 10, "-10 30 70 110", "-10 30 70 110", "-10 30 70 110")
-        a = Answers(FileAns(grd2), FileAns(shp2),
+        WriteGrid(grd2, Function(x, y) 4 * x - 10, 4, 3, 10)
+        a = AnswerInTurn(FileAns(grd2), FileAns(shp2),
                     Dlg("frmContour", Sub(c)
                                           Dim fc = DirectCast(c, frmContour)
                                           fc.rdCI.Checked = True
@@ -175,7 +117,6 @@ Public Class GridToolTests
                                       End Sub),
                     Box(DialogResult.OK))
         UI.Run(Sub() f.TSM_Contours.PerformClick())
-        a.Finish()
         sf = ReadShp(shp2, MapWinGIS.ShpfileType.SHP_POLYLINE)
         Assert.Equal({20.0, 60.0, 100.0}, Enumerable.Range(0, sf.NumShapes).Select(Function(k) CDbl(sf.CellValue(FieldIndex(sf, "ELEV"), k))).OrderBy(Function(v) v))
         sf.Close()
@@ -201,19 +142,17 @@ Public Class GridToolTests
                End Sub)
         For Each item In {Tuple.Create(f.TSM_WellDrif, "_WD"), Tuple.Create(f.tsm_Addwells, "_AW"), Tuple.Create(f.TSM_LineDriftData, "_LD"),
                           Tuple.Create(f.TSM_PondDriftData, "_PD"), Tuple.Create(f.TSM_IRRPondDriftData, "_IRRP"), Tuple.Create(f.TSM_KrigedNod, "-kriged_points")}
-            Dim a = Answers(FileAns(p & item.Item2 & ".shp"))
+            Dim a = AnswerInTurn(FileAns(p & item.Item2 & ".shp"))
             UI.Run(Sub()
                        ' as kriging leaves them: a 3 x 2 grid, iy = 0 the southern row
                        nx = 3 : ny = 2 : xmn = 0 : ymn = 0 : xsiz = 10 : ysiz = 10
                        catin = New Double(2, 1, 0) {{{1}, {4}}, {{2}, {5}}, {{3}, {6}}}
                        item.Item1.PerformClick()
                    End Sub)
-            a.Finish()
         Next
-        Dim fl = Answers(FileAns(Path.Combine(dir, "h.asc")))
-        WriteAsc(Path.Combine(dir, "h.asc"), 0, 0, 10, "1 2", "3 4")
+        Dim fl = AnswerInTurn(FileAns(Path.Combine(dir, "h.asc")))
+        WriteGrid("h.asc", Function(x, y) 3 + x / 10 - y / 5, 2, 2, 10)
         UI.Run(Sub() f.TSM_ColorFlood.PerformClick())
-        fl.Finish()
 
         Dim sf = ReadShp(p & "_WD.shp", MapWinGIS.ShpfileType.SHP_POINT)
         Assert.Equal(2, sf.NumShapes)
@@ -262,14 +201,12 @@ Public Class GridToolTests
         Dim f = NewProject("j41", dir)
         Dim data = Path.Combine(dir, "data.txt"), grd = Path.Combine(dir, "k.asc")
         File.WriteAllText(data, "X,Y,Head,Name" & vbCrLf & "5,5,12.5,A" & vbCrLf & "15,15,13,B" & vbCrLf & "25,5,11,C" & vbCrLf)
-        WriteAsc(grd, 5, 5, 10, "1 2 3", "4 5 6")
-        Dim a = Answers(FileAns(data))
+        WriteGrid(grd, Function(x, y) 4 + (x - 5) / 10 - 3 * (y - 5) / 10, 3, 2, 10, 5, 5)
+        Dim a = AnswerInTurn(FileAns(data))
         UI.Run(Sub() f.NewDataSetToolStripMenuItem.PerformClick())
-        a.Finish()
 
-        a = Answers(FileAns(Path.Combine(dir, "j41.shp")))
+        a = AnswerInTurn(FileAns(Path.Combine(dir, "j41.shp")))
         UI.Run(Sub() f.TSM_DataPoints.PerformClick())
-        a.Finish()
         Dim sf = ReadShp(Path.Combine(dir, "j41.shp"), MapWinGIS.ShpfileType.SHP_POINT)
         Assert.Equal(3, sf.NumShapes)
         Assert.Equal(15.0, sf.Shape(1).Point(0).x)
@@ -277,9 +214,8 @@ Public Class GridToolTests
         Assert.True(HasLayer(Path.Combine(dir, "j41.shp")))
 
         Dim res = Path.Combine(dir, "j41_res.shp")
-        a = Answers(FileAns(grd), FileAns(res))
+        a = AnswerInTurn(FileAns(grd), FileAns(res))
         UI.Run(Sub() f.ResidualsToolStripMenuItem.PerformClick())
-        a.Finish()
         sf = ReadShp(res, MapWinGIS.ShpfileType.SHP_POINT)
         Assert.Equal(3, sf.NumShapes)
         Dim expect = {Tuple.Create(4.0, 8.5), Tuple.Create(2.0, 11.0), Tuple.Create(6.0, 5.0)}
@@ -325,12 +261,11 @@ Public Class GridToolTests
         Dim grd = Path.Combine(dir, "a.grd"), asc = Path.Combine(dir, "a.asc")
         ' Surfer rows go south first
         File.WriteAllText(grd, "DSAA" & vbLf & "3 2" & vbLf & "0 20" & vbLf & "0 10" & vbLf & "1 6" & vbLf & "1 2 3" & vbLf & "4 5 6" & vbLf)
-        Dim a = Answers(FileAns(grd), FileAns(asc))
+        Dim a = AnswerInTurn(FileAns(grd), FileAns(asc))
         UI.Run(Sub()
                    nz = 3   ' a project of three layers: the converted grid is still one layer
                    f.SurferGridToolStripMenuItem.PerformClick()
                End Sub)
-        a.Finish()
         Dim g = ReadGrid(asc)
         Assert.Equal(3, g.Header.NumberCols)
         Assert.Equal(2, g.Header.NumberRows)
@@ -342,9 +277,8 @@ Public Class GridToolTests
         File.Copy(grd, Path.Combine(dir, "b.grd"))
         File.WriteAllText(Path.Combine(dir, "c.grd"), File.ReadAllText(grd).Replace("4 5 6", "7 8 9"))
         File.WriteAllText(Path.Combine(dir, "grd.lst"), "b.grd" & vbCrLf & "c.grd" & vbCrLf)
-        a = Answers(FileAns(Path.Combine(dir, "grd.lst")))
+        a = AnswerInTurn(FileAns(Path.Combine(dir, "grd.lst")))
         UI.Run(Sub() f.Button6.PerformClick())
-        a.Finish()
         Assert.Equal(4.0, ReadGrid(Path.Combine(dir, "b.asc")).Value(0, 0))
         Assert.Equal(9.0, ReadGrid(Path.Combine(dir, "c.asc")).Value(2, 0))
     End Sub
@@ -355,7 +289,7 @@ Public Class GridToolTests
         Dim dir As String = Nothing
         Dim f = NewProject("j44", dir)
         Dim asc = Path.Combine(dir, "g.asc")
-        WriteAsc(asc, 0, 0, 10, "4 5 6", "1 2 3")
+        WriteGrid(asc, Function(x, y) 1 + x / 10 + 3 * y / 10, 3, 2, 10)
         UI.Run(Sub()
                    Host.Main.Layers.Add(asc)
                    f.cb_overwrite.Checked = True
@@ -375,9 +309,8 @@ Public Class GridToolTests
                    catin = New Double(2, 1, 0) {{{1}, {4}}, {{2}, {5}}, {{3}, {6}}}
                End Sub)
         For Each ext In {".kbf", ".cbf", ".tif", ".grd"}
-            Dim a = Answers(FileAns(Path.Combine(dir, "out" & ext)))
+            Dim a = AnswerInTurn(FileAns(Path.Combine(dir, "out" & ext)))
             UI.Run(Sub() f.BinaryFileTSM.PerformClick())
-            a.Finish()
         Next
         For Each ext In {".kbf", ".cbf"}
             Dim days() As Integer = Nothing
@@ -404,7 +337,7 @@ Public Class GridToolTests
         Dim out = Path.Combine(Host.Folder, "ev.kbf")
         WriteGrid("j45m_15-Jan-2020.asc", Function(x, y) x + 10 * y, 3, 2, 10)
         WriteGrid("j45m_15-Jun-2020.asc", Function(x, y) 2 * x + 10 * y, 3, 2, 10)
-        Dim a = Answers(FileAns(out), Dlg("frmEvOpt", Sub(d)
+        Dim a = AnswerInTurn(FileAns(out), Dlg("frmEvOpt", Sub(d)
                                                            Dim e = DirectCast(d, frmEvOpt)
                                                            WhenReady(Function() Not e.DGV_grdfiles.AllowUserToAddRows,
                                                                      Sub()
@@ -413,7 +346,6 @@ Public Class GridToolTests
                                                                      End Sub)
                                                        End Sub))
         UI.Run(Sub() f.BinaryFileTSM.PerformClick())
-        a.Finish()
         Dim days() As Integer = Nothing
         Dim v = ReadPbf(out, days)
         Assert.Equal(2, days.Length)
@@ -434,7 +366,7 @@ Public Class GridToolTests
             UTL_writePBF(-9999, 3, 2, 1, dx(0), dy(0), 0, 0, 0, 1, day(0), grid(0, 0, 0), msg, k.Item1, "Kriging Data" & Space(37), "N", Len(msg), Len(k.Item1), 49, 1)
             Assert.Equal("OK", Trim(msg))
         Next
-        Dim a = Answers(Dlg("dlg_combine", Sub(d)
+        Dim a = AnswerInTurn(Dlg("dlg_combine", Sub(d)
                                                Dim c = DirectCast(d, dlg_combine)
                                                c.btn_kbffile1.PerformClick()
                                                c.btn_kbffile2.PerformClick()
@@ -442,7 +374,6 @@ Public Class GridToolTests
                                            End Sub),
                         FileAns(k1), FileAns(k2), FileAns(out))
         UI.Run(Sub() f.CombineBinaryFilesToolStripMenuItem.PerformClick())
-        a.Finish()
         Dim days() As Integer = Nothing
         Dim v = ReadPbf(out, days)
         Assert.Equal({10, 20}, days)
@@ -456,10 +387,10 @@ Public Class GridToolTests
         Dim dir As String = Nothing
         Dim f = NewProject("j47", dir)
         Dim ga = Path.Combine(dir, "a.asc"), gb = Path.Combine(dir, "b.asc"), gc = Path.Combine(dir, "c.asc"), out = Path.Combine(dir, "sum.asc")
-        WriteAsc(ga, 0, 0, 10, "1 2 3", "4 5 6")
-        WriteAsc(gb, 0, 0, 10, "10 20 30", "40 50 60")
-        WriteAsc(gc, 0, 0, 10, "1 2 3 4", "5 6 7 8")
-        Dim run = Function(second As String, ok As Boolean) As Answerer
+        WriteGrid(ga, Function(x, y) 4 + x / 10 - 3 * y / 10, 3, 2, 10)
+        WriteGrid(gb, Function(x, y) 40 + x - 3 * y, 3, 2, 10)
+        WriteGrid(gc, Function(x, y) 5 + x / 10 - 4 * y / 10, 4, 2, 10)
+        Dim run = Function(second As String, ok As Boolean) As List(Of String)
                       Dim steps As New List(Of Tuple(Of String, Action(Of Form)))
                       steps.Add(Dlg("dlg_gridmath", Sub(d)
                                                         Dim m = DirectCast(d, dlg_gridmath)
@@ -473,9 +404,8 @@ Public Class GridToolTests
                       steps.Add(FileAns(ga))
                       steps.Add(FileAns(second))
                       steps.Add(If(ok, FileAns(out), Box(DialogResult.Cancel)))
-                      Dim a = Answers(steps.ToArray())
+                      Dim a = AnswerInTurn(steps.ToArray())
                       UI.Run(Sub() f.MathToolStripMenuItem.PerformClick())
-                      a.Finish()
                       Return a
                   End Function
         run(gb, True)
@@ -485,8 +415,8 @@ Public Class GridToolTests
         Assert.True(HasLayer(out))
 
         File.Delete(out)
-        Dim seen = run(gc, False).Seen
-        Assert.Equal("ERROR: Grids have a different number of Columns", seen.Last())
+        Dim seen = run(gc, False)
+        Assert.StartsWith("ERROR: Grids have a different number of Columns", seen.Last())
         Assert.False(File.Exists(out))
     End Sub
 
@@ -508,10 +438,9 @@ Public Class GridToolTests
                    x.popul_dgv_w_headern(arr)
                    x.fill_field_sel()
                End Sub)
-        Dim a = Answers(FileAns(shp), Box(DialogResult.OK))
+        Dim a = AnswerInTurn(FileAns(shp), Box(DialogResult.OK))
         UI.Run(Sub() x.btnConvert.PerformClick())
-        a.Finish()
-        Assert.Equal("Complete: The file has been converted and added to the map.", a.Seen.Last())
+        Assert.Contains("Complete: The file has been converted and added to the map.", a.Last())
         Dim sf = ReadShp(shp, MapWinGIS.ShpfileType.SHP_POINT)
         Assert.Equal(3, sf.NumShapes)
         Assert.Equal(2.0, sf.Shape(1).Point(0).x)

@@ -85,6 +85,56 @@ Public Module Host
         Return f
     End Function
 
+    ''' <summary>
+    ''' A new project named name (.xpar, or .xpars with the events 15-Jan-2020 and 15-Jun-2020) in a
+    ''' new folder, made by opening a head data file of the wells ("x,y,head,name", with a header row
+    ''' unless header is False) from a window with no project; its grid 51 x 51 of 20 m from (0, 0), a
+    ''' spherical variogram; the tracking panel opened from its toolbar button and set: K 100,
+    ''' porosity 0.2, forward, polyline tracks, results overwritten and added to the map, no drift.
+    ''' </summary>
+    Public Function NewHeadProject(ByVal name As String, ByVal ext As String, ByVal wells() As String, Optional ByVal header As Boolean = True) As KT3D_H2O.frmKT3D
+        Dim rows As New List(Of String)
+        If header Then rows.Add(If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well"))
+        For Each ev As String In If(ext = ".xpars", {",2020-01-15", ",2020-06-15"}, {""})
+            rows.AddRange(wells.Select(Function(w) w & ev))
+        Next
+        Dim f As KT3D_H2O.frmKT3D = NewProjectFromData(name, ext, rows)
+        UI.Run(Sub()
+                   If Not header Then f.rb_noheader.PerformClick()
+                   f.nx_box.Text = "51" : f.ny_box.Text = "51"
+                   f.tb_xmn.Text = "0" : f.tb_ymn.Text = "0" : f.tb_xmx.Text = "1000" : f.tb_ymx.Text = "1000"
+                   f.tb_xsiz.Text = "20" : f.tb_ysiz.Text = "20"
+                   f.radius_box.Text = "5000" : f.radius1_box.Text = "5000"
+                   f.it_combo.SelectedIndex = 0
+                   f.tb_cc.Text = "1" : f.tb_c0.Text = "0" : f.tb_aa.Text = "2000" : f.tb_aa1.Text = "2000"
+                   f.cb_ktype.SelectedIndex = 1
+                   f.tsm_pt.PerformClick()
+                   f.transmis_box.Text = "100" : f.porosity_box.Text = "0.2" : f.nptp_box.Text = "1000"
+                   f.track_type.SelectedIndex = 0 : f.cb_shapetype.SelectedIndex = 0
+                   f.cb_overwrite.Checked = True : f.cb_add2Map.Checked = True
+                   f.idrif10_box.Text = "0"
+               End Sub)
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' In Edit Capture Colors (UI thread): a right-click on the colour of row r opens dlgColorP, whose
+    ''' Choose gets the colour c from the colour dialog; OK keeps it.
+    ''' </summary>
+    Public Sub PickCaptureColour(ByVal r As Integer, ByVal c As Drawing.Color)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        UI.WhenOpen("dlgColorP", Sub(d)
+                                     CType(d, KT3D_H2O.dlgColorP).btn_choose.PerformClick()
+                                     CType(d, KT3D_H2O.dlgColorP).OK_Button.PerformClick()
+                                 End Sub)
+        UI.WhenOpen("DialogForm", Sub(d)
+                                      CType(d.GetType().GetField("owner", flags).GetValue(d), ColorDialog).Color = c
+                                      UI.AllControls(d).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                                  End Sub)
+        GetType(DataGridView).GetMethod("OnCellMouseClick", flags).Invoke(KT3D_H2O.mPublics.mCaptCol.DGV_grdfiles,
+            {New DataGridViewCellMouseEventArgs(1, r, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))})
+    End Sub
+
     ''' <summary>The files of the host's layers, with "/".</summary>
     Public Function LayerFiles() As List(Of String)
         Dim l As New List(Of String)
@@ -101,11 +151,11 @@ Public Module Host
         Return v.ToString("R", CultureInfo.InvariantCulture)
     End Function
 
-    ''' <summary>An ESRI ASCII grid in the test's folder: nc x nr nodes of d from (0, 0), values h(x, y).</summary>
-    Public Sub WriteGrid(ByVal name As String, ByVal h As Func(Of Double, Double, Double), Optional ByVal nc As Integer = 51, Optional ByVal nr As Integer = 51, Optional ByVal d As Double = 20)
-        Dim sb As New Text.StringBuilder("NCOLS " & nc & vbLf & "NROWS " & nr & vbLf & "XLLCENTER 0" & vbLf & "YLLCENTER 0" & vbLf & "DX " & Fmt(d) & vbLf & "DY " & Fmt(d) & vbLf & "NODATA_VALUE -9999" & vbLf)
+    ''' <summary>An ESRI ASCII grid in the test's folder: nc x nr nodes of d from (x0, y0), values h(x, y).</summary>
+    Public Sub WriteGrid(ByVal name As String, ByVal h As Func(Of Double, Double, Double), Optional ByVal nc As Integer = 51, Optional ByVal nr As Integer = 51, Optional ByVal d As Double = 20, Optional ByVal x0 As Double = 0, Optional ByVal y0 As Double = 0)
+        Dim sb As New Text.StringBuilder("NCOLS " & nc & vbLf & "NROWS " & nr & vbLf & "XLLCENTER " & Fmt(x0) & vbLf & "YLLCENTER " & Fmt(y0) & vbLf & "DX " & Fmt(d) & vbLf & "DY " & Fmt(d) & vbLf & "NODATA_VALUE -9999" & vbLf)
         For r As Integer = nr - 1 To 0 Step -1
-            sb.Append(String.Join(" ", Enumerable.Range(0, nc).Select(Function(c) Fmt(h(d * c, d * r))))).Append(vbLf)
+            sb.Append(String.Join(" ", Enumerable.Range(0, nc).Select(Function(c) Fmt(h(x0 + d * c, y0 + d * r))))).Append(vbLf)
         Next
         File.WriteAllText(Path.Combine(Folder, name), sb.ToString())
     End Sub

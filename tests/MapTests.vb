@@ -12,34 +12,10 @@ Public Class MapTests
     ' The project folder of the running test.
     Private dir As String
 
-    ''' <summary>
-    ''' A new project named name (.xpar, or .xpars with the events 15-Jan-2020 and 15-Jun-2020) in a
-    ''' new folder, made by opening a head data file (h = 100 - 0.001 x) from a window with no
-    ''' project; its grid 51 x 51 of 20 m from (0, 0), a spherical variogram; tracking: K 100,
-    ''' porosity 0.2, forward, results overwritten and added to the map.
-    ''' </summary>
+    ' A new head project (Host.NewHeadProject) of the wells A-E, on h = 100 - 0.001 x.
     Private Function NewProject(ByVal name As String, Optional ByVal ext As String = ".xpar") As frmKT3D
-        Dim rows As New List(Of String) From {If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")}
-        For Each ev As String In If(ext = ".xpars", {",2020-01-15", ",2020-06-15"}, {""})
-            rows.Add("100,100,99.9,A" & ev) : rows.Add("900,100,99.1,B" & ev) : rows.Add("100,900,99.9,C" & ev)
-            rows.Add("900,900,99.1,D" & ev) : rows.Add("500,500,99.5,E" & ev)
-        Next
-        Dim f As frmKT3D = NewProjectFromData(name, ext, rows)
+        Dim f = NewHeadProject(name, ext, {"100,100,99.9,A", "900,100,99.1,B", "100,900,99.9,C", "900,900,99.1,D", "500,500,99.5,E"})
         dir = Host.Folder
-        UI.Run(Sub()
-                   f.nx_box.Text = "51" : f.ny_box.Text = "51"
-                   f.tb_xmn.Text = "0" : f.tb_ymn.Text = "0" : f.tb_xmx.Text = "1000" : f.tb_ymx.Text = "1000"
-                   f.tb_xsiz.Text = "20" : f.tb_ysiz.Text = "20"
-                   f.radius_box.Text = "5000" : f.radius1_box.Text = "5000"
-                   f.it_combo.SelectedIndex = 0
-                   f.tb_cc.Text = "1" : f.tb_c0.Text = "0" : f.tb_aa.Text = "2000" : f.tb_aa1.Text = "2000"
-                   f.cb_ktype.SelectedIndex = 1
-                   f.tsm_pt.PerformClick()
-                   f.transmis_box.Text = "100" : f.porosity_box.Text = "0.2" : f.nptp_box.Text = "1000"
-                   f.track_type.SelectedIndex = 0 : f.cb_shapetype.SelectedIndex = 0
-                   f.cb_overwrite.Checked = True : f.cb_add2Map.Checked = True
-                   f.idrif10_box.Text = "0"
-               End Sub)
         Return f
     End Function
 
@@ -153,6 +129,7 @@ Public Class MapTests
                    Mouse("Down Up", MouseButtons.Right, 600, 200)
                    Dim g = MapXY(Pixel(300, 700)), h = MapXY(Pixel(600, 200))
                    vertices({g, ({h(0), g(1)}), h, ({g(0), h(1)})})
+                   pl.btn_OK.PerformClick()   ' hands the added starts to the main window
                End Sub)
     End Sub
 
@@ -337,22 +314,13 @@ Public Class MapTests
                    mPublics.weldriftdata = w : mPublics.theiswelldata = Nothing
                    mPublics.WellsNames = Nothing : mPublics.WellsColors = Nothing
                End Sub)
-        UI.Answer("dlgColorP", Sub(d)
-                                   CType(d, dlgColorP).btn_choose.PerformClick()
-                                   CType(d, dlgColorP).OK_Button.PerformClick()
-                               End Sub)
-        UI.Answer("DialogForm", Sub(d)
-                                    CType(d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), ColorDialog).Color = Drawing.Color.FromArgb(255, 10, 20, 30)
-                                    AllControls(d).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
-                                End Sub)
         UI.Run(Sub()
                    f.EditCaptureColorsToolStripMenuItem.PerformClick()
                    Dim cc = mPublics.mCaptCol
                    Assert.Equal(2 + mPublics.captDesc.Length, cc.DGV_grdfiles.Rows.Cast(Of DataGridViewRow).Count(Function(r) r.Cells(0).Value IsNot Nothing))
                    Assert.Equal("W2", CStr(cc.DGV_grdfiles.Rows(1).Cells(0).Value))
                    Assert.Equal(mPublics.captDesc(0), cc.DGV_grdfiles.Rows(2).Cells(0).Value)
-                   GetType(DataGridView).GetMethod("OnCellMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cc.DGV_grdfiles,
-                       {New DataGridViewCellMouseEventArgs(1, 1, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))})
+                   PickCaptureColour(1, Drawing.Color.FromArgb(255, 10, 20, 30))
                    cc.btn_OK.PerformClick()
                    Assert.Equal(Drawing.Color.FromArgb(255, 10, 20, 30).ToArgb(), CType(mPublics.WellsColors(1, 1), Drawing.Color).ToArgb())
                    Assert.Equal("W2", CStr(mPublics.WellsColors(0, 1)))

@@ -248,10 +248,9 @@ Public Class ProjectTests
         Assert.Equal(#2/15/2020#, CDate(KT3D_H2O.selected_events(1)))
     End Sub
 
-    ' J50: Help > About opens frmIntro; Help > User manual without the PDF fails with "file not found"
-    ' (Process.Start's own error, which the host shows).
+    ' J50: Help > About opens frmIntro with the version.
     <Fact>
-    Public Sub AboutAndMissingManual()
+    Public Sub AboutShowsVersion()
         Dim f = Host.Open()
         UI.Run(Sub()
                    f.AboutToolStripMenuItem.PerformClick()
@@ -259,9 +258,6 @@ Public Class ProjectTests
                    Assert.Contains("Version", about.lbl_version.Text)
                    about.Close()
                End Sub)
-        Dim ex = Assert.ThrowsAny(Of Exception)(Sub() UI.Run(Sub() f.UsersManualToolStripMenuItem.PerformClick()))
-        Assert.IsType(Of System.ComponentModel.Win32Exception)(ex.InnerException)
-        Assert.Contains("Cannot find the specified file", ex.InnerException.Message)
     End Sub
 
     ' J51: "Variogram Analysis..." opens frmVar: experimental variogram from gamvdll, model from

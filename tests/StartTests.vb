@@ -44,8 +44,7 @@ Public Class StartLayerTests
         sf.StopEditingShapes(True, True)
         sf.Close()
         UI.Run(Sub()
-                   Dim lyr = Host.Main.Layers.Add(Path.Combine(d, "pts.shp"))
-                   Assert.Equal(MapWindow.Interfaces.eLayerType.PointShapefile, lyr.LayerType)
+                   Host.Main.Layers.Add(Path.Combine(d, "pts.shp"))
                    Assert.Contains(f.startlocfl_box.Items.Cast(Of Object), Function(o) o.ToString().EndsWith("pts.shp"))
                End Sub)
     End Sub

@@ -46,20 +46,11 @@ Public Class TrackingTests
         Return Uniform(x, y) + 0.05 * Enumerable.Range(0, 3).Sum(Function(i) Math.Log(Math.Max(Math.Sqrt((x - 500) ^ 2 + (y - 200 - 300 * i) ^ 2), 1)))
     End Function
 
-    ' The capture run of ThreeWells on head.asc from the release grid 300..700 x 200..800 (100 m);
-    ' returns the capture grid written.
+    ' The capture run of ThreeWells on head.asc from the release grid 300..700 x 200..800.
     Private Function CaptureThreeWells(ByVal f As frmKT3D) As String
         WriteGrid("head.asc", AddressOf Cones)
-        UI.Run(Sub()
-                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
-                   mPublics.weldriftdata = ThreeWells()
-                   f.idrif10_box.Text = "1"
-                   f.cb_partloc_type.SelectedIndex = 3
-                   f.tb_rxmn.Text = "300" : f.tb_rxmx.Text = "700" : f.tb_rymn.Text = "200" : f.tb_rymx.Text = "800"
-                   f.tb_dr.Text = "100"
-                   f.btn_track.PerformClick()
-               End Sub)
-        Return Path.Combine(dir, "head_capture.asc")
+        mPublics.weldriftdata = ThreeWells()
+        Return TrackReleaseGrid(f, 300, 700, 200, 800)
     End Function
 
     ' The points of every shape of a shapefile.
@@ -92,11 +83,6 @@ Public Class TrackingTests
         sf.Close()
     End Sub
 
-    ' A capture grid of 3 x 3 cells of 100 m from (0, 0), rows north first.
-    Private Sub WriteCapture(ByVal name As String, ByVal ParamArray rows() As String)
-        File.WriteAllText(Path.Combine(dir, name), "NCOLS 3" & vbLf & "NROWS 3" & vbLf & "XLLCENTER 0" & vbLf & "YLLCENTER 0" & vbLf & "DX 100" & vbLf & "DY 100" & vbLf & "NODATA_VALUE -9999" & vbLf & String.Join(vbLf, rows) & vbLf)
-    End Sub
-
     ' Answers frmEvOpt, once its Load has filled it, with every event row selected (the transient
     ' tracker's end-time row left out and set to endtime).
     Private Shared Sub SelectEvents(Optional ByVal endtime As Object = Nothing)
@@ -113,32 +99,24 @@ Public Class TrackingTests
                               End Sub)
     End Sub
 
-    ''' <summary>
-    ''' A new project named name (.xpar, or .xpars with the events 15-Jan-2020 and 15-Jun-2020) in a
-    ''' new folder, made by opening a head data file from a window with no project; its grid over
-    ''' (0, 0)-(1000, 1000), the tracking panel opened from its toolbar button and set: K 100,
-    ''' porosity 0.2, forward, polyline tracks, results overwritten and added to the map, no drift.
-    ''' </summary>
+    ' A new head project (Host.NewHeadProject) of the wells A-D, on a gradient of about 0.001 down to the east.
     Private Function NewProject(ByVal name As String, Optional ByVal ext As String = ".xpar", Optional ByVal header As Boolean = True) As frmKT3D
-        Dim rows As New List(Of String) From {If(ext = ".xpars", "X,Y,Head,Well,Date", "X,Y,Head,Well")}
-        If Not header Then rows.Clear()
-        For Each ev As String In If(ext = ".xpars", {",2020-01-15", ",2020-06-15"}, {""})
-            rows.Add("100,100,100.2,A" & ev) : rows.Add("900,100,99.4,B" & ev) : rows.Add("100,900,100.1,C" & ev) : rows.Add("900,900,99.3,D" & ev)
-        Next
-        Dim f As frmKT3D = NewProjectFromData(name, ext, rows)
+        Dim f = NewHeadProject(name, ext, {"100,100,100.2,A", "900,100,99.4,B", "100,900,100.1,C", "900,900,99.3,D"}, header)
         dir = Host.Folder
-        UI.Run(Sub()
-                   If Not header Then f.rb_noheader.PerformClick()
-                   f.nx_box.Text = "51" : f.ny_box.Text = "51"
-                   f.tb_xmn.Text = "0" : f.tb_ymn.Text = "0" : f.tb_xmx.Text = "1000" : f.tb_ymx.Text = "1000"
-                   f.tb_xsiz.Text = "20" : f.tb_ysiz.Text = "20"
-                   f.tsm_pt.PerformClick()
-                   f.transmis_box.Text = "100" : f.porosity_box.Text = "0.2" : f.nptp_box.Text = "1000"
-                   f.track_type.SelectedIndex = 0 : f.cb_shapetype.SelectedIndex = 0
-                   f.cb_overwrite.Checked = True : f.cb_add2Map.Checked = True
-                   f.idrif10_box.Text = "0"
-               End Sub)
         Return f
+    End Function
+
+    ' Tracks from the release grid x0..x1 by y0..y1 (100 m) on head.asc, added to the map again, with
+    ' the well drift on and the tracks drawn; returns the capture grid written.
+    Private Function TrackReleaseGrid(ByVal f As frmKT3D, ByVal x0 As Integer, ByVal x1 As Integer, ByVal y0 As Integer, ByVal y1 As Integer) As String
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   f.idrif10_box.Text = "1" : f.cb_partloc_type.SelectedIndex = 3 : f.cb_generateshapes.Checked = True
+                   f.tb_rxmn.Text = CStr(x0) : f.tb_rxmx.Text = CStr(x1) : f.tb_rymn.Text = CStr(y0) : f.tb_rymx.Text = CStr(y1)
+                   f.tb_dr.Text = "100"
+                   f.btn_track.PerformClick()
+               End Sub)
+        Return Path.Combine(dir, "head_capture.asc")
     End Function
 
     ' A data file without a header row (the "No header" choice): the capture run of the three wells
@@ -179,18 +157,9 @@ Public Class TrackingTests
             Assert.Equal(want, want.Keys.ToDictionary(Function(k) k, Function(k) b(k)))
         Next
 
-        UI.Answer("dlgColorP", Sub(d)
-                                   CType(d, dlgColorP).btn_choose.PerformClick()
-                                   CType(d, dlgColorP).OK_Button.PerformClick()
-                               End Sub)
-        UI.Answer("DialogForm", Sub(d)
-                                    CType(d.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d), ColorDialog).Color = Drawing.Color.FromArgb(23, 145, 201)
-                                    AllControls(d).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
-                                End Sub)
         UI.Run(Sub()
                    f.EditCaptureColorsToolStripMenuItem.PerformClick()
-                   GetType(DataGridView).GetMethod("OnCellMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(mPublics.mCaptCol.DGV_grdfiles,
-                       {New DataGridViewCellMouseEventArgs(1, 1, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))})
+                   PickCaptureColour(1, Drawing.Color.FromArgb(23, 145, 201))
                    mPublics.mCaptCol.btn_apply.PerformClick()
                End Sub)
         want(12) = 23 + 145 * 256 + 201 * 65536
@@ -209,17 +178,8 @@ Public Class TrackingTests
     Public Sub SingleEventRegularGridCapturesAtWell()
         Dim f = NewProject("pt1")
         WriteGrid("head.asc", AddressOf Cone)
-        UI.Run(Sub()
-                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
-                   mPublics.weldriftdata = OneWell()
-                   f.idrif10_box.Text = "1"
-                   f.cb_partloc_type.SelectedIndex = 3
-                   f.cb_generateshapes.Checked = True
-                   f.tb_rxmn.Text = "300" : f.tb_rxmx.Text = "700" : f.tb_rymn.Text = "300" : f.tb_rymx.Text = "700"
-                   f.tb_dr.Text = "100"
-                   f.btn_track.PerformClick()
-               End Sub)
-        Dim shp As String = Path.Combine(dir, "head_PT.shp"), cap As String = Path.Combine(dir, "head_capture.asc")
+        mPublics.weldriftdata = OneWell()
+        Dim shp As String = Path.Combine(dir, "head_PT.shp"), cap As String = TrackReleaseGrid(f, 300, 700, 300, 700)
         Dim t = Tracks(shp)
         Assert.Equal(25, t.Count)
         Assert.Equal(300, t(0)(0).x, 6) : Assert.Equal(300, t(0)(0).y, 6)
@@ -415,8 +375,10 @@ Public Class TrackingTests
     <Fact>
     Public Sub CaptureFrequencyMapsAndAreas()
         Dim f = NewProject("fq1", ".xpars")
-        WriteCapture("fq1_15-Jan-2020_capture.asc", "11 11 1", "12 1 1", "1 1 1")
-        WriteCapture("fq1_15-Jun-2020_capture.asc", "11 1 1", "12 12 1", "1 1 1")
+        ' the cells of 3 x 3 of 100 m, rows north first
+        Dim cells = Function(rows As String()) New Func(Of Double, Double, Double)(Function(x, y) CDbl(rows(2 - CInt(y / 100)).Split(" "c)(CInt(x / 100))))
+        WriteGrid("fq1_15-Jan-2020_capture.asc", cells({"11 11 1", "12 1 1", "1 1 1"}), 3, 3, 100)
+        WriteGrid("fq1_15-Jun-2020_capture.asc", cells({"11 1 1", "12 12 1", "1 1 1"}), 3, 3, 100)
         UI.Run(Sub()
                    Dim w(8, 3) As Object
                    For i As Integer = 0 To 3
@@ -496,17 +458,10 @@ Public Class TrackingTests
         Dim f = NewProject("pt9")
         WriteGrid("head.asc", AddressOf Cone)
         RunDialog(f.mnu_2wd, "dlg_2DWellDrift", WriteFile("w.txt", "X,Y,Q,Name,Drift,Type", "500,500,-1000,W1,1,R"))
-        Dim cap As String = Path.Combine(dir, "head_capture.asc")
         For Each reopen As Boolean In {False, True}
             If reopen Then SaveAndOpen(f, "pt9b.xpar")
-            File.Delete(cap)
-            UI.Run(Sub()
-                       Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
-                       f.idrif10_box.Text = "1" : f.cb_partloc_type.SelectedIndex = 3 : f.cb_generateshapes.Checked = True
-                       f.tb_rxmn.Text = "400" : f.tb_rxmx.Text = "500" : f.tb_rymn.Text = "500" : f.tb_rymx.Text = "500"
-                       f.tb_dr.Text = "100"
-                       f.btn_track.PerformClick()
-                   End Sub)
+            File.Delete(Path.Combine(dir, "head_capture.asc"))
+            Dim cap As String = TrackReleaseGrid(f, 400, 500, 500, 500)
             Dim hd As Dictionary(Of String, Double) = Nothing
             Assert.Equal(11, ReadAsc(cap, hd)(500, 500))
         Next

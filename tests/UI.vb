@@ -73,13 +73,14 @@ Public Module UI
         Return seen
     End Function
 
-    ''' <summary>Answer, armed from the UI thread (e.g. by an answer for the window it opens next).</summary>
-    Public Sub WhenOpen(ByVal key As String, ByVal act As Action(Of Form))
+    ''' <summary>Answer, armed from the UI thread (e.g. by an answer for the window it opens next); a
+    ''' window other than after.</summary>
+    Public Sub WhenOpen(ByVal key As String, ByVal act As Action(Of Form), Optional ByVal after As Form = Nothing)
         Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
         m_armed.Add(tm)
         AddHandler tm.Tick, Sub()
                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                    If f.Visible AndAlso (f.Text.Contains(key) OrElse f.GetType().Name.Contains(key)) Then
+                                    If f.Visible AndAlso f IsNot after AndAlso (f.Text.Contains(key) OrElse f.GetType().Name.Contains(key)) Then
                                         tm.Stop()
                                         m_armed.Remove(tm)
                                         act(f)
@@ -89,6 +90,25 @@ Public Module UI
                             End Sub
         tm.Start()
     End Sub
+
+    ''' <summary>
+    ''' Answers the windows of steps (key, act) one after the other: each step is armed once the one
+    ''' before has found its window, and its act runs apart from the timer (it may open the next).
+    ''' Returns a list that collects the texts of the windows answered.
+    ''' </summary>
+    Public Function AnswerInTurn(ByVal ParamArray steps() As Tuple(Of String, Action(Of Form))) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim arm As Action(Of Integer, Form) = Nothing
+        arm = Sub(i, prev)
+                  If i < steps.Length Then WhenOpen(steps(i).Item1, Sub(f)
+                                                                        seen.Add(Describe(f))
+                                                                        arm(i + 1, f)
+                                                                        f.BeginInvoke(New MethodInvoker(Sub() steps(i).Item2.Invoke(f)))
+                                                                    End Sub, prev)
+              End Sub
+        Run(Sub() arm(0, Nothing))
+        Return seen
+    End Function
 
     ''' <summary>Keeps a timer that answers windows (UI thread), for CloseLeftovers to stop.</summary>
     Public Sub KeepTimer(ByVal tm As System.Windows.Forms.Timer)
