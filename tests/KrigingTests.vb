@@ -1,7 +1,7 @@
 Imports KT3D_H2O
 
 ''' <summary>
-''' The kriging jobs J20-J23 (issue 8), run as a new user does: open a data file (which starts a new
+''' The kriging jobs J20-J23, run as a new user does: open a data file (which starts a new
 ''' project), set the grid and variogram boxes, press btn_krig, answer the dialogs.
 ''' </summary>
 Public Class KrigingTests

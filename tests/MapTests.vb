@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports KT3D_H2O
 
 ''' <summary>
-''' The map jobs (issue 11): grid extent J12, X/Y pick J13, boundary lines J19, gradient J29, clip to
+''' The map jobs: grid extent J12, X/Y pick J13, boundary lines J19, gradient J29, clip to
 ''' a polygon J30, capture colours J37 and averaging grids J38, run as a user does: a new project,
 ''' a grid on the map, the menu or button, clicks on the host's map (its MapMouseDown/Up), the
 ''' dialogs answered; then the boxes, globals and files written are read back.

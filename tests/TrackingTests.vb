@@ -1,7 +1,7 @@
 Imports KT3D_H2O
 
 ''' <summary>
-''' The particle-tracking and capture-zone jobs J24-J36 (issue 9), run as a user does: a new project,
+''' The particle-tracking and capture-zone jobs J24-J36, run as a user does: a new project,
 ''' a head grid on the map (51 x 51 nodes, 20 m, from (0, 0)), the tracking boxes, btn_track (or the
 ''' menu item, the map click), the dialogs answered; then the files written are read back.
 ''' K 100 and porosity 0.2 throughout, so a gradient of 0.001 gives a seepage velocity of 0.5.
