@@ -265,7 +265,8 @@ Public Class frmEvOpt
         For j = 0 To DGV_grdfiles.Rows.Count - 2
             DGV_grdfiles.Rows(j).Selected = False
         Next
-        If num_selected_events > 0 Then
+        ' A single-event run counts one event without a selection list.
+        If num_selected_events > 0 And Not selected_events Is Nothing Then
             For i = 1 To num_selected_events
                 For j = 0 To DGV_grdfiles.Rows.Count - 1
                     ' Only the first row whose event matches is reselected for each stored

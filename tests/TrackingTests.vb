@@ -368,6 +368,16 @@ Public Class TrackingTests
         Assert.Equal(206, p(p.Length - 1).x, 3) : Assert.Equal(500, p(p.Length - 1).y, 3)
     End Sub
 
+    ' A single-event track counts one event and chooses none; in a session that has chosen no
+    ' events yet (as at the start), the event selector opened next still fills and the transient
+    ' tracker runs.
+    <Fact>
+    Public Sub EventSelectorOpensAfterSingleEventTrack()
+        mPublics.selected_events = Nothing
+        ShiftRightClickTracksFromClickedPoint()
+        TransientTrackerCrossesStressPeriods()
+    End Sub
+
     ' J32, J33, J34, J36 on two events' capture grids (3 x 3 cells of 100 m; W1 captures give 11, W2
     ' 12): the frequency map gives each cell's share of events captured by any well; the per-well
     ' map for W2 alone (combined) the share captured by W2; the composite target the cells at or
