@@ -19,6 +19,14 @@ Public Class MapTests
         Return f
     End Function
 
+    ' A new project (NewProject) with head.asc, h = 100 - 0.001 x, written and added to the map.
+    Private Function NewProjectOnHeadMap(ByVal name As String) As frmKT3D
+        Dim f = NewProject(name)
+        WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
+        UI.Run(Sub() Host.Main.Layers.Add(Path.Combine(dir, "head.asc")))
+        Return f
+    End Function
+
     ' The pixel of the map point (x, y) on the host's map.
     Private Shared Function Pixel(ByVal x As Double, ByVal y As Double) As Drawing.Point
         Dim px, py As Double
@@ -48,10 +56,8 @@ Public Class MapTests
     ' boxes); OK writes the extent to the main window, with the cell sizes for its nodes.
     <Fact>
     Public Sub GridExtentDrawnOnMapAndWrittenBack()
-        Dim f = NewProject("ge")
-        WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
+        Dim f = NewProjectOnHeadMap("ge")
         UI.Run(Sub()
-                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
                    f.tsm_grid.PerformClick()
                    f.btn_gridExt.PerformClick()
                    Dim ge = mPublics.mGE
@@ -81,10 +87,8 @@ Public Class MapTests
     ' to the other give its 4 corners.
     <Fact>
     Public Sub CustomShapesDrawnOnMap()
-        Dim f = NewProject("cs")
-        WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
+        Dim f = NewProjectOnHeadMap("cs")
         UI.Run(Sub()
-                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
                    f.cb_partloc_type.SelectedIndex = 2
                    Dim pl = mPublics.mPL
                    Dim pts = {({200.0, 200.0}), ({200.0, 800.0}), ({800.0, 800.0}), ({800.0, 200.0})}
@@ -138,11 +142,9 @@ Public Class MapTests
     ' no dialog waits for it: the Theis table stays as it was and stays hidden.
     <Fact>
     Public Sub PickedPointGoesToTheDialogThatAskedForIt()
-        Dim f = NewProject("xy")
-        WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
+        Dim f = NewProjectOnHeadMap("xy")
         UI.Answer("dlg_Theis", Sub(d) CType(d, dlg_Theis).btn_getline1.PerformClick())
         UI.Run(Sub()
-                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
                    mPublics.theiswelldata = New Object(,) {{True}, {100.0}, {100.0}, {-500.0}, {"T1"}, {"R"}, {"Extraction"}}
                    f.TheisWellsToolStripMenuItem.PerformClick()
                End Sub)
@@ -176,12 +178,10 @@ Public Class MapTests
     ' boxes. The plot menu writes <project>_BL.shp with that line and adds it to the map.
     <Fact>
     Public Sub BoundaryLineDrawnOnMapAndPlotted()
-        Dim f = NewProject("bl")
-        WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
+        Dim f = NewProjectOnHeadMap("bl")
         Dim a, b As Double()
         UI.Answer("Select the output File", ChooseFile(Path.Combine(dir, "bl_BL.shp")))
         UI.Run(Sub()
-                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
                    f.tsm_drift.PerformClick()
                    f.tb_lX1_S.Text = "100" : f.tb_lY1_S.Text = "100" : f.tb_lX1_e.Text = "100" : f.tb_lY1_E.Text = "900"
                    f.btn_getline1.PerformClick()
