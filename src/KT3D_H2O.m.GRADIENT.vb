@@ -43,11 +43,12 @@ Module m_grad
 
 
         Try
-            ' If tracing throws, the gradient form is closed and the code below still runs.
+            ' If tracing throws, the gradient form is closed and nothing below runs.
             mKT3D.run_track_grad(Cx, Cy)
 
         Catch ex As Exception
             mGrad.Close()
+            Exit Sub
 
         End Try
 
@@ -62,17 +63,20 @@ Module m_grad
                 If LayerType = MapWindow.Interfaces.eLayerType.Grid Then
                     Gname = g_MW.Layers(selectedLayer).FileName
                     zg = New MapWinGIS.Grid
-                    zg.Open(Gname, MapWinGIS.GridDataType.DoubleDataType, True, MapWinGIS.GridFileType.UseExtension, Nothing)
+                    If Not zg.Open(Gname, MapWinGIS.GridDataType.DoubleDataType, True, MapWinGIS.GridFileType.UseExtension, Nothing) Then Exit Sub
 
                 End If
             End If
 
         Catch ex As Exception
+            Exit Sub
         End Try
+        If zg Is Nothing Then Exit Sub
 
         ' One slot per point of trace 0; PArray(0) stays 0 so distances start at the first point.
         Dim ZArray(ip(0) - 1) As Double
         Dim PArray(ip(0) - 1) As Double
+        Try
 
         For vv As Integer = 0 To totpart - 1
             For jj As Integer = 1 To ip(vv) - 1
@@ -144,7 +148,11 @@ Module m_grad
                     Azimuth = 180 + Azimuth
                 End If
             ElseIf yanf = yend Then
-                Azimuth = 180 + 90
+                If v1 > v2 Then
+                    Azimuth = 90
+                Else
+                    Azimuth = 180 + 90
+                End If
             Else
                 Azimuth = Math.Asin((xend - xanf) / Distance) * 180 / Math.PI
                 If v1 > v2 Then 'downhill
@@ -180,9 +188,9 @@ Module m_grad
 
         Else
             If yanf < yend Then
-                Azimuth = 180
+                If v1 > v2 Then Azimuth = 0 Else Azimuth = 180
             Else
-                Azimuth = 0
+                If v1 > v2 Then Azimuth = 180 Else Azimuth = 0
             End If
         End If
 
@@ -198,7 +206,9 @@ Module m_grad
         mGrad.tb_EY.Text = yp(0, ip(0) - 1)
 
         ' The grid is closed before charting; the arrays already hold the sampled values.
-        zg.Close()
+        Finally
+            zg.Close()
+        End Try
         CreateGraph(mGrad.ZG, PArray, ZArray)
         mGrad.ZG.Invalidate()
     End Sub

@@ -211,12 +211,13 @@ Public Class MapTests
     ' J29: with the gradient tool open, a right-click on a head grid falling 0.001 to the
     ' north-east (3:4) tracks a particle down the gradient from the clicked point and gives the
     ' start and end points, their heads, the gradient 0.001 and the azimuth 36.9 degrees, and
-    ' plots the heads along the path.
+    ' plots the heads along the path. On a grid falling due east the azimuth is 90.
     <Fact>
     Public Sub GradientAlongTrackedPath()
         Dim f = NewProject("gr")
         Dim h = Function(x As Double, y As Double) 100 - 0.0006 * x - 0.0008 * y
         WriteGrid("head.asc", h)
+        WriteGrid("east.asc", Function(x As Double, y As Double) 100 - 0.001 * x)
         UI.Run(Sub()
                    Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
                    f.tb_maxtime.Text = "800"
@@ -234,6 +235,9 @@ Public Class MapTests
                    Assert.InRange(CDbl(g.tb_azimuth.Text), 36.5, 37.3)
                    Assert.Single(g.ZG.GraphPane.CurveList)
                    Assert.True(g.ZG.GraphPane.CurveList(0).Points.Count > 1)
+                   Host.Main.Layers.Add(Path.Combine(dir, "east.asc"))
+                   Host.Main.Plugin.MapMouseDown(2, 0, p.X, p.Y, False)
+                   Assert.Equal(90.0, CDbl(g.tb_azimuth.Text), 1)
                    g.btn_OK.PerformClick()
                    Assert.True(f.Visible)
                End Sub)
