@@ -181,6 +181,7 @@ Imports System.ComponentModel
     For i As Integer = 0 To 3
       If buttons(i).Contains(e.Location) Then
         _currentSelected = i
+        _LineStyle = CType(i, MapWinGIS.tkLineStipple)
 
         If m_Handle <> -1 Then
 
@@ -189,6 +190,8 @@ Imports System.ComponentModel
           g_MW.Layers(g_MW.Layers.CurrentLayer).LineStipple = i
 
         End If
+
+        OnSelectedLineStyleChanged(EventArgs.Empty)
 
 
       End If
@@ -216,6 +219,7 @@ Imports System.ComponentModel
   Protected Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
     Dim newBrush As Brush = New SolidBrush(CustomColors.ColorPickerBackgroundDocked)
     pevent.Graphics.FillRectangle(newBrush, pevent.ClipRectangle)
+    newBrush.Dispose()
   End Sub
 
   ''' <summary>
@@ -302,6 +306,7 @@ Imports System.ComponentModel
     ' The sample line runs at y + 10, the middle of the 20 px row.
     graphics.DrawLine(newPen, x + 3, y + 2 + 8, x + 120, y + 2 + 8)
 
+    newPen.Dispose()
     hoverBrush.Dispose()
     downBrush.Dispose()
     selectedAndHoverBrush.Dispose()
