@@ -141,6 +141,7 @@ Imports System.ComponentModel
     Dim toolY As Integer = 0
 
     If Me.Owner Is Nothing Then Return New Point(5, 5)
+    If Me.Parent.Parent Is Nothing Then Return New Point(0, 0)
     ' ToolStrip orientation 0 is Horizontal.
     Select Case CInt(Me.Parent.Orientation)
       Case 0
@@ -159,9 +160,9 @@ Imports System.ComponentModel
           End If
 
           ' Shifts left by the overflow past the container's right edge. Example: Left 0, toolX
-          ' 400, width 122 and Right 480 give an overflow of 42, so toolX becomes 358.
-          If Me.Parent.Left + toolX + LineWidthPicker.PreferredWidth > Me.Parent.Parent.Right Then
-            paneloverlapsright = Me.Parent.Left + toolX + LineWidthPicker.PreferredWidth - Me.Parent.Parent.Right
+          ' 400, width 122 and client width 480 give an overflow of 42, so toolX becomes 358.
+          If Me.Parent.Left + toolX + LineWidthPicker.PreferredWidth > Me.Parent.Parent.ClientSize.Width Then
+            paneloverlapsright = Me.Parent.Left + toolX + LineWidthPicker.PreferredWidth - Me.Parent.Parent.ClientSize.Width
             toolX -= paneloverlapsright
           End If
           Return New Point(toolX, Me.Parent.Height)
@@ -176,8 +177,8 @@ Imports System.ComponentModel
             toolX += 9
           End If
 
-          If Me.Parent.Left + toolX + LineWidthPicker.PreferredWidth > Me.Parent.Parent.Right Then
-            paneloverlapsright = Me.Parent.Left + toolX + LineWidthPicker.PreferredWidth - Me.Parent.Parent.Right
+          If Me.Parent.Left + toolX + LineWidthPicker.PreferredWidth > Me.Parent.Parent.ClientSize.Width Then
+            paneloverlapsright = Me.Parent.Left + toolX + LineWidthPicker.PreferredWidth - Me.Parent.Parent.ClientSize.Width
             toolX -= paneloverlapsright
           End If
           ' A negative y opens the pop-up above a bottom-docked strip.
@@ -197,8 +198,8 @@ Imports System.ComponentModel
             toolY += 9
           End If
 
-          If Me.Parent.Top + toolY + LineWidthPicker.PreferredHeight + nearestWidthPicker > Me.Parent.Parent.Bottom Then
-            paneloverlapsdown = Me.Parent.Top + toolY + LineWidthPicker.PreferredHeight + nearestWidthPicker - Me.Parent.Parent.Bottom
+          If Me.Parent.Top + toolY + LineWidthPicker.PreferredHeight + nearestWidthPicker > Me.Parent.Parent.ClientSize.Height Then
+            paneloverlapsdown = Me.Parent.Top + toolY + LineWidthPicker.PreferredHeight + nearestWidthPicker - Me.Parent.Parent.ClientSize.Height
             toolY -= paneloverlapsdown
           End If
           Return New Point(Me.Parent.Width, toolY)
@@ -213,8 +214,8 @@ Imports System.ComponentModel
             toolY += 9
           End If
 
-          If Me.Parent.Top + toolY + LineWidthPicker.PreferredHeight + nearestWidthPicker > Me.Parent.Parent.Bottom Then
-            paneloverlapsdown = Me.Parent.Top + toolY + LineWidthPicker.PreferredHeight + nearestWidthPicker - Me.Parent.Parent.Bottom
+          If Me.Parent.Top + toolY + LineWidthPicker.PreferredHeight + nearestWidthPicker > Me.Parent.Parent.ClientSize.Height Then
+            paneloverlapsdown = Me.Parent.Top + toolY + LineWidthPicker.PreferredHeight + nearestWidthPicker - Me.Parent.Parent.ClientSize.Height
             toolY -= paneloverlapsdown
           End If
           ' A negative x opens the pop-up to the left of a right-docked strip.
