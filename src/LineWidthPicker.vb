@@ -214,6 +214,7 @@ Imports System.ComponentModel
   Protected Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
     Dim newBrush As Brush = New SolidBrush(CustomColors.ColorPickerBackgroundDocked)
     pevent.Graphics.FillRectangle(newBrush, pevent.ClipRectangle)
+    newBrush.Dispose()
   End Sub
 
   Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -328,6 +329,7 @@ Imports System.ComponentModel
     selectedAndHoverBrush.Dispose()
     selectedBorder.Dispose()
     buttonBorder.Dispose()
+    newPen.Dispose()
 
     Return selectionRect
 
