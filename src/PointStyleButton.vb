@@ -34,11 +34,9 @@ Public Class PointStyleButton
         End Get
         Set(ByVal value As PointStyleType)
             ' Setting the picker raises its own change event, which
-            ' HandleSelectedPointStyleChanged forwards. One set here therefore raises
-            ' SelectedPointStyleChanged twice and refreshes the strip twice.
+            ' HandleSelectedPointStyleChanged forwards, so that handler refreshes the strip
+            ' and raises SelectedPointStyleChanged.
             Me._PointStylePicker.PointStyle = value
-            Me.Refresh()
-            Me.OnSelectedPointStyleChanged(EventArgs.Empty)
         End Set
     End Property
 
@@ -232,6 +230,7 @@ Public Class PointStyleButton
         ''ToolstripPanel left and right 
 
         'so direst if vetical is parent..
+        If Me.Parent.Parent Is Nothing Then Return New Point(0, 0)
         If Me.Parent.Orientation = Orientation.Horizontal Then
 
             'if the toolstrip or toolstripcontainer is horizontal
@@ -253,9 +252,9 @@ Public Class PointStyleButton
                 'Shift the offset icase the left bar goes off the edge of the screen.
                 Dim missFit As Integer
                 ' Shifts left so the picker ends at the container's right edge. Left 0, offset
-                ' 300, width 173 and right 400 give missFit 73 and offset 227.
-                If Parent.Left + widthOffSet + PointStylePicker.PreferredWidth > Parent.Parent.Right Then
-                    missFit = Parent.Left + widthOffSet + PointStylePicker.PreferredWidth - Parent.Parent.Right
+                ' 300, width 173 and client width 400 give missFit 73 and offset 227.
+                If Parent.Left + widthOffSet + PointStylePicker.PreferredWidth > Parent.Parent.ClientSize.Width Then
+                    missFit = Parent.Left + widthOffSet + PointStylePicker.PreferredWidth - Parent.Parent.ClientSize.Width
                     widthOffSet -= missFit
                 End If
 
@@ -278,8 +277,8 @@ Public Class PointStyleButton
 
                     'Shift the offset icase the left bar goes off the edge of the screen.
                     Dim missFit As Integer
-                    If Parent.Left + widthOffSet + PointStylePicker.PreferredWidth > Parent.Parent.Right Then
-                        missFit = Parent.Left + widthOffSet + PointStylePicker.PreferredWidth - Parent.Parent.Right
+                    If Parent.Left + widthOffSet + PointStylePicker.PreferredWidth > Parent.Parent.ClientSize.Width Then
+                        missFit = Parent.Left + widthOffSet + PointStylePicker.PreferredWidth - Parent.Parent.ClientSize.Width
                         widthOffSet -= missFit
                     End If
 
@@ -308,8 +307,8 @@ Public Class PointStyleButton
                 Dim leftoffset As Integer = 50
                 'Shift the offset icase the left bar goes off the edge of the screen.
                 Dim missfit As Integer
-                If Parent.Top + heightOffSet + PointStylePicker.PreferredHeight + leftoffset > Parent.Parent.Bottom Then
-                    missfit = Parent.Top + heightOffSet + PointStylePicker.PreferredHeight + leftoffset - Parent.Parent.Bottom
+                If Parent.Top + heightOffSet + PointStylePicker.PreferredHeight + leftoffset > Parent.Parent.ClientSize.Height Then
+                    missfit = Parent.Top + heightOffSet + PointStylePicker.PreferredHeight + leftoffset - Parent.Parent.ClientSize.Height
                     heightOffSet -= missfit
 
                 End If
@@ -333,8 +332,8 @@ Public Class PointStyleButton
                     Dim rightoffset As Integer = 50
                     'Shift the offset icase the left bar goes off the edge of the screen.
                     Dim missfit As Integer
-                    If Parent.Top + heightOffSet + PointStylePicker.PreferredHeight + rightoffset > Parent.Parent.Bottom Then
-                        missfit = Parent.Top + heightOffSet + PointStylePicker.PreferredHeight + rightoffset - Parent.Parent.Bottom
+                    If Parent.Top + heightOffSet + PointStylePicker.PreferredHeight + rightoffset > Parent.Parent.ClientSize.Height Then
+                        missfit = Parent.Top + heightOffSet + PointStylePicker.PreferredHeight + rightoffset - Parent.Parent.ClientSize.Height
                         heightOffSet -= missfit
                     End If
 
