@@ -30,7 +30,7 @@ Partial Friend Class PointStylePicker
     ''' Layer handle the picker edits. -1 means no layer, and then nothing is read from or written
     ''' to the map.
     ''' </summary>
-    Private m_Handle As Integer
+    Private m_Handle As Integer = -1
     Private m_AutoApply As Boolean = True
 
 #End Region
@@ -116,7 +116,7 @@ Partial Friend Class PointStylePicker
 
     ''' <summary>
     ''' Does not touch m_Handle, so a click acts on the layer set by the last layer-aware Show, or
-    ''' on handle 0 if there was none.
+    ''' on no layer if there was none.
     ''' </summary>
     Public Sub Show(ByVal startLocation As Point)
         _contextForm = New ContextMenuForm()
@@ -295,6 +295,8 @@ Partial Friend Class PointStylePicker
                         mPublics.g_MW.Layers.Item(m_Handle).PointType = CType(Points(r, 0), MapWinGIS.tkPointType)
                         mPublics.g_MW.View.Redraw()
                     End If
+                    _PointSize = 9 - c
+                    Me.PointStyle = CType(r, PointStyleType)
                 End If
             Next
         Next
@@ -317,6 +319,7 @@ Partial Friend Class PointStylePicker
     Protected Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
         Dim brush As Brush = New SolidBrush(CustomColors.ColorPickerBackgroundDocked)
         pevent.Graphics.FillRectangle(brush, pevent.ClipRectangle)
+        brush.Dispose()
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
