@@ -59,8 +59,8 @@ Module XmlProjectFile
         ' file refers to.
         m_Doc.XmlResolver = Nothing
 
-        ' Any error not handled inside this Try ends the load silently. Values assigned before the
-        ' failing element stay set, later ones keep what they held, and no message is shown. Every
+        ' Any error not handled inside this Try ends the load and is shown in a message box. Values
+        ' assigned before the failing element stay set, and later ones keep what they held. Every
         ' element read without a Nothing check or its own Try is required.
         Try
             'Open our xml file
@@ -349,14 +349,12 @@ Module XmlProjectFile
             Dim tmpWellNode As XmlElement
             ' When a section is absent, the matching global array keeps whatever it held before
             ' this load.
-            If Not wellnode Is Nothing Then
+            ' An empty section, as a save writes when no rows are selected, counts as absent.
+            If Not wellnode Is Nothing AndAlso wellnode.ChildNodes.Count > 0 Then
                 ' nwell is the child count, and each Well-k element is looked up by name. Names
                 ' must therefore run from Well-1 to Well-nwell. A missing name makes tmpWellNode
                 ' Nothing; that column is reported and left empty, and reading continues.
                 nwell = wellnode.ChildNodes.Count
-                ' An empty Well_Drift_Data element has no child 0. This line then throws into the
-                ' outer handler and ends the whole load. The same holds for the other data
-                ' sections below.
                 Dim nw_attrib As Integer = wellnode.ChildNodes.Item(0).Attributes.Count
                 If mPublics.stochastic Then
                     ' Row 8 holds the event and exists only in stochastic mode. Rows 0-7 are
@@ -398,7 +396,7 @@ Module XmlProjectFile
             ''read theis well  data
             Dim theiswellnode As XmlElement = m_ParentNode.Item("Theis_Well_Data")
             Dim tmpTNode As XmlElement
-            If Not theiswellnode Is Nothing Then
+            If Not theiswellnode Is Nothing AndAlso theiswellnode.ChildNodes.Count > 0 Then
                 ' nwell is reused here. When both well sections exist, it ends up holding the
                 ' Theis-well count.
                 nwell = theiswellnode.ChildNodes.Count
@@ -435,7 +433,7 @@ Module XmlProjectFile
 
             Dim linenode As XmlElement = m_ParentNode.Item("Line_Drift_Data")
             Dim tmpLineNode As XmlElement
-            If Not linenode Is Nothing Then
+            If Not linenode Is Nothing AndAlso linenode.ChildNodes.Count > 0 Then
                 Dim nline As Integer = linenode.ChildNodes.Count
                 Dim nLine_attrib As Integer = linenode.ChildNodes.Item(0).Attributes.Count
                 If mPublics.stochastic Then
@@ -518,7 +516,7 @@ Module XmlProjectFile
 
             Dim pondnode As XmlElement = m_ParentNode.Item("Pond_Drift_Data")
             Dim tmpPondNode As XmlElement
-            If Not pondnode Is Nothing Then
+            If Not pondnode Is Nothing AndAlso pondnode.ChildNodes.Count > 0 Then
                 Dim npond As Integer = pondnode.ChildNodes.Count
                 Dim pond_attrib As Integer = pondnode.ChildNodes.Item(0).Attributes.Count
                 If mPublics.stochastic Then
@@ -551,7 +549,7 @@ Module XmlProjectFile
 
             Dim irrpondnode As XmlElement = m_ParentNode.Item("IRRPond_Drift_Data")
             Dim tmpIPondNode As XmlElement
-            If Not irrpondnode Is Nothing Then
+            If Not irrpondnode Is Nothing AndAlso irrpondnode.ChildNodes.Count > 0 Then
                 Dim nIpond As Integer = irrpondnode.ChildNodes.Count
                 Dim irrpond_attrib As Integer = irrpondnode.ChildNodes.Item(0).Attributes.Count
                 ' The row count follows the first IPond's attribute count, not the stochastic
@@ -578,6 +576,7 @@ Module XmlProjectFile
                 Next
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -611,9 +610,11 @@ Module XmlProjectFile
             Do While True
                 Try
                     tmpnode = kt3d_data.Item("Point-" & lrow)
-                    ' An empty X_Coord ends the loop without the trim in the handler. marray then
-                    ' keeps all 65537 columns, and lrow stays at the empty point's index.
+                    ' An empty X_Coord ends the loop, and marray is trimmed to the last point read,
+                    ' as in the handler.
                     If tmpnode.Attributes.Item("X_Coord.").InnerText = vbNullString Then
+                        lrow = lrow - 1
+                        ReDim Preserve marray(0 To lcol, 0 To lrow)
                         Exit Do
                     End If
                     ' A missing Selected attribute counts as selected.
@@ -654,6 +655,8 @@ Module XmlProjectFile
                 Try
                     tmpnode = kt3d_data.Item("Point-" & lrow)
                     If tmpnode.Attributes.Item("X_Coord.").InnerText = vbNullString Then
+                        lrow = lrow - 1
+                        ReDim Preserve marray(0 To 5, 0 To lrow)
                         Exit Do
                     End If
                     Try
@@ -1411,7 +1414,7 @@ Module XmlProjectFile
                 Dim Extv As System.Xml.XmlAttribute
 
                 ' With a header, row 0 holds labels and columns 1 to nrows are data. Without one,
-                ' columns 0 to nrows - 1 are written as Point-1 to Point-nrows.
+                ' columns 0 to nrows are written as Point-1 to Point-(nrows + 1).
                 If header_exists Then
                     For i = 1 To nrows
                         ptel = m_Doc.CreateElement("Point-" & i)
@@ -1438,7 +1441,7 @@ Module XmlProjectFile
                         Parent.AppendChild(ptel)
                     Next
                 Else
-                    For i = 0 To nrows - 1
+                    For i = 0 To nrows
                         ptel = m_Doc.CreateElement("Point-" & i + 1)
                         x_coord = m_Doc.CreateAttribute("X_Coord.")
                         y_coord = m_Doc.CreateAttribute("Y_Coord.")
@@ -1522,9 +1525,9 @@ Module XmlProjectFile
                         Parent.AppendChild(ptel)
                     Next
                 Else
-                    nrows = lrow - 1
+                    nrows = lrow
                     For i = 0 To nrows
-                        ptel = m_Doc.CreateElement("Point-" & i)
+                        ptel = m_Doc.CreateElement("Point-" & i + 1)
                         x_coord = m_Doc.CreateAttribute("X_Coord.")
                         y_coord = m_Doc.CreateAttribute("Y_Coord.")
                         varbl = m_Doc.CreateAttribute("Variable")

@@ -75,7 +75,8 @@ Public Class ProjectTests
     End Sub
 
     ' J04: File > Open reads a project back into the globals and the form; Min and Max data as
-    ' saved (3 and 6), not the number of data rows (7).
+    ' saved (3 and 6), not the number of data rows (7). A multi-event project whose data have no
+    ' header row keeps all its points.
     <Fact>
     Public Sub OpenProjectFillsForm()
         Dim f = FileNew("j04")
@@ -96,6 +97,10 @@ Public Class ProjectTests
         Assert.Equal({33, 3, 6}, {KT3D_H2O.nx, KT3D_H2O.ndmin, KT3D_H2O.ndmax})
         UI.Run(Sub() Assert.Equal({"33", "3", "6"}, {f.nx_box.Text, f.ndmin_box.Text, f.ndmax_box.Text}))
         Assert.EndsWith("j04b.par", KT3D_H2O.parfile)
+
+        Dim g = NewHeadProject("j04c", ".xpars", {"100,100,100.2,A", "900,100,99.4,B"}, False)
+        SaveAndOpen(g, "j04d.xpars")
+        Assert.Equal(4, KT3D_H2O.marray.GetUpperBound(1))
     End Sub
 
     ' J05: File > Save as .xpars switches to the multi-event mode and writes the edited boxes.
