@@ -198,6 +198,8 @@ Module _3D
         Else
             g.DrawString(axis, Font, Brushes.Black, midx + x * (unitx + myOffset), midy - y * (unity + myOffset))
         End If
+        Font.Dispose()
+        format.Dispose()
 
     End Sub
     'three dimensions
@@ -213,6 +215,7 @@ Module _3D
         ' Screen y grows downward, so the y coordinate is subtracted from midy while x is added to
         ' midx.
         g.DrawLine(pn, midx + mtrx(1, p1) * (unitx + myPersp1), midy - mtrx(2, p1) * (unity + myPersp1), midx + mtrx(1, p2) * (unitx + myPersp2), midy - mtrx(2, p2) * (unity + myPersp2))
+        pn.Dispose()
 
     End Sub
     ''' <summary>
@@ -248,6 +251,10 @@ Module _3D
         End If
         g.DrawPolygon(borderPen, m_p3)
         g.FillPolygon(b2, m_p3)
+        b.Dispose()
+        bb.Dispose()
+        borderPen.Dispose()
+        b2.Dispose()
 
         showP = True
         If showP Then
@@ -290,6 +297,8 @@ Module _3D
         Else
             myOffset = 0
         End If
+        Font.Dispose()
+        format.Dispose()
 
     End Sub
     Sub drawLineP(ByVal i As Integer, ByVal p1 As Integer, ByVal p2 As Integer, ByVal mtrx(,) As Single, ByRef g As System.Drawing.Graphics)
