@@ -21,9 +21,14 @@ Public Class CalendarCell
         ' EditType returns CalendarEditingControl.
         Dim ctl As CalendarEditingControl = CType(DataGridView.EditingControl, CalendarEditingControl)
 
+        ' An empty or null cell starts the picker at the default new row value. Otherwise
         ' CDate must be able to convert the cell value, so it has to hold a date or a string
         ' in a date format the current culture accepts.
-        ctl.Value = CDate(Value)
+        If Value Is Nothing OrElse IsDBNull(Value) OrElse (TypeOf Value Is String AndAlso CStr(Value).Length = 0) Then
+            ctl.Value = CDate(DefaultNewRowValue)
+        Else
+            ctl.Value = CDate(Value)
+        End If
     End Sub
 
     Public Overrides ReadOnly Property EditType() As Type
