@@ -95,23 +95,24 @@ Public Class dlg_2DPond
         nrows = dgv_well.Rows.Count - 2
         ' Ponddriftdata by first index holds 0 selected flag, 1 X, 2 Y, 3 pond ID, 4 drift term, 5
         ' strength and 6 radius; the second index is the row. It is resized and filled before
-        ' every check has passed, so a False return leaves it partly overwritten.
+        ' every check has passed, so a False return puts the previous array back.
+        Dim saved As Object = Ponddriftdata
         ReDim Ponddriftdata(6, nrows)
         For i = 0 To nrows
             Ponddriftdata(0, i) = dgv_well.Rows(i).Cells(0).Value
 
-            If Not check_numeric(1, i) Then Return False
+            If Not check_numeric(1, i) Then Ponddriftdata = saved : Return False
             Ponddriftdata(1, i) = dgv_well.Rows(i).Cells(1).Value
-            If Not check_numeric(2, i) Then Return False
+            If Not check_numeric(2, i) Then Ponddriftdata = saved : Return False
             Ponddriftdata(2, i) = dgv_well.Rows(i).Cells(2).Value
             Ponddriftdata(3, i) = dgv_well.Rows(i).Cells(3).Value
-            If Not check_numeric(4, i) Then Return False
+            If Not check_numeric(4, i) Then Ponddriftdata = saved : Return False
             ' Must follow check_numeric, because CInt on a non-numeric value throws.
-            If Not check_Integer(4, i) Then Return False
+            If Not check_Integer(4, i) Then Ponddriftdata = saved : Return False
             Ponddriftdata(4, i) = dgv_well.Rows(i).Cells(4).Value
-            If Not check_numeric(5, i) Then Return False
+            If Not check_numeric(5, i) Then Ponddriftdata = saved : Return False
             Ponddriftdata(5, i) = dgv_well.Rows(i).Cells(5).Value
-            If Not check_numeric(6, i) Then Return False
+            If Not check_numeric(6, i) Then Ponddriftdata = saved : Return False
             Ponddriftdata(6, i) = dgv_well.Rows(i).Cells(6).Value
         Next
         For i = 0 To Ponddriftdata.GetUpperBound(1)
@@ -123,6 +124,7 @@ Public Class dlg_2DPond
                     MsgBox("There are duplicates in data in row " & i + 1 & " and row " & j + 1, MsgBoxStyle.Critical)
                     dgv_well.FirstDisplayedScrollingRowIndex = j : dgv_well.FirstDisplayedScrollingColumnIndex = 1
                     dgv_well.Rows(j).Cells(1).Selected = True
+                    Ponddriftdata = saved
                     Return False
                 End If
             Next
@@ -430,6 +432,7 @@ Public Class dlg_2DPond
             header_exists = True
             GroupBox7.Enabled = True
             If Not read_excel2007file(fnam, warray, lcol, lrow) Then
+                er = 1
                 Exit Sub
             End If
             DGV_excel.ColumnCount = lcol + 1
@@ -438,14 +441,16 @@ Public Class dlg_2DPond
             header_exists = True
             GroupBox7.Enabled = True
             If Not read_access(fnam, warray, lcol, lrow) Then
+                er = 1
                 Exit Sub
 
             End If
             popul_dgv_w_header(warray, lcol, lrow)
 
-        ElseIf System.IO.Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(System.IO.Path.GetExtension(fnam)) = ".shp" Then
             header_exists = True
             If Not read_polygon_shp(fnam, warray, lcol, lrow) Then
+                er = 1
                 Exit Sub
             End If
             popul_dgv_w_header(warray, lcol, lrow)
@@ -480,7 +485,7 @@ Public Class dlg_2DPond
         Dim point0 As New MapWinGIS.Point
         Dim shpfl As New MapWinGIS.Shapefile
         Dim point1 As New MapWinGIS.Point
-        Dim shpfile As MapWinGIS.Shapefile
+        Dim shpfile As MapWinGIS.Shapefile = Nothing
         Dim xmin, xmax, ymin, ymax As Double
         Try
             shpfile = New MapWinGIS.Shapefile
@@ -572,6 +577,8 @@ Public Class dlg_2DPond
         Catch x As Exception
             MessageBox.Show(x.Message)
             Return False
+        Finally
+            If shpfile IsNot Nothing Then shpfile.Close()
         End Try
         Return True
     End Function
@@ -680,7 +687,7 @@ Public Class dlg_2DPond
                 ' Index 0 for radius writes 1 into the grid through a small array whose column 0
                 ' holds 1 from row 1 on.
                 Dim r(1, lrow) As Integer
-                For i = 1 To lrow
+                For i = 0 To lrow
                     r(0, i) = 1
                 Next
                 populate_dgw_well(cb_radius.SelectedIndex, lrow, r, 6)
@@ -726,10 +733,8 @@ Public Class dlg_2DPond
         fd.Title = fdlogTitle
         fd.Filter = strFilter
         fd.FileName = filename
-        ' Cancelling here closes the whole dialog with Cancel, not just the file picker.
         If fd.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then
-            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-            Me.Close()
+            Exit Sub
         Else
             filename = fd.FileName
 
@@ -767,6 +772,7 @@ Public Class dlg_2DPond
                 e.RowBounds.Location.Y + 4, _
                 strFormat)
         End Using
+        strFormat.Dispose()
     End Sub
 #Region "Moving the dialog without border"
     ''' <summary>
