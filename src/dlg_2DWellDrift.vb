@@ -83,6 +83,10 @@ Public Class dlg_2DWellDrift
     Function OK() As Boolean
         ' Rows.Count includes the grid's blank new-row placeholder, so Count - 2 is the index of
         ' the last real row and the upper bound of the array.
+        For i = 0 To dgv_well.Rows.Count - 2
+            If check_numeric(1, i) = False OrElse check_numeric(2, i) = False OrElse check_numeric(3, i) = False Then Return False
+            If check_numeric(5, i) = False OrElse check_Integer(5, i) = False Then Return False
+        Next
         nwell = dgv_well.Rows.Count - 2
         ReDim weldriftdata(7, nwell)
         For i = 0 To dgv_well.Rows.Count - 2
@@ -144,7 +148,7 @@ Public Class dlg_2DWellDrift
                     If gridcol = 6 Then
                         ' Only True/False and r/R/n/N are accepted for the recovery flag; any
                         ' other value skips the row and leaves its checkbox as it was.
-                        If warray(col + 1, i).ToString <> "True" And warray(col + 1, i).ToString <> "False" And warray(col + 1, i).ToString <> "n" And warray(col + 1, i).ToString <> "N" And warray(col + 1, i).ToString <> "r" And warray(col + 1, i).ToString <> "R" Then
+                        If Convert.ToString(warray(col + 1, i)) <> "True" And Convert.ToString(warray(col + 1, i)) <> "False" And Convert.ToString(warray(col + 1, i)) <> "n" And Convert.ToString(warray(col + 1, i)) <> "N" And Convert.ToString(warray(col + 1, i)) <> "r" And Convert.ToString(warray(col + 1, i)) <> "R" Then
                             Continue For
                         Else
                             If warray(col + 1, i) = "n" Or warray(col + 1, i) = "N" Or warray(col + 1, i) = "False" Then
@@ -173,7 +177,7 @@ Public Class dlg_2DWellDrift
                 ' - 1.
                 For i = 1 To lrow
                     If gridcol = 6 Then
-                        If warray(col + 1, i).ToString <> "True" And warray(col + 1, i).ToString <> "False" And warray(col + 1, i).ToString <> "n" And warray(col + 1, i).ToString <> "N" And warray(col + 1, i).ToString <> "r" And warray(col + 1, i).ToString <> "R" Then
+                        If Convert.ToString(warray(col + 1, i)) <> "True" And Convert.ToString(warray(col + 1, i)) <> "False" And Convert.ToString(warray(col + 1, i)) <> "n" And Convert.ToString(warray(col + 1, i)) <> "N" And Convert.ToString(warray(col + 1, i)) <> "r" And Convert.ToString(warray(col + 1, i)) <> "R" Then
                             Continue For
                         Else
                             If warray(col + 1, i) = "n" Or warray(col + 1, i) = "N" Or warray(col + 1, i) = "False" Then
@@ -200,6 +204,7 @@ Public Class dlg_2DWellDrift
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub populate_dgw_well_old(ByVal col As Object, ByVal lrow As Object, ByVal warray As Object, ByVal gridcol As Object)
@@ -390,12 +395,12 @@ Public Class dlg_2DWellDrift
             TableLayoutPanel1.ColumnStyles(8).Width = 60
 
             dgv_well.Columns(0).Width = 20
-            dgv_well.Columns(0).Width = 95
             dgv_well.Columns(1).Width = 95
-            dgv_well.Columns(2).Width = 70
-            dgv_well.Columns(3).Width = 100
-            dgv_well.Columns(4).Width = 60
+            dgv_well.Columns(2).Width = 95
+            dgv_well.Columns(3).Width = 70
+            dgv_well.Columns(4).Width = 100
             dgv_well.Columns(5).Width = 60
+            dgv_well.Columns(6).Width = 60
             SplitContainer3.SplitterDistance = 566
             Me.Width = 568
             Me.Height = 328
@@ -453,17 +458,17 @@ Public Class dlg_2DWellDrift
             header_exists = True
             GroupBox7.Enabled = True
             ' A failed read leaves the grid and combos unchanged.
-            If read_excel2007file(fnam, warray, lcol, lrow) = False Then Return
+            If read_excel2007file(fnam, warray, lcol, lrow) = False Then er = 1 : Return
             DGV_excel.ColumnCount = lcol + 1
             popul_dgv_w_header(warray, lcol, lrow)
         ElseIf LCase(Path.GetExtension(fnam)) = ".mdb" Or LCase(Path.GetExtension(fnam)) = ".accdb" Then
             header_exists = True
             GroupBox7.Enabled = True
-            If read_access(fnam, warray, lcol, lrow) = False Then Return
+            If read_access(fnam, warray, lcol, lrow) = False Then er = 1 : Return
             popul_dgv_w_header(warray, lcol, lrow)
-        ElseIf Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(Path.GetExtension(fnam)) = ".shp" Then
             header_exists = True
-            If read_point_shp(fnam, warray, lcol, lrow) = False Then Return
+            If read_point_shp(fnam, warray, lcol, lrow) = False Then er = 1 : Return
             popul_dgv_w_header(warray, lcol, lrow)
         Else
             GroupBox7.Enabled = True
@@ -579,9 +584,9 @@ Public Class dlg_2DWellDrift
                 populate_dgw_well(cb_drift.SelectedIndex - 1, lrow, warray, 5)
             Else
                 ' With no drift column chosen every data row gets drift 1: col is -1 here, so
-                ' populate_dgw_well reads tm(0, i), which is 1 for rows 1 to lrow.
+                ' populate_dgw_well reads tm(0, i), which is 1 for rows 0 to lrow.
                 Dim tm(1, lrow) As Integer
-                For i = 1 To lrow
+                For i = 0 To lrow
                     tm(0, i) = 1
                 Next
                 populate_dgw_well(cb_drift.SelectedIndex - 1, lrow, tm, 5)
@@ -631,8 +636,6 @@ Public Class dlg_2DWellDrift
         fd.FileName = fstring
         ' Cancelling the file choice closes the whole dialog, not just the picker.
         If fd.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-            Me.Close()
             Return
         Else
             fstring = fd.FileName
@@ -652,12 +655,13 @@ Public Class dlg_2DWellDrift
     Private Sub dgv_well_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv_well.CellContentClick
     End Sub
     Private Sub dgv_well_RowPostPaint(sender As Object, e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles dgv_well.RowPostPaint
-        Dim sf As New StringFormat()
+        Using sf As New StringFormat()
         sf.Alignment = StringAlignment.Far
         Using b As New SolidBrush(dgv_well.RowHeadersDefaultCellStyle.ForeColor)
             ' Adding 1 to the string gives a numeric sum, so rows are numbered from 1,
             ' right-aligned at X + 42 inside the 45-pixel row header.
             e.Graphics.DrawString(e.RowIndex.ToString(System.Globalization.CultureInfo.CurrentUICulture) + 1, dgv_well.DefaultCellStyle.Font, b, e.RowBounds.Location.X + 42, e.RowBounds.Location.Y + 4, sf)
+        End Using
         End Using
     End Sub
     Private _MouseDown As Boolean
