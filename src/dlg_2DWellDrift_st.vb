@@ -225,6 +225,7 @@ Public Class dlg_2DWellDrift_st
         ' longer needed.
         Me.warray = Nothing
         Me.Close()
+        Return True
     End Function
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
@@ -663,7 +664,7 @@ Public Class dlg_2DWellDrift_st
                 Exit Function
             End If
             popul_dgv_w_header(warray, lcol, lrow)
-        ElseIf Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(Path.GetExtension(fnam)) = ".shp" Then
             header_exists = True
             If Not read_point_shp(fnam, warray, lcol, lrow) Then
                 Exit Function
@@ -804,10 +805,10 @@ Public Class dlg_2DWellDrift_st
                 populate_dgw_well(cb_drift.SelectedIndex - 1, lrow, warray, 5)
             Else
                 ' When no column is chosen, col becomes -1 and populate_dgw_well reads column col
-                ' + 1 = 0. That column holds 1 for rows 1 to lrow, so every well gets drift term
-                ' 1. Row 0 stays 0 and is read only when there is no header row.
+                ' + 1 = 0. That column holds 1 for rows 0 to lrow, so every well gets drift term
+                ' 1.
                 Dim drift_array(1, lrow) As Integer
-                For i = 1 To lrow
+                For i = 0 To lrow
                     drift_array(0, i) = 1
                 Next
                 populate_dgw_well(cb_drift.SelectedIndex - 1, lrow, drift_array, 5)
@@ -871,8 +872,6 @@ Public Class dlg_2DWellDrift_st
         file_open.FileName = defaultFileName
 
         If file_open.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
-            Me.Close()
             Exit Sub
         End If
         defaultFileName = file_open.FileName
@@ -903,6 +902,7 @@ Public Class dlg_2DWellDrift_st
             e.RowBounds.Location.X + 42, _
             e.RowBounds.Location.Y + 4, strPoint)
         End Using
+        strPoint.Dispose()
     End Sub
 
     Dim _MouseDown As Boolean
