@@ -22,6 +22,7 @@ Public Class dlg_2dLineDrift
             ' A line carries one drift term, so an edit is copied to every row with the same line
             ' ID. Comparing ColumnIndex with DisplayIndex holds only while the columns keep their
             ' designer order.
+            If dgv_2dline.Rows(e.RowIndex).Cells(e.ColumnIndex).Value IsNot Nothing AndAlso Not IsNumeric(dgv_2dline.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then Exit Sub
             Dim cell_value As Integer = dgv_2dline.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             Dim rowid = dgv_2dline.Rows(e.RowIndex).Cells(col_lineID.DisplayIndex).Value
 
@@ -36,7 +37,7 @@ Public Class dlg_2dLineDrift
 
     Private Sub dgv_2dline_CellMouseClick(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgv_2dline.CellMouseClick
         ' Ticking or clearing the box applies to the whole line, every row with the same line ID.
-        If e.ColumnIndex = col_selected.DisplayIndex Then
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex = col_selected.DisplayIndex Then
             Dim cell_value As Boolean = dgv_2dline.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             Dim rowid = dgv_2dline.Rows(e.RowIndex).Cells(col_lineID.DisplayIndex).Value
 
@@ -153,24 +154,25 @@ Public Class dlg_2dLineDrift
         nrows = dgv_2dline.Rows.Count - 2
         ' Linedriftdata is (field, point) with fields 0 to 5 matching the grid columns; the Load
         ' handler reads it back in this layout.
+        Dim saved As Object = Linedriftdata
         ReDim Linedriftdata(5, nrows)
         ' Columns are copied in grid order: 0 selected, 1 X, 2 Y, 3 line ID, 4 drift term, 5 head.
-        ' The first failed check returns at once and selects the cell, leaving Linedriftdata only
-        ' partly filled.
+        ' The first failed check returns at once and selects the cell, and puts the previous
+        ' array back.
         For i = 0 To dgv_2dline.Rows.Count - 2
 
             Linedriftdata(0, i) = dgv_2dline.Rows(i).Cells(0).Value
-            If Not check_numeric(1, i) Then Return False
+            If Not check_numeric(1, i) Then Linedriftdata = saved : Return False
             Linedriftdata(1, i) = dgv_2dline.Rows(i).Cells(1).Value
-            If Not check_numeric(2, i) Then Return False
+            If Not check_numeric(2, i) Then Linedriftdata = saved : Return False
             Linedriftdata(2, i) = dgv_2dline.Rows(i).Cells(2).Value
 
             Linedriftdata(3, i) = dgv_2dline.Rows(i).Cells(3).Value
-            If Not check_numeric(4, i) Then Return False
-            If Not check_Integer(4, i) Then Return False
+            If Not check_numeric(4, i) Then Linedriftdata = saved : Return False
+            If Not check_Integer(4, i) Then Linedriftdata = saved : Return False
             Linedriftdata(4, i) = dgv_2dline.Rows(i).Cells(4).Value
 
-            If Not check_numeric(5, i) Then Return False
+            If Not check_numeric(5, i) Then Linedriftdata = saved : Return False
             Linedriftdata(5, i) = dgv_2dline.Rows(i).Cells(5).Value
 
         Next
@@ -191,6 +193,7 @@ Public Class dlg_2dLineDrift
             Next
             If temp2 < 2 Then
                 MsgBox("LineSink require minimum 2 points per for each Line Drift Term", MsgBoxStyle.Critical, "EERROR")
+                Linedriftdata = saved
                 Return False
             End If
             temp2 = 0
@@ -198,7 +201,7 @@ Public Class dlg_2dLineDrift
         
         If newdrift = True Then
             If xparfile <> "" Then
-                    System.IO.Directory.SetCurrentDirectory(defaultpath)
+                    If defaultpath <> "" Then System.IO.Directory.SetCurrentDirectory(defaultpath)
                     ' defaultpath is joined without a separator, so it has to end with one. A
                     ' parameter file "run.par" gives defaultpath & "run_LD.txt".
                     ls2dfile = defaultpath & Path.GetFileNameWithoutExtension(xparfile) & "_LD.txt"
@@ -297,7 +300,7 @@ Public Class dlg_2dLineDrift
             If Not read_access(fnam, larray, lcol, lrow) Then Exit Sub
             DGV_excel.ColumnCount = lcol + 1
             popul_dgv_w_header(larray, lcol, lrow)
-        ElseIf Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(Path.GetExtension(fnam)) = ".shp" Then
             header_exists = True
             If Not read_point_shp(fnam, larray, lcol, lrow) Then Exit Sub
             popul_dgv_w_header(larray, lcol, lrow)
@@ -744,7 +747,7 @@ Public Class dlg_2dLineDrift
                 ' With no source column chosen, every point gets drift term 1.
                 Dim temp(1, lrow) As Integer
 
-                For i = 1 To lrow
+                For i = 0 To lrow
                     temp(0, i) = 1
                 Next
                 populate_dgw_well(cb_Drift.SelectedIndex, lrow, temp, 4)
@@ -840,6 +843,7 @@ Public Class dlg_2dLineDrift
             e.Graphics.DrawString((e.RowIndex.ToString(Globalization.CultureInfo.CurrentUICulture) + 1), dgv_2dline.DefaultCellStyle.Font, b, e.RowBounds.Location.X + 42, e.RowBounds.Location.Y + 4, sf)
 
         End Using
+        sf.Dispose()
     End Sub
 #End Region
 
@@ -900,7 +904,7 @@ Public Class dlg_2dLineDrift
 
     Private Sub dgv_2dline_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv_2dline.CellContentClick
         If dgv_2dline.Focused Then
-            If e.ColumnIndex = col_selected.DisplayIndex Then
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex = col_selected.DisplayIndex Then
                 Dim cell_value As Boolean = dgv_2dline.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
                 Dim rowid = dgv_2dline.Rows(e.RowIndex).Cells(col_lineID.DisplayIndex).Value
 
