@@ -47,7 +47,8 @@ Public Class dlg_2dLineDrift_st
         If e.ColumnIndex = col_drift.DisplayIndex Then
 
             ' Stored as Integer, so a fractional entry is rounded before it is copied to the other
-            ' rows, and non-numeric text throws here.
+            ' rows; non-numeric text is left for ok()'s checks.
+            If Not IsNumeric(dgv_2dline.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then Exit Sub
             Dim drift_val As Integer = dgv_2dline.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             Dim LineID As Object = dgv_2dline.Rows(e.RowIndex).Cells(col_lineID.DisplayIndex).Value
 
@@ -223,6 +224,9 @@ Public Class dlg_2dLineDrift_st
             Dim last_line_num As Integer = dgv_2dline.Rows.Count - 2
             Dim last As Integer
             Dim dim2 As Integer
+            For i = 0 To dgv_2dline.Rows.Count - 2
+                If Not (Me.check_numeric(1, i) AndAlso Me.check_numeric(2, i) AndAlso Me.check_numeric(4, i) AndAlso Me.check_Integer(4, i) AndAlso Me.check_numeric(5, i)) Then Return False
+            Next
             ' last is the previous upper bound, or -1 when nothing is stored, so new rows start at
             ' last + 1. Example: 10 stored rows (last 9) and 4 grid rows give a new upper bound of
             ' 13, filled at 10 to 13.
@@ -261,7 +265,7 @@ Public Class dlg_2dLineDrift_st
             Dim temp_line() As Object
             Dim pos_col() As Integer
             Dim n As Integer
-            Find_unique(suspending, suspending_event, pos_col, Linedriftdata, 3, False)
+            Find_unique(suspending, suspending_event, pos_col, Linedriftdata, 6, False)
 
             For j = 0 To suspending - 1
                 Dim k As Integer
@@ -273,7 +277,7 @@ Public Class dlg_2dLineDrift_st
                 Dim dum As Integer = 0
                 For k = 0 To xcount_new - 1
                     For i = 0 To selected_lines.GetUpperBound(1)
-                        If selected_lines(2, i) = temp_line(k) Then
+                        If selected_lines(3, i) = temp_line(k) Then
                             dum = dum + 1
                         End If
                         If dum = 2 Then Exit For
@@ -468,7 +472,7 @@ Public Class dlg_2dLineDrift_st
             Me.DGV_excel.ColumnCount = Me.lcol + 1
             Me.popul_dgv_w_header(larray, lcol, lrow)
 
-        ElseIf Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(Path.GetExtension(fnam)) = ".shp" Then
 
             'read shape file
             header_exists = True
@@ -1012,10 +1016,10 @@ Public Class dlg_2dLineDrift_st
                 populate_dgw_well(cb_type.SelectedIndex, lrow, larray, 4)
             Else
                 ReDim qarr(1, lrow)
-                For i = 1 To lrow
+                For i = 0 To lrow
                     qarr(0, i) = 1
                 Next i
-                populate_dgw_well(cb_type.SelectedIndex - 1, lrow, qarr, 4)
+                populate_dgw_well(0, lrow, qarr, 4)
                 qarr = Nothing
 
             End If
@@ -1114,12 +1118,13 @@ Public Class dlg_2dLineDrift_st
     ''' draws 1.
     ''' </summary>
     Private Sub dgv_well_RowPostPaint(ByVal sender As Object, ByVal e As DataGridViewRowPostPaintEventArgs) Handles dgv_2dline.RowPostPaint
-        Dim sf As New StringFormat()
+        Using sf As New StringFormat()
 
         sf.Alignment = StringAlignment.Far
 
         Using b As New SolidBrush(dgv_2dline.RowHeadersDefaultCellStyle.ForeColor)
             e.Graphics.DrawString(CDbl(e.RowIndex.ToString(System.Globalization.CultureInfo.CurrentUICulture)) + 1, dgv_2dline.DefaultCellStyle.Font, b, e.RowBounds.Location.X + 42, e.RowBounds.Location.Y + 4, sf)
+        End Using
         End Using
     End Sub
 
@@ -1210,7 +1215,7 @@ Public Class dlg_2dLineDrift_st
     ''' alone.
     ''' </summary>
     Private Sub dgv_2dline_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv_2dline.CellContentClick
-        If dgv_2dline.Focused = False Then
+        If dgv_2dline.Focused = False OrElse e.RowIndex < 0 Then
             Exit Sub
         End If
 
