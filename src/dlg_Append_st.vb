@@ -94,6 +94,9 @@ Public Class dlg_Append_st
         Dim num As Integer = dgv_well.Rows.Count - 2 'Last row of dgv is a emty row
         Dim numcol As Integer = marray.GetUpperBound(1)
         Dim numrow As Integer = marray.GetUpperBound(0)
+        For i = 0 To num
+            If Not check_numeric(0, i) OrElse Not check_numeric(1, i) OrElse Not check_numeric(2, i) Then Exit Function
+        Next
         ' ReDim Preserve can resize only the last dimension, so samples run along the second
         ' index. With numcol = 9 and num = 2 the upper bound becomes 12, and grid rows 0..2 go to
         ' columns 10..12.
@@ -120,7 +123,7 @@ Public Class dlg_Append_st
         Next
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
-        Return ok
+        Return True
 
     End Function
 
@@ -421,6 +424,7 @@ Public Class dlg_Append_st
             header_exists = True
             GroupBox7.Enabled = True
             If read_excel2007file(fnam, warray, lcol, lrow) = False Then
+                er = 1
                 Exit Sub
             End If
             DGV_excel.ColumnCount = lcol + 1
@@ -430,7 +434,7 @@ Public Class dlg_Append_st
         ElseIf LCase(System.IO.Path.GetExtension(fnam)) = ".mdb" Or LCase(System.IO.Path.GetExtension(fnam)) = ".accdb" Then
 
             header_exists = True
-            If read_access(fnam, warray, lcol, lrow) = False Then Exit Sub
+            If read_access(fnam, warray, lcol, lrow) = False Then er = 1 : Exit Sub
             popul_dgv_w_header(warray, lcol, lrow)
 
 
@@ -440,7 +444,7 @@ Public Class dlg_Append_st
 
             header_exists = True
 
-            If read_point_shp(fnam, warray, lcol, lrow) = False Then Exit Sub
+            If read_point_shp(fnam, warray, lcol, lrow) = False Then er = 1 : Exit Sub
             popul_dgv_w_header(warray, lcol, lrow)
         Else
 
@@ -457,11 +461,11 @@ Public Class dlg_Append_st
         'populates datagrid
         For i = 0 To lrow - 1
             dgv_well.Rows.Add()
-            dgv_well.Rows(i).Cells(0).Value = warray(1, i + 1)  'X Coordinate
-            dgv_well.Rows(i).Cells(1).Value = warray(2, i + 1)  'Y Coordinate
-            dgv_well.Rows(i).Cells(2).Value = warray(3, i + 1)  'variable 
-            dgv_well.Rows(i).Cells(3).Value = warray(4, i + 1)  'Well Name
-            dgv_well.Rows(i).Cells(4).Value = warray(5, i + 1)  'Event
+            If warray.GetUpperBound(0) >= 1 Then dgv_well.Rows(i).Cells(0).Value = warray(1, i + 1)  'X Coordinate
+            If warray.GetUpperBound(0) >= 2 Then dgv_well.Rows(i).Cells(1).Value = warray(2, i + 1)  'Y Coordinate
+            If warray.GetUpperBound(0) >= 3 Then dgv_well.Rows(i).Cells(2).Value = warray(3, i + 1)  'variable 
+            If warray.GetUpperBound(0) >= 4 Then dgv_well.Rows(i).Cells(3).Value = warray(4, i + 1)  'Well Name
+            If warray.GetUpperBound(0) >= 5 Then dgv_well.Rows(i).Cells(4).Value = warray(5, i + 1)  'Event
             If SmallFonts() = True Then
             Else
                 dgv_well.Rows(i).Height = 25
@@ -616,10 +620,8 @@ Public Class dlg_Append_st
         O.Title = sTitle
         O.Filter = filFilterNames
         O.FileName = curfilename
-        ' As at load, cancelling the picker closes the whole dialog, not just the picker.
         If O.ShowDialog = 2 Then
-            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-            Me.Close()
+            Exit Sub
         Else
 
             curfilename = O.FileName
@@ -653,6 +655,7 @@ Public Class dlg_Append_st
                                     dgv_well.DefaultCellStyle.Font, brush, e.RowBounds.Location.X + 42,
                                     e.RowBounds.Location.Y + 4, sf)
         End Using
+        sf.Dispose()
     End Sub
 
     Private Sub SplitContainer2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SplitContainer2.Panel2.MouseDown
