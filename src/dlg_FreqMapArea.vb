@@ -215,6 +215,7 @@ Public Class dlg_FreqMapArea
             Exit Sub
         Else
             FileOpen(1, gridpath, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+            Try
             aline = LineInput(1)
             'Header
             word = wordparse(aline, 0, 0)
@@ -234,7 +235,9 @@ Public Class dlg_FreqMapArea
             aline = LineInput(1)
             word = wordparse(aline, 0, 0)
             rmy = wordparse(aline, 0, 0)
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
         End If
 
         ' Both arrays are sized from the first file's header before any event grid is read.
@@ -246,6 +249,7 @@ Public Class dlg_FreqMapArea
             fname = gridfiles(l)
             If Not File.Exists(fname) Then
                 MsgBox("File '" & fname & "' doesn't exist", MsgBoxStyle.Critical)
+                ReDim percap(nrx - 1, nry - 1, 0)
                 Exit Sub
             Else
                 i = nrx
@@ -256,6 +260,7 @@ Public Class dlg_FreqMapArea
                 Call UTL_READASCIIGRD(0, i, j, temp_grd(0, 0, 0), xmn, ymn, dx, dy, msg, fname, Len(msg), Len(fname))
                 If msg <> "OK                                                                                            " Then
                     MsgBox(Trim(msg))
+                    ReDim percap(nrx - 1, nry - 1, 0)
                     Exit Sub
                 End If
 
@@ -263,6 +268,7 @@ Public Class dlg_FreqMapArea
                 ' the same cell size or the counts would not line up.
                 If dx <> rmx Or dy <> rmy Then
                     MsgBox("Error reading grid, (grid size)")
+                    ReDim percap(nrx - 1, nry - 1, 0)
                     Exit Sub
                 End If
 
