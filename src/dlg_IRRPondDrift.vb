@@ -115,14 +115,18 @@ Public Class dlg_IRRPondDrift
             End If
         End If
 
+        For i = 0 To dgv_well.Rows.Count - 2
+            If Not check_numeric(1, i) OrElse Not check_numeric(2, i) OrElse Not check_numeric(4, i) OrElse Not check_Integer(4, i) Then Return False
+        Next
+
         If Not append Then
             ' The grid keeps its blank new row last, so Rows.Count - 2 is the index of the last
             ' real row and also serves as the array's upper bound. Example: three data rows plus
             ' the new row give Count 4, nwell 2 and array columns 0 to 2.
             nwell = dgv_well.Rows.Count - 2
             IRRPonddriftdata = New Object(5, nwell) {}
-            ' Checks run inside the copy loop, so a failing row returns False after the earlier
-            ' rows have already been written into IRRPonddriftdata.
+            ' Every row has already passed the checks above, so the checks inside the copy loop
+            ' do not fail here.
             For i = 0 To dgv_well.Rows.Count - 2
                 IRRPonddriftdata(0, i) = dgv_well.Rows(i).Cells(0).Value ' data
                 If Not check_numeric(1, i) Then Return False
@@ -156,8 +160,8 @@ Public Class dlg_IRRPondDrift
                 ReDim Preserve IRRPonddriftdata(oldcol, oldwell + 1 + nwell)
             End If
 
-            ' The array is already enlarged when these checks run, so a failing row returns False
-            ' with the added columns partly filled.
+            ' Every row has already passed the checks above, so the added columns are filled
+            ' completely.
             For i = 0 To dgv_well.Rows.Count - 2
                 IRRPonddriftdata(0, oldwell + 1 + i) = dgv_well.Rows(i).Cells(0).Value ' data
                 If Not check_numeric(1, i) Then Return False
@@ -396,7 +400,7 @@ Public Class dlg_IRRPondDrift
                 Label1.Text = "Show Data"
             End If
         Else
-            If (Width = 484) Then
+            If (Width = 484 OrElse Width = 486) Then
                 Width = 840
                 Label7.Text = "<<"
                 Label1.Text = "Hide Data"
@@ -531,7 +535,7 @@ Public Class dlg_IRRPondDrift
             popul_dgv_w_header(warray, lcol, lrow)
 
             '========================== ESRI point shape file
-        ElseIf Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(Path.GetExtension(fnam)) = ".shp" Then
 
 
             ' The extension test above is case sensitive, unlike the Excel and Access tests, so
@@ -666,12 +670,11 @@ Public Class dlg_IRRPondDrift
             Else
                 Dim aflow(,) As Integer
                 ReDim aflow(1, lrow)
-                For i = 1 To lrow
+                For i = 0 To lrow
                     aflow(0, i) = 1
                 Next
                 ' Choosing item 0 fills every drift term with 1: col becomes -1, so
-                ' populate_dgw_well reads aflow(0, i). aflow(0, 0) stays 0 and is only read when
-                ' there is no header row.
+                ' populate_dgw_well reads aflow(0, i).
                 populate_dgw_well(cb_drift.SelectedIndex - 1, lrow, aflow, 3)
                 aflow = Nothing
             End If
@@ -718,8 +721,6 @@ Public Class dlg_IRRPondDrift
             .FileName = sInitialFile
             ' Cancel here closes the whole dialog with Cancel, not just the file choice.
             If .ShowDialog = Windows.Forms.DialogResult.Cancel Then
-                Me.DialogResult = DialogResult.Cancel
-                Me.Close()
                 Return
             End If
             sInitialFile = .FileName
@@ -787,7 +788,8 @@ Public Class dlg_IRRPondDrift
         If e.ColumnIndex = Me.col_Drift.DisplayIndex Then
             Dim mdrift As Integer
             ' CType rounds to the nearest integer, so "2.6" is stored as 3 in this row and in
-            ' every row of the same pond. Text that is not a number throws here.
+            ' every row of the same pond. Text that is not a number is left for the OK checks.
+            If Not IsNumeric(dgv_well.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then Exit Sub
             mdrift = CType(dgv_well.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, Integer)
             Dim mPondId As Object
             mPondId = dgv_well.Rows(e.RowIndex).Cells(col_PondID.DisplayIndex).Value
@@ -804,6 +806,7 @@ Public Class dlg_IRRPondDrift
         'check change made in cell qpond
         If e.ColumnIndex = Me.col_strenght.DisplayIndex Then
             Dim mqpond As Double
+            If Not IsNumeric(dgv_well.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then Exit Sub
             mqpond = CType(dgv_well.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, Double)
             Dim mPondId As Object
             mPondId = dgv_well.Rows(e.RowIndex).Cells(col_PondID.DisplayIndex).Value
@@ -821,7 +824,7 @@ Public Class dlg_IRRPondDrift
     Private Sub dgv_well_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv_well.CellContentClick
         ' check boxes in drif groups on click
         If dgv_well.Focused Then
-            If e.ColumnIndex = col_Select.DisplayIndex Then
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex = col_Select.DisplayIndex Then
                 Dim mpick As Boolean
                 mpick = CBool(dgv_well.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
                 Dim mPondId As Object
