@@ -36,6 +36,7 @@ Public Class dlg_IRRPondDrift_MM
     Private lrow As Integer
     Private i, j As Integer
     Private header_exists As Boolean = True
+    Private added_row As Boolean = False
     ''' <summary>
     ''' Indexed (column, row). When header_exists is True, row 0 holds the headers.
     ''' </summary>
@@ -93,6 +94,10 @@ Public Class dlg_IRRPondDrift_MM
 
         Dim nc As Integer
 
+        For i = 0 To dgv_well.Rows.Count - 2
+            If Not (check_numeric(0, i) AndAlso check_numeric(1, i) AndAlso check_numeric(3, i) AndAlso check_Integer(3, i)) Then Return False
+        Next i
+
         If Not append Then
 
             ' The last grid row is the new-row placeholder, so Count - 2 is the index of the last
@@ -101,8 +106,8 @@ Public Class dlg_IRRPondDrift_MM
             ReDim IRRPonddriftdata(4, nwell)
 
             For i = 0 To dgv_well.Rows.Count - 2
-                ' Cells are checked while copying, so a failing row returns False after earlier
-                ' rows are already written.
+                ' Cells were all checked above, so these checks pass and no row is left half
+                ' written.
                 If Not check_numeric(0, i) Then Return False
                 IRRPonddriftdata(0, i) = dgv_well.Rows(i).Cells(0).Value
                 If Not check_numeric(1, i) Then Return False
@@ -340,6 +345,7 @@ Public Class dlg_IRRPondDrift_MM
         ' No-header mode shows one more data row (warray row 0), so the pond grid gets an extra
         ' row. Switching back removes it.
         dgv_well.Rows.Add()
+        added_row = True
     End Sub
     Private Sub Label7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label7.Click
         If SmallFonts() Then
@@ -485,7 +491,7 @@ Public Class dlg_IRRPondDrift_MM
             If Not read_access(fnam, warray, lcol, lrow) Then Exit Function
             popul_dgv_w_header(warray, lcol, lrow)
 
-        ElseIf Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(Path.GetExtension(fnam)) = ".shp" Then
 
             header_exists = True
             If Not read_point_shp(fnam, warray, lcol, lrow) Then Exit Function
@@ -514,7 +520,7 @@ Public Class dlg_IRRPondDrift_MM
 
             ' Row 0 of warray is the header, so the scan starts at 1. Cell 2 takes column itype +
             ' 1 from the pond's first matching row.
-            For j = 1 To lrow - 1 'search x,y coord for each unique well
+            For j = 1 To lrow 'search x,y coord for each unique well
                 If warray(itype, j) = unique(i) Then
                     dgv_well.Rows(i).Cells(2).Value = warray(itype + 1, j)
                     Exit For
@@ -523,7 +529,7 @@ Public Class dlg_IRRPondDrift_MM
             Dim cbicell As DataGridViewComboBoxCell
             cbicell = dgv_well.Rows(i).Cells(4)
 
-            For j = 1 To lrow - 1
+            For j = 1 To lrow
                 If wellnumber = 1 Then
                     ' This runs for every row up to the first match, so the cell ends holding
                     ' column 1 of the pond's first matching row.
@@ -648,10 +654,10 @@ Public Class dlg_IRRPondDrift_MM
                 populate_dgw_well(cb_drift.SelectedIndex - 1, lrow, warray, 3)
             Else
                 ' With index 0 the call below passes -1, so populate_dgw_well reads s(0, i) and
-                ' every drift term becomes 1. Without a header row, row 0 gets s(0, 0), which is
-                ' 0. At index -1 the column is out of range and every cell write is skipped.
+                ' every drift term becomes 1. At index -1 the column is out of range and every
+                ' cell write is skipped.
                 Dim s(1, lrow) As Integer
-                For i = 1 To lrow
+                For i = 0 To lrow
                     s(0, i) = 1
                 Next
                 populate_dgw_well(cb_drift.SelectedIndex - 1, lrow, s, 3)
@@ -668,10 +674,10 @@ Public Class dlg_IRRPondDrift_MM
             popul_dgv_n_header()
         Else
             header_exists = True
-            ' Drops that extra row, and only when the grid holds more than lrow data rows plus the
-            ' placeholder.
-            If dgv_well.Rows.Count > lrow + 1 Then
+            ' Drops that extra row, and only when one was added.
+            If added_row Then
                 dgv_well.Rows.Remove(dgv_well.Rows(dgv_well.Rows.Count - 2))
+                added_row = False
             End If
 
             popul_dgv_w_header(warray, lcol, lrow)
@@ -696,10 +702,8 @@ Public Class dlg_IRRPondDrift_MM
         Dialog.Title = Message
         Dialog.Filter = Filter
         Dialog.FileName = DefaultFilename
-        ' Cancelling the file picker closes the whole dialog with Cancel, not just the picker.
         If Dialog.ShowDialog() = DialogResult.Cancel Then
-            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-            Me.Close()
+            Exit Sub
         Else
 
             DefaultFilename = Dialog.FileName
@@ -708,6 +712,7 @@ Public Class dlg_IRRPondDrift_MM
             While dgv_well.Rows.Count > 1
                 dgv_well.Rows.Remove(dgv_well.Rows(dgv_well.Rows.Count - 2))
             End While
+            added_row = False
 
             If Not read_file(DefaultFilename) Then Exit Sub
             datafl_box.Text = DefaultFilename
