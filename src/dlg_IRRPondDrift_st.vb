@@ -125,11 +125,13 @@ NextCode:
             ' bound of the real rows. With only the placeholder present, mul is -1 and the loop
             ' below does not run.
             mul = dgv_well.Rows.Count - 2
+            ' Every row is checked before IRRPonddriftdata is replaced, so a failed check keeps it.
+            For i = 0 To mul
+                If Not (check_numeric(1, i) AndAlso check_numeric(2, i) AndAlso check_numeric(4, i) AndAlso check_Integer(4, i) AndAlso check_numeric(5, i)) Then Return False
+            Next
             ReDim IRRPonddriftdata(6, mul)
             For i = 0 To dgv_well.Rows.Count - 2
 
-                ' A failed check returns mid-loop. The array keeps its new size, and the rows
-                ' written before the failing one stay in it.
                 IRRPonddriftdata(0, i) = dgv_well.Rows(i).Cells(0).Value
                 ' check_numeric must run before check_Integer on column 4, because CInt on a
                 ' non-numeric value throws instead of returning False.
@@ -215,6 +217,7 @@ NextCode:
         Me.DialogResult = Windows.Forms.DialogResult.OK
         warray = Nothing
         Me.Close()
+        Return True
     End Function
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
@@ -427,7 +430,7 @@ NextCode:
                 Label1.Text = "Show Data"
             End If
         Else
-            If Me.Width = 564 Then
+            If Me.Width = 564 Or Me.Width = 566 Then
                 Me.Width = 920
                 Label7.Text = "<<"
                 Label1.Text = "Hide Data"
@@ -559,7 +562,7 @@ NextCode:
             If Not read_access(fnam, warray, lcol, lrow) Then Exit Function
             popul_dgv_w_header(warray, lcol, lrow)
 
-        ElseIf Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(Path.GetExtension(fnam)) = ".shp" Then
             header_exists = True
             If Not read_point_shp(fnam, warray, lcol, lrow) Then Exit Function
             popul_dgv_w_header(warray, lcol, lrow)
@@ -700,9 +703,9 @@ NextCode:
                 populate_dgw_well(cb_drift.SelectedIndex, lrow, warray, 4)
             Else
                 ' With no source column chosen, the drift term defaults to 1. tmp(0, i) is set for
-                ' rows 1..lrow only, matching the header layout where data starts at row 1.
+                ' rows 0..lrow, so both the header and the no-header layouts are covered.
                 Dim tmp(1, lrow) As Integer
-                For i = 1 To lrow
+                For i = 0 To lrow
                     tmp(0, i) = 1
                 Next
                 populate_dgw_well(cb_drift.SelectedIndex, lrow, tmp, 4)
@@ -767,8 +770,6 @@ NextCode:
         OpenFileDialog1.Filter = Filter
         OpenFileDialog1.FileName = fnam
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
-            Me.Close()
             Exit Sub
 
         Else
@@ -799,6 +800,7 @@ NextCode:
         If e.ColumnIndex = Col_Drift.DisplayIndex Then
             Dim old_val As Integer
             Dim pondid As Object
+            If Not IsNumeric(dgv_well.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then Exit Sub
             old_val = dgv_well.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             pondid = dgv_well.Rows(e.RowIndex).Cells(Col_pondID.DisplayIndex).Value
             ' The loop includes the new-row placeholder. Its empty pond ID and event match only
@@ -813,6 +815,7 @@ NextCode:
         If e.ColumnIndex = col_Strenght.DisplayIndex Then
             Dim old_val As Double
             Dim pondid As Object
+            If Not IsNumeric(dgv_well.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then Exit Sub
             old_val = dgv_well.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             pondid = dgv_well.Rows(e.RowIndex).Cells(Col_pondID.DisplayIndex).Value
             For i = 0 To dgv_well.Rows.Count - 1
@@ -845,6 +848,7 @@ NextCode:
             ' header.
             e.Graphics.DrawString(CStr(CDbl(e.RowIndex.ToString(System.Globalization.CultureInfo.CurrentUICulture)) + 1), dgv_well.DefaultCellStyle.Font, b, e.RowBounds.Location.X + 42, e.RowBounds.Location.Y + 4, sf)
         End Using
+        sf.Dispose()
     End Sub
 
     ''' <summary>
@@ -881,7 +885,7 @@ NextCode:
     Private Sub dgv_well_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv_well.CellContentClick
 
 
-        If dgv_well.Focused Then
+        If dgv_well.Focused AndAlso e.RowIndex >= 0 Then
             Dim dr As Object = dgv_well.Rows(e.RowIndex).Cells(Col_Event.DisplayIndex).Value
             If e.ColumnIndex = col_selected.DisplayIndex Then
                 Dim old_val As Boolean
