@@ -110,13 +110,13 @@ Public Class dlg_Theis
             nwell = dgv_well.Rows.Count - 2
             ' Fields go on the first index and wells on the second. The order is 0 selected, 1 X,
             ' 2 Y, 3 Q, 4 name, 5 recovery flag, 6 direction. The ReDim discards any wells stored
-            ' earlier.
+            ' earlier, so every row is checked first and a failed check keeps the stored wells.
+            For i = 0 To nwell
+                If Not (check_numeric(1, i) AndAlso check_numeric(2, i) AndAlso check_numeric(3, i)) Then Return False
+            Next
             ReDim theiswelldata(6, nwell)
             For i = 0 To dgv_well.Rows.Count - 2
                 theiswelldata(0, i) = dgv_well.Rows(i).Cells(0).Value
-                ' Each numeric field is checked before it is copied. On the first failure the
-                ' function returns False, and the wells before it are already stored in the
-                ' resized array.
                 If Not check_numeric(1, i) Then Return False
                 theiswelldata(1, i) = dgv_well.Rows(i).Cells(1).Value
                 If Not check_numeric(2, i) Then Return False
@@ -186,6 +186,7 @@ Public Class dlg_Theis
         ' Drop the imported table once its wells are stored.
         warray = Nothing
         Me.Close()
+        Return True
     End Function
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
@@ -212,9 +213,9 @@ Public Class dlg_Theis
                         ' Only these six strings are taken as a recovery flag. Any other value
                         ' skips the row and leaves its cell as it was.
                         If warray(col + 1, i) <> "True" And warray(col + 1, i) <> "False" And warray(col + 1, i) <> "n" And warray(col + 1, i) <> "N" And warray(col + 1, i) <> "r" And warray(col + 1, i) <> "R" Then Continue For
-                        If warray(col + 1, i) = "n" Or warray(col + 1, i) = "N" Then
+                        If warray(col + 1, i) = "n" Or warray(col + 1, i) = "N" Or warray(col + 1, i) = "False" Then
                             ok = False
-                        ElseIf warray(col + 1, i) = "r" Or warray(col + 1, i) = "R" Then
+                        ElseIf warray(col + 1, i) = "r" Or warray(col + 1, i) = "R" Or warray(col + 1, i) = "True" Then
                             ok = True
 
                         End If
@@ -521,8 +522,8 @@ Public Class dlg_Theis
             End If
             If Not theiswelldata Is Nothing Then
                 ' Scrolls to the row after oldwellnumber, but only when that row is within the
-                ' bound of weldriftdata.
-                If oldwellnumber < weldriftdata.GetUpperBound(1) Then
+                ' bound of theiswelldata.
+                If oldwellnumber < theiswelldata.GetUpperBound(1) Then
                     dgv_well.FirstDisplayedScrollingRowIndex = oldwellnumber + 1
                     dgv_well.FirstDisplayedScrollingColumnIndex = 1
                     dgv_well.Rows(oldwellnumber + 1).Selected = True
@@ -569,7 +570,7 @@ Public Class dlg_Theis
             header_exists = True
             If Not read_access(fnam, warray, lcol, lrow) Then Return False
             popul_dgv_w_header(warray, lcol, lrow)
-        ElseIf System.IO.Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(System.IO.Path.GetExtension(fnam)) = ".shp" Then
             header_exists = True
             If Not read_point_shp(fnam, warray, lcol, lrow) Then Return False
             popul_dgv_w_header(warray, lcol, lrow)
@@ -750,8 +751,7 @@ Public Class dlg_Theis
 
         ' Cancelling here closes the whole dialog with a Cancel result.
         If MyOpenFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then
-            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-            Me.Close()
+            Exit Sub
         Else
             ofl = MyOpenFileDialog.FileName
             Do While dgv_well.Rows.Count > 1
@@ -771,7 +771,7 @@ Public Class dlg_Theis
 
 
     Private Sub dgv_well_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles dgv_well.RowPostPaint
-        Dim format As StringFormat = New StringFormat()
+        Using format As StringFormat = New StringFormat()
         format.Alignment = StringAlignment.Far
 
 
@@ -784,6 +784,7 @@ Public Class dlg_Theis
             e.RowBounds.Location.X + 42, _
             e.RowBounds.Location.Y + 4, format)
 
+        End Using
         End Using
 
     End Sub
