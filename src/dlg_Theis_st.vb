@@ -130,10 +130,12 @@ Public Class dlg_Theis_st
             ' Rows.Count - 2 skips the grid's new-row placeholder and gives the last well index,
             ' so 5 wells give nwell = 4.
             nwell = dgv_well.Rows.Count - 2
+            ' Every row is checked before theiswelldata is replaced, so a failed check keeps it.
+            For i = 0 To nwell
+                If Not (check_numeric(1, i) AndAlso check_numeric(2, i) AndAlso check_numeric(3, i)) Then Return False
+            Next
             ReDim theiswelldata(6, nwell)
             For i = 0 To dgv_well.Rows.Count - 2
-                ' Each numeric check runs before its value is stored. A failure returns at once,
-                ' leaving theiswelldata resized and filled only up to that row.
                 theiswelldata(0, i) = dgv_well.Rows(i).Cells(0).Value
                 'numeric check
                 If Not check_numeric(1, i) Then
@@ -200,6 +202,9 @@ Public Class dlg_Theis_st
             ' array to upper bound 7 and fill indexes 5 to 7. No duplicate check or event
             ' expansion runs on this path.
             nwell = dgv_well.Rows.Count - 2
+            For i = 0 To dgv_well.Rows.Count - 2
+                If Not (check_numeric(1, i) AndAlso check_numeric(2, i) AndAlso check_numeric(3, i)) Then Return False
+            Next
             If theiswelldata Is Nothing Then
                 dim0 = -1
                 dim1 = 6
@@ -234,6 +239,7 @@ Public Class dlg_Theis_st
         Me.DialogResult = Windows.Forms.DialogResult.OK
         warray = Nothing
         Me.Close()
+        Return True
     End Function
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
@@ -259,9 +265,9 @@ Public Class dlg_Theis_st
                         If warray(col + 1, i) <> "True" And warray(col + 1, i) <> "False" And warray(col + 1, i) <> "n" And warray(col + 1, i) <> "N" And warray(col + 1, i) <> "r" And warray(col + 1, i) <> "R" Then
                             Continue For
                         End If
-                        If warray(col + 1, i) = "n" Or warray(col + 1, i) = "N" Then
+                        If warray(col + 1, i) = "n" Or warray(col + 1, i) = "N" Or warray(col + 1, i) = "False" Then
                             well_selected = False
-                        ElseIf warray(col + 1, i) = "r" Or warray(col + 1, i) = "R" Then
+                        ElseIf warray(col + 1, i) = "r" Or warray(col + 1, i) = "R" Or warray(col + 1, i) = "True" Then
                             well_selected = True
                         End If
 
@@ -585,8 +591,8 @@ Public Class dlg_Theis_st
 
                 If Not theiswelldata Is Nothing Then
                     ' Scrolls to the first appended row when oldwellnumber is below the upper
-                    ' bound of weldriftdata.
-                    If oldwellnumber < weldriftdata.GetUpperBound(1) Then
+                    ' bound of theiswelldata.
+                    If oldwellnumber < theiswelldata.GetUpperBound(1) Then
                         dgv_well.FirstDisplayedScrollingRowIndex = oldwellnumber + 1
                         dgv_well.FirstDisplayedScrollingColumnIndex = 1
                         dgv_well.Rows(oldwellnumber + 1).Selected = True
@@ -645,7 +651,7 @@ Public Class dlg_Theis_st
             header_exists = True
             If Not read_access(fnam, warray, lcol, lrow) Then Exit Function
             popul_dgv_w_header(warray, lcol, lrow)
-        ElseIf IO.Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(IO.Path.GetExtension(fnam)) = ".shp" Then
             header_exists = True
             If Not read_point_shp(fnam, warray, lcol, lrow) Then Exit Function
             popul_dgv_w_header(warray, lcol, lrow)
@@ -847,8 +853,7 @@ Public Class dlg_Theis_st
         openFileDialog1.FileName = fpath
 
         If openFileDialog1.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
-            Me.Close()
+            Exit Sub
         Else
             fpath = openFileDialog1.FileName
             While dgv_well.Rows.Count > 1
@@ -871,6 +876,7 @@ Public Class dlg_Theis_st
             ' header.
             e.Graphics.DrawString(CDbl(e.RowIndex.ToString(System.Globalization.CultureInfo.CurrentUICulture)) + 1, dgv_well.DefaultCellStyle.Font, headerBrush, e.RowBounds.Location.X + 42, e.RowBounds.Location.Y + 4, strFormat)
         End Using
+        strFormat.Dispose()
     End Sub
 
     Private Sub SplitContainer2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SplitContainer2.Panel2.MouseDown
