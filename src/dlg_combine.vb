@@ -104,6 +104,7 @@ Public Class dlg_combine
     ''' written stay in the file.
     ''' </summary>
     Function combine() As Boolean
+        If ix1 <= 0 Or iy1 <= 0 Or ix2 <= 0 Or iy2 <= 0 Then MsgBox("Select both binary files first.") : Return False
         'Set Filter based on File One
         If IO.Path.GetExtension(tb_kbffile1.Text) = ".kbf" Then
             Filter = "KT3D_H20 Kriging Binary File (*.kbf)|*.kbf"
@@ -240,6 +241,16 @@ Public Class dlg_combine
             Next 'i
             'Dim before After Arrays
             ReDim val2(ix2 - 1, iy2 - 1, itm2 - 1)
+            ReDim iXlb(ix2 - 2)
+            ReDim iYlb(iy2 - 2)
+            ReDim iXl(ix2 - 2)
+            For ix = 0 To ix2 - 2
+                iXl(ix) = idx2
+            Next
+            ReDim iYl(iy2 - 2)
+            For iy = 0 To iy2 - 2
+                iYl(iy) = idy2
+            Next
             ' The arrays are reshaped to file two's grid and slice count before it is read.
             ReDim tslices2(itm2 - 1)
             msg = "OK                                                                                            " : Call UTL_readPBF(dummy, ix2, iy2, iz2, iXlb(0), iYlb(0), ixmin2, iymin2, irot2, itm2, tslices2(0), val2(0, 0, 0), msg, tb_kbffile2.Text, Len(msg), Len(tb_kbffile2.Text))
