@@ -100,6 +100,7 @@ Public Class dlg_cross
             MsgBox("Program is failed to read " & fnam & vbNewLine & Ex.Message,
                     MsgBoxStyle.Critical, "ERROR")
             datafl = ""
+            error_populate = True
         End Try
     End Sub
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
@@ -142,13 +143,23 @@ Public Class dlg_cross
             End If
         Next
 
-        ' The three fields are appended only when none of them exist. The ReDim leaves array_m
-        ' empty, so the copy below restores the old contents.
-        If tcol = 0 And trow = 0 And irow = 0 Then
-            tcol = nrow + 1
-            trow = nrow + 2
-            irow = nrow + 3
-            ReDim array_m(nrow + 3, ncol)
+        ' Each of the three fields that is missing is appended after the existing ones. The ReDim
+        ' leaves array_m empty, so the copy below restores the old contents.
+        Dim nnew As Integer = nrow
+        If tcol = 0 Then
+            nnew = nnew + 1
+            tcol = nnew
+        End If
+        If trow = 0 Then
+            nnew = nnew + 1
+            trow = nnew
+        End If
+        If irow = 0 Then
+            nnew = nnew + 1
+            irow = nnew
+        End If
+        If nnew > nrow Then
+            ReDim array_m(nnew, ncol)
         End If
 
         ' The copy is linear, which keeps every (i, j) in place only because the second dimension
@@ -163,16 +174,20 @@ Public Class dlg_cross
 
         Dim kold As Integer = DGV_excel.RowCount - 1
 
+        ' The k-th record flagged True takes the grid row whose column 0 holds k, so a sorted grid
+        ' still lines up. A different number of flagged records changes which values land on
+        ' which record.
+        Dim rowOf(DGV_excel.RowCount) As DataGridViewRow
+        For Each r As DataGridViewRow In DGV_excel.Rows
+            If Not r.IsNewRow Then rowOf(CInt(r.Cells(0).Value)) = r
+        Next
         jj = 0
-        ' Grid rows are matched to records by position: the k-th record flagged True takes grid
-        ' row k-1. Sorting the grid, or a different number of flagged records, changes which
-        ' values land on which record.
         For i = 1 To ncol
             If array_m(0, i) = True Then
                 jj = jj + 1
-                array_m(tcol, i) = CDbl(DGV_excel.Rows(jj - 1).Cells(5).Value)
-                array_m(trow, i) = CDbl(DGV_excel.Rows(jj - 1).Cells(6).Value)
-                array_m(irow, i) = CDbl(DGV_excel.Rows(jj - 1).Cells(7).Value)
+                array_m(tcol, i) = CDbl(rowOf(jj).Cells(5).Value)
+                array_m(trow, i) = CDbl(rowOf(jj).Cells(6).Value)
+                array_m(irow, i) = CDbl(rowOf(jj).Cells(7).Value)
 
             Else
                 ' Records not flagged get 0.0 in all three fields.
@@ -240,8 +255,6 @@ Public Class dlg_cross
         For i = 1 To lcol
             DGV_excel.Columns(i).Name = warray(i, 0)
             DGV_excel.Columns(i).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            ' Automatic sorting lets the user reorder rows, which changes the row matching in
-            ' update_array.
             DGV_excel.Columns(i).SortMode = DataGridViewColumnSortMode.Automatic
         Next
         ' Set after the loop so it overrides the file's name for column 4.
@@ -305,7 +318,7 @@ Public Class dlg_cross
         End With
 
 
-        For j = CInt(header_exists) To lrow
+        For j = If(header_exists, 1, 0) To lrow
             mrow(0) = j + 1
             For i = 1 To lcol
                 mrow(i) = warray(i, j)
@@ -341,7 +354,9 @@ Public Class dlg_cross
     Dim welr As Integer
     Public Sub read_file(ByVal fnam As String, ByRef er As Integer)
         header_exists = True
+        error_populate = False
         read_cross_infile(fnam, cross_array, lcol, lrow)
+        If error_populate Then er = 1 : Exit Sub
 
         popul_dgv_w_header(cross_array, lcol, lrow)
 
@@ -494,6 +509,8 @@ did_error:
                "Point Error: " & newPoint.get_ErrorMsg(newPoint.LastErrorCode) & vbCrLf & _
                "Field Error: " & newField.get_ErrorMsg(newField.LastErrorCode))
 
+        sf.StopEditingShapes(False, True, Nothing)
+        sf.Close()
         er = 1
 
     End Sub

@@ -160,8 +160,9 @@ Public Class KrigingTests
     End Sub
 
     ' J22: cross-validation (koption 1) opens dlg_cross with an estimate and error per datum; under
-    ' a linear drift the leave-one-out estimate of a linear field is exact. OK loads them into the sheet
-    ' and keeps the column picks, so the next run kriges the grid.
+    ' a linear drift the leave-one-out estimate of a linear field is exact. OK loads them into the sheet,
+    ' each on its own datum also after the grid is sorted, and keeps the column picks, so the next
+    ' run kriges the grid.
     <Fact>
     Public Sub CrossValidationShowsEstimateAndErrorPerDatum()
         Dim h = Function(xx As Double, yy As Double) 10 + 0.02 * xx - 0.01 * yy
@@ -176,6 +177,7 @@ Public Class KrigingTests
                                    For Each r As DataGridViewRow In c.DGV_excel.Rows
                                        If Not r.IsNewRow Then rows.Add({CDbl(r.Cells(1).Value), CDbl(r.Cells(2).Value), CDbl(r.Cells(3).Value), CDbl(r.Cells(5).Value), CDbl(r.Cells(7).Value)})
                                    Next
+                                   c.DGV_excel.Sort(c.DGV_excel.Columns(3), System.ComponentModel.ListSortDirection.Descending)
                                    c.cb_addshape.Checked = False : c.cb_load.Checked = True
                                    c.OK_Button.PerformClick()
                                End Sub)
@@ -188,6 +190,7 @@ Public Class KrigingTests
         Next
         Dim est As Integer = Enumerable.Range(0, mPublics.marray.GetUpperBound(0) + 1).First(Function(i) "Estimate".Equals(mPublics.marray(i, 0)))
         Assert.Equal(h(X(3), Y(3)), CDbl(mPublics.marray(est, 4)), 6)
+        Assert.Equal(h(X(1), Y(1)), CDbl(mPublics.marray(est, 2)), 6)
         UI.Run(Sub() f.cb_koption.SelectedIndex = 0)
         Krige(f, Path.Combine(dir, "cv1.asc"))
         Assert.Equal(h(1000, 2000), Nodes(Path.Combine(dir, "cv1.asc"))(0, 0), 6)
