@@ -119,14 +119,24 @@ Public Class dlg_cross_multy
             End If
         Next
 
-        ' Three new columns are appended only when none of the three headers exists. If just some
-        ' are present, the missing ones stay at index 0 and overwrite the flag column's header.
-        If Estcol = 0 And EstVarcol = 0 And Errorcol = 0 Then
-            Estcol = n1 + 1
-            EstVarcol = n1 + 2
-            Errorcol = n1 + 3
+        ' Each of the three headers that is missing gets a new column appended after the
+        ' existing ones.
+        Dim ncol As Integer = n1
+        If Estcol = 0 Then
+            ncol = ncol + 1
+            Estcol = ncol
+        End If
+        If EstVarcol = 0 Then
+            ncol = ncol + 1
+            EstVarcol = ncol
+        End If
+        If Errorcol = 0 Then
+            ncol = ncol + 1
+            Errorcol = ncol
+        End If
+        If ncol > n1 Then
 
-            ReDim array_m(n1 + 3, n2)
+            ReDim array_m(ncol, n2)
 
         End If
 
@@ -143,13 +153,13 @@ Public Class dlg_cross_multy
 
         Dim count As Integer = 0
         ' Only rows flagged True in column 0 take grid values, and the k-th flagged row reads grid
-        ' row k. Unflagged rows get 0.0, so the flags and the grid order must stay aligned.
+        ' row k - 1. Unflagged rows get 0.0, so the flags and the grid order must stay aligned.
         For i = 1 To n2 Step 1
             If array_m(0, i) = True Then
                 count = count + 1
-                array_m(Estcol, i) = CType(DGV_excel.Rows(count).Cells(5).Value, Double)
-                array_m(EstVarcol, i) = CType(DGV_excel.Rows(count).Cells(6).Value, Double)
-                array_m(Errorcol, i) = CType(DGV_excel.Rows(count).Cells(7).Value, Double)
+                array_m(Estcol, i) = CType(DGV_excel.Rows(count - 1).Cells(5).Value, Double)
+                array_m(EstVarcol, i) = CType(DGV_excel.Rows(count - 1).Cells(6).Value, Double)
+                array_m(Errorcol, i) = CType(DGV_excel.Rows(count - 1).Cells(7).Value, Double)
             Else
                 array_m(Estcol, i) = 0.0
                 array_m(EstVarcol, i) = 0.0
@@ -317,7 +327,12 @@ Public Class dlg_cross_multy
     End Sub
     Public Sub read_file(ByVal fnam As String, ByRef er As Integer)
         header_exists = True
+        error_populate = False
         Call read_infile(fnam, cross_array, lcol, lrow)
+        If error_populate Then
+            er = 1
+            Exit Sub
+        End If
         popul_dgv_w_header(cross_array, lcol, lrow)
     End Sub
     Public Sub read_infile(ByRef fnam As Object, ByRef array As Object, ByRef col As Object, ByRef row As Object)
@@ -373,6 +388,7 @@ Public Class dlg_cross_multy
             FileClose(fn)
             MsgBox("Program is failed to read " & fnam & vbCrLf & ex.Message, MsgBoxStyle.Critical, "ERROR")
             datafl = ""
+            error_populate = True
             Exit Sub
         End Try
     End Sub
@@ -529,6 +545,8 @@ Public Class dlg_cross_multy
 ' is reported together.
 out:
         MsgBox("Shapefile Error: " & sf.ErrorMsg(sf.LastErrorCode) & vbCrLf & "Shape Error: " & shap.ErrorMsg(shap.LastErrorCode) & vbCrLf & "Point Error: " & p.ErrorMsg(p.LastErrorCode) & vbCrLf & "Field Error: " & fld.ErrorMsg(fld.LastErrorCode))
+        sf.StopEditingShapes(False, True)
+        sf.Close()
         er = 1
     End Sub
 End Class
