@@ -173,11 +173,11 @@ Public Class dlg_gridmath
         End If
 
         ' Calculate outgrid values
-        ReDim outgrid(ix2 - 1, iy2 - 1, 0)
+        ReDim outgrid(ix1 - 1, iy1 - 1, 0)
 
-        ' The loop bounds come from grid B, and both input arrays are read at the same indices.
-        For i1 = 0 To ix2 - 1
-            For i2 = 0 To iy2 - 1
+        ' The loop bounds cover the cells both grids share, and both input arrays are read at the same indices.
+        For i1 = 0 To Math.Min(ix1, ix2) - 1
+            For i2 = 0 To Math.Min(iy1, iy2) - 1
 
                 ' Grid 1
                 If grid1(i1, i2, 0) = blank1 Then
@@ -196,15 +196,19 @@ Public Class dlg_gridmath
                 ' The index order must match the combo items "+", "-", "*", "/". Any other index
                 ' leaves the cell at the 0 set by ReDim.
                 If cb_operation.SelectedIndex = 0 Then     ' Sum grids (2.1.17)
-                    ' Rows are written in reverse order: with iy2 = 10, input row 0 lands in
+                    ' Rows are written in reverse order: with iy1 = 10, input row 0 lands in
                     ' output row 9 and input row 9 in output row 0.
-                    outgrid(i1, iy2 - i2 - 1, 0) = v1 + v2
+                    outgrid(i1, iy1 - i2 - 1, 0) = v1 + v2
                 ElseIf cb_operation.SelectedIndex = 1 Then ' Subtract grids (2.1.17)
-                    outgrid(i1, iy2 - i2 - 1, 0) = v1 - v2
+                    outgrid(i1, iy1 - i2 - 1, 0) = v1 - v2
                 ElseIf cb_operation.SelectedIndex = 2 Then ' Multiply grids (2.1.17)
-                    outgrid(i1, iy2 - i2 - 1, 0) = v1 * v2
+                    outgrid(i1, iy1 - i2 - 1, 0) = v1 * v2
                 ElseIf cb_operation.SelectedIndex = 3 Then ' Divide grids (2.1.17)
-                    outgrid(i1, iy2 - i2 - 1, 0) = v1 / v2
+                    If v2 = 0 Then
+                        outgrid(i1, iy1 - i2 - 1, 0) = blank
+                    Else
+                        outgrid(i1, iy1 - i2 - 1, 0) = v1 / v2
+                    End If
                 End If
 
             Next

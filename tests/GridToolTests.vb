@@ -381,7 +381,8 @@ Public Class GridToolTests
         Assert.Equal(300.0, v(2, 1, 1))
     End Sub
 
-    ' J47: Grid math sums two .asc grids; a grid of another size gives the code's own message.
+    ' J47: Grid math sums two .asc grids; a grid of another size gives the code's own message,
+    ' and answered OK, the sum over the cells both grids share.
     <Fact>
     Public Sub J47_GridMath()
         Dim dir As String = Nothing
@@ -403,7 +404,8 @@ Public Class GridToolTests
                                                     End Sub))
                       steps.Add(FileAns(ga))
                       steps.Add(FileAns(second))
-                      steps.Add(If(ok, FileAns(out), Box(DialogResult.Cancel)))
+                      If second = gc Then steps.Add(Box(If(ok, DialogResult.OK, DialogResult.Cancel)))
+                      If ok Then steps.Add(FileAns(out))
                       Dim a = AnswerInTurn(steps.ToArray())
                       UI.Run(Sub() f.MathToolStripMenuItem.PerformClick())
                       Return a
@@ -418,6 +420,11 @@ Public Class GridToolTests
         Dim seen = run(gc, False)
         Assert.StartsWith("ERROR: Grids have a different number of Columns", seen.Last())
         Assert.False(File.Exists(out))
+
+        run(gc, True)
+        g = ReadGrid(out)
+        Assert.Equal(9.0, g.Value(0, 1))
+        Assert.Equal(6.0, g.Value(2, 0))
     End Sub
 
     ' J48: Excel to point shapefile, from the table its (Jet OLE DB) reader would fill.
