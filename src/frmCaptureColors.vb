@@ -98,12 +98,12 @@ Public Class frmCaptureColors
     Private Sub dgv_well_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles DGV_grdfiles.RowPostPaint
         Dim RowNumber As Integer
         ' The header text is drawn right-aligned, so the x offset grows with the digit count of
-        ' the row total; at 1000 rows or more it stays 0.
+        ' the row total; from 100 rows on it is 49.
         If DGV_grdfiles.Rows.Count < 11 Then
             RowNumber = 35
         ElseIf DGV_grdfiles.Rows.Count < 100 Then
             RowNumber = 42
-        ElseIf DGV_grdfiles.Rows.Count < 1000 Then
+        Else
             RowNumber = 49
         End If
         'Draw the row index on the row header 
@@ -113,6 +113,7 @@ Public Class frmCaptureColors
             e.Graphics.DrawString(e.RowIndex.ToString(System.Globalization.CultureInfo.CurrentUICulture) + 1, DGV_grdfiles.DefaultCellStyle.Font, brush, e.RowBounds.Location.X + RowNumber, e.RowBounds.Location.Y + 4, drawFmt)
 
         End Using
+        drawFmt.Dispose()
 
     End Sub
 
@@ -141,13 +142,14 @@ Public Class frmCaptureColors
     End Sub
 
     Private Sub DGV_grdfiles_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DGV_grdfiles.CellMouseClick
-        If e.ColumnIndex = 1 And e.Button = System.Windows.Forms.MouseButtons.Right Then
+        If e.ColumnIndex = 1 And e.RowIndex >= 0 And e.Button = System.Windows.Forms.MouseButtons.Right Then
             Dim formColor As New dlgColorP
             ' The colour is handed over through selec_color. It is set before the dialog opens,
             ' and whatever it holds afterwards is applied, so the cell keeps its colour if that
             ' value is not changed.
             selec_color = DGV_grdfiles.Rows(e.RowIndex).Cells(1).Style.BackColor
             formColor.ShowDialog()
+            formColor.Dispose()
             DGV_grdfiles.Rows(e.RowIndex).Cells(1).Style.BackColor = selec_color
             DGV_grdfiles.Rows(e.RowIndex).Cells(1).Style.SelectionBackColor = selec_color
             Application.DoEvents()
@@ -187,9 +189,8 @@ Public Class frmCaptureColors
                 Dim gridfn As String = Path.ChangeExtension(g_MW.Layers(layerHandle).FileName, ".xasc")
                 If XmlProjectFile.check_filetype(gridfn, fltype.KT3D_capture_grid, g_MW.Layers(layerHandle).FileName) Then
                     Dim gridFileName As String = g_MW.Layers(layerHandle).FileName
-                    ' legendFN has no directory part, so it resolves against the current working
-                    ' directory.
-                    Dim legendFN As String = Path.GetFileNameWithoutExtension(gridFileName) & ".mwleg"
+                    ' legendFN sits in the same folder as the grid file.
+                    Dim legendFN As String = Path.ChangeExtension(gridFileName, ".mwleg")
 
                     Dim cScheme As New MapWinGIS.GridColorScheme
                     'Store legend information on the color scheme object 
