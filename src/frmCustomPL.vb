@@ -162,6 +162,8 @@ ErrKT3D:
                "Shape Error: " & shp.ErrorMsg(shp.LastErrorCode) & ControlChars.CrLf & _
                "Point Error: " & tmppt.ErrorMsg(tmppt.LastErrorCode) & ControlChars.CrLf & _
                "Field Error: " & FieldX.ErrorMsg(FieldX.LastErrorCode))
+        sf.StopEditingShapes(False, True)
+        sf.Close()
     End Sub
 
     Private Sub btn_clear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_clear.Click
@@ -248,7 +250,8 @@ ErrKT3D:
     End Sub
 
     Private Sub btn_createshape_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_createshape.Click
-        Try : create_shp() : Catch ex As Exception : End Try
+        Try : create_shp() : Catch ex As Exception : MsgBox(ex.Message) : If sf IsNot Nothing Then sf.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -273,10 +276,12 @@ ErrKT3D:
             ppt(k) = punto
         Next
         path.AddPolygon(ppt)
+        Dim r As Region = Nothing
+        Dim g As System.Drawing.Graphics = Nothing
         Try
-            Dim r As New Region(path)
+            r = New Region(path)
             ' GetHrgn needs a Graphics, and the hidden Panel1 supplies one.
-            Dim g As System.Drawing.Graphics = Panel1.CreateGraphics
+            g = Panel1.CreateGraphics
             g.DrawPath(Pens.Black, path)
             ptrRegion = r.GetHrgn(g)
             Dim kontadur As Integer = 0
@@ -332,6 +337,13 @@ ErrKT3D:
         Catch ex As Exception
             MsgBox(ex.Message)
             Exit Sub
+        Finally
+            If r IsNot Nothing Then
+                If ptrRegion <> IntPtr.Zero Then r.ReleaseHrgn(ptrRegion)
+                ptrRegion = IntPtr.Zero
+                r.Dispose()
+            End If
+            If g IsNot Nothing Then g.Dispose()
         End Try
 
     End Sub
@@ -369,11 +381,18 @@ ErrKT3D:
         Next
 
         path.AddPolygon(ppt)
+        Dim r As Region = Nothing
+        Dim g As System.Drawing.Graphics = Nothing
         Try
-            Dim r As New Region(path)
-            Dim g As System.Drawing.Graphics = Panel1.CreateGraphics
+            r = New Region(path)
+            g = Panel1.CreateGraphics
             g.DrawPath(Pens.Black, path)
             ptrRegion = r.GetHrgn(g)
+            If Not RegionHasCandidate(CType(minp_x, Integer), CType(maxp_x, Integer), CType(minp_y, Integer), CType(maxp_y, Integer)) Then
+                TSLabel1.Text = "No map pixel lies inside the polygon at the current view"
+                pb.Visible = False
+                Exit Sub
+            End If
             Dim k As Integer = 0
             ' startat stays 0 for an empty all_part, so new points begin at column 0. Otherwise
             ' they follow the existing columns.
@@ -409,8 +428,27 @@ ErrKT3D:
         Catch ex As Exception
             MsgBox(ex.Message)
             Exit Sub
+        Finally
+            If r IsNot Nothing Then
+                If ptrRegion <> IntPtr.Zero Then r.ReleaseHrgn(ptrRegion)
+                ptrRegion = IntPtr.Zero
+                r.Dispose()
+            End If
+            If g IsNot Nothing Then g.Dispose()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Tells whether any candidate pixel that random_points can draw lies inside ptrRegion.
+    ''' </summary>
+    Private Function RegionHasCandidate(ByVal x0 As Integer, ByVal x1 As Integer, ByVal y0 As Integer, ByVal y1 As Integer) As Boolean
+        For yy As Integer = y0 To Math.Max(y0, y1 - 1)
+            For xx As Integer = x0 To Math.Max(x0, x1 - 1)
+                If PtInRegion(ptrRegion, xx, yy) Then Return True
+            Next
+        Next
+        Return False
+    End Function
 
     Private Sub frmCustomPL_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     End Sub
@@ -748,6 +786,7 @@ ErrKT3D:
         PM1.SelectedIndex = 4
         ' The select mode uses an existing shape, so any outline drawn by hand is removed.
         g_MW.View.Draw.ClearDrawing(MeasuringDrawing)
+        MeasuringDrawing = -1
         TSBtn_polygon.Checked = False
         TSBtn_polyline.Checked = False
         TSBtn_Rectangle.Checked = False

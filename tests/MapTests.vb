@@ -82,7 +82,8 @@ Public Class MapTests
     ' J27: custom start locations drawn on the map (frmCustomPL): a left click starts a shape, a
     ' right-click ends it. Polyline: three left clicks and a right-click give 3 segments, and with
     ' 1 particle per segment Add keeps the 4 vertices and the 3 midpoints. Polygon: the same clicks
-    ' give its 4 vertices. Regular polygon (3 sides): a left click at the centre and a move give
+    ' give its 4 vertices; random starts in one that covers no map pixel end with the code's
+    ' message. Regular polygon (3 sides): a left click at the centre and a move give
     ' the vertices round it through the pointer. Rectangle: a left click at one corner and a move
     ' to the other give its 4 corners.
     <Fact>
@@ -118,6 +119,13 @@ Public Class MapTests
                    pl.TSBtn_polygon.PerformClick()
                    clicks()
                    vertices(v)
+                   For i = 0 To 3
+                       Mouse("Down Up", If(i < 3, MouseButtons.Left, MouseButtons.Right), 500, 500)
+                   Next
+                   pl.cb_gridnodes.Checked = False
+                   pl.tb_rndPart.Text = "3"
+                   pl.btn_add.PerformClick()
+                   Assert.StartsWith("No map pixel", pl.TSLabel1.Text)
 
                    pl.TSBtn_RegPolygon.PerformClick()
                    Mouse("Down Up", MouseButtons.Left, 500, 500)
