@@ -422,9 +422,9 @@ Public Class frmEvOpt
                     .RestoreDirectory = True
                     .Multiselect = False
                     If .ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Do
-                    ' Accepts the file only when defaultpath equals its folder with no trailing
-                    ' separator.
-                    If defaultpath = Path.GetDirectoryName(.FileName) Then
+                    ' Accepts the file only when defaultpath equals its folder, with or without a
+                    ' trailing separator.
+                    If defaultpath.TrimEnd("\"c) = Path.GetDirectoryName(.FileName).TrimEnd("\"c) Then
                         DGV_grdfiles.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Path.GetFileName(.FileName)
                         Exit Do
                     End If
@@ -438,20 +438,21 @@ Public Class frmEvOpt
     Private Sub dgv_well_RowPostPaint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles DGV_grdfiles.RowPostPaint
         Dim RowHeaderWidth, centeringFactor As Integer
         ' The right edge of the drawn number sits 5 pixels inside the header width set for the
-        ' same count. At 1000 or more rows the offset stays 0.
+        ' same count. From 100 rows on it is 39.
         If DGV_grdfiles.Rows.Count < 11 Then
             centeringFactor = 25
         ElseIf DGV_grdfiles.Rows.Count < 100 Then
             centeringFactor = 32
-        ElseIf DGV_grdfiles.Rows.Count < 1000 Then
+        Else
             centeringFactor = 39
         End If
-        Dim sf As New StringFormat()
+        Using sf As New StringFormat()
         sf.Alignment = StringAlignment.Far
         Using b As New SolidBrush(DGV_grdfiles.RowHeadersDefaultCellStyle.ForeColor)
             ' The string is converted back to a number before adding 1, so row index 0 is drawn as
             ' 1.
             e.Graphics.DrawString((e.RowIndex.ToString(CultureInfo.CurrentUICulture) + 1), DGV_grdfiles.DefaultCellStyle.Font, b, e.RowBounds.Location.X + centeringFactor, e.RowBounds.Location.Y + 4, sf)
+        End Using
         End Using
     End Sub
 
@@ -482,13 +483,12 @@ Public Class frmEvOpt
     End Sub
 
     Private Sub DGV_grdfiles_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DGV_grdfiles.RowsAdded
-        ' e.RowCount counts only the rows added in this event, not the grid total. Single-row adds
-        ' therefore always give 30.
-        If e.RowCount < 11 Then
+        ' The width follows the grid's total row count after the add.
+        If DGV_grdfiles.RowCount < 11 Then
             DGV_grdfiles.RowHeadersWidth = 30
-        ElseIf e.RowCount < 100 Then
+        ElseIf DGV_grdfiles.RowCount < 100 Then
             DGV_grdfiles.RowHeadersWidth = 37
-        ElseIf e.RowCount < 1000 Then
+        ElseIf DGV_grdfiles.RowCount < 1000 Then
             DGV_grdfiles.RowHeadersWidth = 44
         End If
         If m_event_type = event_type.CompositeTarget Then
@@ -498,7 +498,7 @@ Public Class frmEvOpt
     End Sub
 
     Private Sub DGV_grdfiles_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DGV_grdfiles.CellMouseClick
-        If e.ColumnIndex = 2 And e.Button = MouseButtons.Right Then
+        If e.ColumnIndex = 2 And e.RowIndex >= 0 And e.Button = MouseButtons.Right Then
             Do
                 Dim fdial As New OpenFileDialog
                 Dim myList As New ArrayList()
@@ -510,9 +510,9 @@ Public Class frmEvOpt
                     .RestoreDirectory = True
                     .Multiselect = False
                     If .ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Do
-                    ' Accepts the file only when defaultpath ends with a backslash after the
-                    ' folder name.
-                    If defaultpath = Path.GetDirectoryName(.FileName) & "\" Then
+                    ' Accepts the file only when defaultpath equals its folder, with or without a
+                    ' trailing separator.
+                    If defaultpath.TrimEnd("\"c) = Path.GetDirectoryName(.FileName).TrimEnd("\"c) Then
                         DGV_grdfiles.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Path.GetFileName(.FileName)
                         Exit Do
                     End If
