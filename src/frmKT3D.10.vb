@@ -113,14 +113,14 @@ Partial Public Class frmKT3D
 
                 Else
 
-                    ' Setting idrif10 to 0 sends every later event in this loop to the
-                    ' ADD-wells-only branch below, not back to this one.
-                    idrif10 = 0
+                    ' idrif10 is left as it is, so later events still look up their own
+                    ' well drift rows.
                     coldrift = 0
                     m_summary &= "No Well Drift data found in this event." & vbNewLine
                     If cb_addWell.Checked Then
 
                         If find_event_Addwells(selected_events(ievent), theiswelldata, selected_Theiswells, k2) > 0 Then
+                            IdriftA_PTrack(ievent) = System.IO.Path.GetFileNameWithoutExtension(q2dfile) & "_" & selected_events(ievent) & ".txt"
                             'Completing selected_well_data.
                             'Increasing the size of selected_well_data array
                             ReDim Preserve selected_wells(8, k + selected_Theiswells.GetUpperBound(1))
@@ -252,9 +252,6 @@ Partial Public Class frmKT3D
 
                 Else
                     maxIND(2, ievent) = 0
-                    ' As with idrif10, setting idrif11 to 0 skips the line sink lookup for all
-                    ' later events.
-                    idrif11 = 0
                     m_summary &= "No Line Sink Drift data found in this event." & vbNewLine
                 End If
 
