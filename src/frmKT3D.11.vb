@@ -244,7 +244,9 @@ Partial Public Class frmKT3D
                     Return False
                 End Try
             End If
-            XmlProjectFile.CreateXMLPar(g_MW.Project.FileName, xparfile, pt_shapefile, gridfile, fltype.KT3D_parttrack_shape)
+            If Me.cb_partloc_type.SelectedIndex <> 1 AndAlso (cb_generateshapes.Checked = True OrElse cb_partloc_type.SelectedIndex <> 3) Then
+                XmlProjectFile.CreateXMLPar(g_MW.Project.FileName, xparfile, pt_shapefile, gridfile, fltype.KT3D_parttrack_shape)
+            End If
         Catch ex As Exception
             MsgBox(ex.Message)
             busy = False
