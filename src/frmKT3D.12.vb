@@ -92,9 +92,6 @@ Partial Public Class frmKT3D
                         mPublics.idrif10 = maxWellDrift
                         driftFlags(1, ev) = 1
                     Else
-                        ' Zeroing idrif10 here means every later event in this loop skips the well
-                        ' drift branch and can only take the ADD-well branch.
-                        mPublics.idrif10 = 0
                         mPublics.m_summary += "No Well Drift data found in this event." & vbCrLf
                         If cb_addWell.Checked Then
                             If mTools.find_event_Addwells(selected_events(ev), mPublics.theiswelldata, mPublics.selected_Theiswells, numAddWells) > 0 Then
@@ -194,9 +191,6 @@ Partial Public Class frmKT3D
                         mPublics.idrif11 = maxLineDrift
                         driftFlags(2, ev) = maxLineDrift
                     Else
-                        ' Zeroing idrif11 means later events in this loop write no line sink drift
-                        ' file.
-                        mPublics.idrif11 = 0
                         driftFlags(2, ev) = 0
                         mPublics.m_summary += "No Line Sink Drift data found in this event." & vbCrLf
                     End If
@@ -269,9 +263,9 @@ Partial Public Class frmKT3D
     Friend Function SaveASCLayerProps(ByVal filename As String) As Boolean
         Dim doc As New System.Xml.XmlDocument
         Dim mainScheme As System.Xml.XmlNode
-        ' GetFileNameWithoutExtension drops the directory, so the legend is saved as a bare
-        ' ".mwleg" name relative to the working directory, not beside the grid.
-        Dim propsFile As String = Path.GetFileNameWithoutExtension(filename) & ".mwleg"
+        ' The legend is saved beside the grid, with the grid's name and a ".mwleg"
+        ' extension.
+        Dim propsFile As String = Path.ChangeExtension(filename, ".mwleg")
         mainScheme = doc.CreateElement("ColoringScheme")
         LegendInfo.AddLayerElement(doc, filename, mainScheme)
         doc.AppendChild(mainScheme)
