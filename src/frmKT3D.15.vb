@@ -122,7 +122,7 @@ Partial Public Class frmKT3D
             ' radial
             nparticles = 0
         ElseIf cb_partloc_type.SelectedIndex = 1 Then
-            nparticles = CLng(tb_nparticles.Text)
+            nparticles = -1
         End If
 
         xprad = CSng(tb_xprad.Text)
@@ -298,14 +298,17 @@ Partial Public Class frmKT3D
         ' Must run before the column indexes are restored, because clearing the items discards any
         ' earlier selection.
         fill_combos()
-        ' The first failure here ends the block silently. Everything after it keeps its old text,
-        ' including units, notes and the boundary-line fields.
+        ' The first failure here ends the block silently. Column pickers after it stay unselected;
+        ' units, notes and the boundary-line fields are still refreshed.
         Try
             cb_ixl.SelectedIndex = ixl
             cb_iyl.SelectedIndex = iyl
             cb_wname.SelectedIndex = izl
             cb_ivrl.SelectedIndex = ivrl
             cb_iextv.SelectedIndex = iextv
+        Catch ex As Exception
+
+        End Try
             tb_pru.Text = volunit + "/" + timeunit
             cb_lu.Text = linunit
             cb_tu.Text = timeunit
@@ -327,9 +330,6 @@ Partial Public Class frmKT3D
             tb_lX2_E.Text = lX2_e
             tb_lY2_S.Text = lY2_s
             tb_lY2_E.Text = lY2_e
-        Catch ex As Exception
-
-        End Try
 
     End Sub
     Sub fill_combos()
