@@ -93,9 +93,8 @@ Partial Public Class frmKT3D
         If cb_partloc_type.SelectedIndex = 2 Then
             cb_partloc_type.SelectedIndex = 0
         End If
-        ' These extension tests match the exact case, unlike open_datafile, which lowercases
-        ' first.
-        If Path.GetExtension(savedlg.FileName) = ".xpars" Then
+        ' These extension tests lowercase first, the same as open_datafile.
+        If LCase(Path.GetExtension(savedlg.FileName)) = ".xpars" Then
             'About to save as xpar file	'dont know if the same as the old xpar
             If xparfile = savedlg.FileName Then
                 ' Overwriting the current project keeps a copy with "b" added, e.g. site.xpars
@@ -127,7 +126,7 @@ Partial Public Class frmKT3D
                 busy = False
                 Return False
             End If
-        ElseIf Path.GetExtension(savedlg.FileName) = ".xpar" Then
+        ElseIf LCase(Path.GetExtension(savedlg.FileName)) = ".xpar" Then
             'About to save as xpar file	'dont know if the same as the old xpar
             If xparfile = savedlg.FileName Then
                 File.Copy(xparfile, xparfile & "b", True)
@@ -154,14 +153,14 @@ Partial Public Class frmKT3D
                 busy = False
                 Return False
             End If
-        ElseIf Path.GetExtension(savedlg.FileName) = ".kbf" Then
+        ElseIf LCase(Path.GetExtension(savedlg.FileName)) = ".kbf" Then
             update_par()
             kbfile = savedlg.FileName
             DoSave_kbf(kbfile)
             ' Exit Function returns False, the same as a cancelled dialog. xparfile, parfile and
             ' stochastic are left unchanged by a binary save.
             Exit Function
-        ElseIf Path.GetExtension(savedlg.FileName) = ".cbf" Then
+        ElseIf LCase(Path.GetExtension(savedlg.FileName)) = ".cbf" Then
             update_par()
             cbfile = savedlg.FileName
             DoSave_cbf(cbfile)
