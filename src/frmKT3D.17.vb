@@ -234,14 +234,14 @@ Partial Public Class frmKT3D
                                 Result = sf.EditInsertShape(newshape, 0)
                                 If Result = False Then GoTo NotSaved
 
-                                Result = sf.EditCellValue(0, k, iy + 1)
+                                Result = sf.EditCellValue(0, 0, iy + 1)
                                 If Result = False Then GoTo NotSaved
 
                                 ' X and Y hold the last point of the track, since pnt is left at
                                 ' the final vertex. Line shapes get no Time value.
-                                Result = sf.EditCellValue(1, k, pnt.x)
+                                Result = sf.EditCellValue(1, 0, pnt.x)
                                 If Result = False Then GoTo NotSaved
-                                Result = sf.EditCellValue(2, k, pnt.y)
+                                Result = sf.EditCellValue(2, 0, pnt.y)
                                 If Result = False Then GoTo NotSaved
                             Next
                             Result = sf.StopEditingShapes(True, True)
@@ -250,7 +250,8 @@ Partial Public Class frmKT3D
                             do_groups(fname, parfile)
                             Exit Sub
                         ElseIf sf.ShapefileType = ShpfileType.SHP_POINT Then
-                            ix = sf.CellValue(0, 0)
+                            ' New points are appended, so the last row holds the latest Particle.
+                            ix = sf.CellValue(0, sf.NumShapes - 1)
                             For k = 0 To np - 1
 
                                 For ipt = 0 To ip(k) - 1
@@ -262,15 +263,16 @@ Partial Public Class frmKT3D
 
                                     Result = newshape.InsertPoint(pnt, 1)
                                     If Result = False Then GoTo NotSaved
-                                    Result = sf.EditInsertShape(newshape, ix + 1)
+                                    id = sf.NumShapes
+                                    Result = sf.EditInsertShape(newshape, id)
                                     If Result = False Then GoTo NotSaved
-                                    Result = sf.EditCellValue(0, 0, ix + 1)
+                                    Result = sf.EditCellValue(0, id, ix + 1)
                                     If Result = False Then GoTo NotSaved
-                                    Result = sf.EditCellValue(1, 0, pnt.x)
+                                    Result = sf.EditCellValue(1, id, pnt.x)
                                     If Result = False Then GoTo NotSaved
-                                    Result = sf.EditCellValue(2, 0, pnt.y)
+                                    Result = sf.EditCellValue(2, id, pnt.y)
                                     If Result = False Then GoTo NotSaved
-                                    Result = sf.EditCellValue(3, 0, tp(k, ipt))
+                                    Result = sf.EditCellValue(3, id, tp(k, ipt))
                                     If Result = False Then GoTo NotSaved
                                 Next
                             Next
@@ -428,13 +430,15 @@ Partial Public Class frmKT3D
 
         Exit Sub
 ' Every failed Result jumps here. The message gathers the last error of the shapefile, shape,
-' point and field objects, whichever one failed. StopEditingShapes is not called on this path.
+' point and field objects, whichever one failed. Editing is then stopped without saving.
 NotSaved:
 
         MsgBox("Shapefile Error: " & sf.ErrorMsg(sf.LastErrorCode) & vbCrLf _
                           & "Shape Error: " & newshape.ErrorMsg(newshape.LastErrorCode) & vbCrLf _
         & "Point Error: " & pnt.ErrorMsg(pnt.LastErrorCode) & vbCrLf _
     & "Field Error: " & fld.ErrorMsg(fld.LastErrorCode))
+        sf.StopEditingShapes(False, True)
+        If XX = False Then sf.Close()
 
     End Sub
 
