@@ -74,13 +74,13 @@ Partial Public Class frmKT3D
                                 Result = sf.EditInsertShape(shape, 0)
                                 If Not Result Then GoTo shp_err
 
-                                Result = sf.EditCellValue(0, k, test + 1)
+                                Result = sf.EditCellValue(0, 0, test + 1)
                                 If Not Result Then GoTo shp_err
                                 ' After the inner loop, pnt holds the last position of the trace.
                                 ' X and Y therefore record where the particle ended.
-                                Result = sf.EditCellValue(1, k, pnt.x)
+                                Result = sf.EditCellValue(1, 0, pnt.x)
                                 If Not Result Then GoTo shp_err
-                                Result = sf.EditCellValue(2, k, pnt.y)
+                                Result = sf.EditCellValue(2, 0, pnt.y)
                                 If Not Result Then GoTo shp_err
                             Next
 
