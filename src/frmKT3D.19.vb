@@ -202,6 +202,7 @@ Partial Public Class frmKT3D
         Dim data_field As New MapWinGIS.Field
 
         Dim n, k, m, p, q, g, iseed, kk, si, ei, kext As Integer
+        Dim sf_created As Boolean = False
         Dim xmin, ymin, zmin As Double
         Dim dmin, dmax, aa, aa2 As Double
         Dim cmin, cmax As Single
@@ -275,6 +276,7 @@ Partial Public Class frmKT3D
 
             'shapefile of data
             sf = New MapWinGIS.Shapefile
+            sf_created = True
             Result = sf.CreateNew(datafl_shapefile, MapWinGIS.ShpfileType.SHP_POINT)
             If Result = False Then
                 GoTo ShapefileError
@@ -373,6 +375,10 @@ Partial Public Class frmKT3D
 
         Catch e As Exception
             FileClose(1)
+            If sf_created Then
+                sf.StopEditingShapes(False, True)
+                sf.Close()
+            End If
             MsgBox(e.Message)
             er = 1
             Exit Sub
@@ -387,6 +393,8 @@ ShapefileError:
         "Shape Error: " & sh.ErrorMsg(sh.LastErrorCode) & vbCrLf & _
         "Point Error: " & pt.ErrorMsg(pt.LastErrorCode) & vbCrLf & _
         "Field Error: " & data_field.ErrorMsg(data_field.LastErrorCode))
+        sf.StopEditingShapes(False, True)
+        sf.Close()
         er = 1
     End Sub
 
@@ -557,6 +565,8 @@ ShapefileError:
         "Shape Error: " & sh.ErrorMsg(sh.LastErrorCode) & vbCrLf &
         "Point Error: " & pt.ErrorMsg(pt.LastErrorCode) & vbCrLf &
         "Field Error: " & data_field.ErrorMsg(data_field.LastErrorCode))
+        sf.StopEditingShapes(False, True)
+        sf.Close()
         er = 1
         GoTo process_complete
 
