@@ -182,6 +182,8 @@ ErrHandler:
                "Shape Error: " & shp.ErrorMsg(shp.LastErrorCode) & vbCrLf & _
                "Point Error: " & point.ErrorMsg(point.LastErrorCode) & vbCrLf & _
                "Field Error: " & field.ErrorMsg(field.LastErrorCode))
+        sf.StopEditingShapes(False)
+        sf.Close()
         er = 1
         Exit Sub
     End Sub
@@ -436,6 +438,9 @@ ErrHandler:
                "Shape Error: " & shp.ErrorMsg(shp.LastErrorCode) & vbCrLf & _
                "Point Error: " & point.ErrorMsg(point.LastErrorCode) & vbCrLf & _
                "Field Error: " & field.ErrorMsg(field.LastErrorCode))
+        sf.StopEditingShapes(False)
+        sf.Close()
+        er = 1
 
     End Sub
 #End Region
