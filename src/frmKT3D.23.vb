@@ -92,11 +92,11 @@ Partial Public Class frmKT3D
     End Sub
     Private Sub ny_box_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ny_box.TextChanged
         If (ny_box.Focused) Then
-            If CDbl(ny_box.Text) > 600 Then
-                MsgBox("Maximum nuber of rows is 600!", MsgBoxStyle.Information)
-                ny_box.Text = CStr(600)
-            End If
             Try
+                If CDbl(ny_box.Text) > 600 Then
+                    MsgBox("Maximum nuber of rows is 600!", MsgBoxStyle.Information)
+                    ny_box.Text = CStr(600)
+                End If
                 If CDbl(ny_box.Text) < 2 Then
                     Exit Sub
                 End If
@@ -257,23 +257,26 @@ Partial Public Class frmKT3D
     Private Sub it_combo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles it_combo.SelectedIndexChanged
         ' The combo index is zero-based and the stored model type is one-based, so index 3 is
         ' stored as 4.
-        it_box.Text = CStr(it_combo.SelectedIndex + 1)
         If it_combo.SelectedIndex = 3 Then
 
             ' When simple kriging is chosen, the power model is refused before the power value is
             ' checked.
             If cb_ktype.SelectedIndex = 0 Then
                 MsgBox("Power variogram models are not allowed with simple kriging")
+                ' update_par reads the combo, so it goes back to the model kept in it_box.
+                it_combo.SelectedIndex = CInt(Val(it_box.Text)) - 1
                 Exit Sub
             End If
+            it_box.Text = CStr(it_combo.SelectedIndex + 1)
             ' A value above 2 is reset to 0 and focus is moved to the box for a new entry.
             If CDbl(tb_aa.Text) > 2 Then
                 MsgBox("Enter value for Power must be >0 and < 2", MsgBoxStyle.Critical)
                 tb_aa.Focus()
                 tb_aa.Text = CStr(0)
-                Label78.Text = "Power"
             End If
+            Label78.Text = "Power"
         Else
+            it_box.Text = CStr(it_combo.SelectedIndex + 1)
             Label78.Text = "Max.Horizontal(Range(a_hmax))"
             ' Other models take their range from tb_aa1.
             tb_aa.Text = tb_aa1.Text
@@ -330,7 +333,7 @@ Partial Public Class frmKT3D
                 cb_ls2d.Checked = False
             End If
             If ListViewDrift.Items.Item(11).Checked = True Then
-                p2dfile_box.Enabled = False
+                p2dfile_box.Enabled = True
                 If Ponddriftdata Is Nothing Then
                     If get_ponddrift() = False Then
                         ListViewDrift.Items.Item(11).Checked = False
@@ -342,7 +345,7 @@ Partial Public Class frmKT3D
 
             End If
             If ListViewDrift.Items.Item(12).Checked = True Then
-                q3dfile_box.Enabled = False
+                q3dfile_box.Enabled = True
                 If IRRPonddriftdata Is Nothing Then
                     If get_IRRponddrift() = False Then
                         ListViewDrift.Items.Item(12).Checked = False
