@@ -113,6 +113,9 @@ Partial Public Class frmKT3D
                     fext = gridfiles(m_event)
                     If Not File.Exists(gridfiles(m_event)) Then
                         MsgBox("File '" & gridfiles(m_event) & "' doesn't exist", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
+                        ReportProgress("", 100, "")
+                        busy = False
+                        TSPBar1.Visible = False
                         Exit Sub
                     End If
 
@@ -408,6 +411,7 @@ Partial Public Class frmKT3D
                 Case Windows.Forms.DialogResult.Cancel
                     Return False
             End Select
+            ls2dfile_box.Text = Path.GetFileName(ls2dfile)
         Else
             Dim dlg2dLD As dlg_2dLineDrift
             dlg2dLD = New dlg_2dLineDrift
@@ -587,6 +591,7 @@ Partial Public Class frmKT3D
             ' header.
             e.Graphics.DrawString((CType(e.RowIndex.ToString(System.Globalization.CultureInfo.CurrentUICulture), Double) + 1), DGV_excel.DefaultCellStyle.Font, b, e.RowBounds.Location.X + max_row_len * 7 + 20, e.RowBounds.Location.Y + 4, centerFormat)
         End Using
+        centerFormat.Dispose()
 
     End Sub
 
@@ -686,9 +691,10 @@ Partial Public Class frmKT3D
 
         Try
             track_tread()
-
+            ' track_tread catches its own errors and reports them through test and msg.
+            If test = 2 Then MsgBox(msg & vbNewLine & "Tracking Canceled", MsgBoxStyle.Critical, "ERROR")
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
 
