@@ -81,7 +81,7 @@ Partial Public Class frmKT3D
             line = "nparticles " & np
             PrintLine(11, line)
 
-            For i = -Abs(pheader_exists) To np
+            For i = Abs(pheader_exists) To np
                 line = pcoord(xc, i) & " " & pcoord(yc, i)
                 PrintLine(11, line)
             Next
