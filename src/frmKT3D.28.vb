@@ -67,7 +67,7 @@ Partial Public Class frmKT3D
             gridfile = CType(g_MW.Layers(currentLayer).GetGridObject, MapWinGIS.IGrid).Filename
             Dim basename As String
             basename = Path.GetFileNameWithoutExtension(gridfile)
-            fname = basename & ".xasc"
+            fname = Path.Combine(Path.GetDirectoryName(gridfile), basename & ".xasc")
         Else
             Dim g_shape = New MapWinGIS.Shapefile
             g_shape = g_MW.Layers(currentLayer).GetObject
@@ -98,9 +98,9 @@ Partial Public Class frmKT3D
         Dim br As New System.Text.StringBuilder("")
         c = strm.Read() 'reads one char
         While c <> -1
-            l = strm.ReadLine()
+            l = ChrW(c) & strm.ReadLine()
             Console.WriteLine(l)
-            br.Append(ChrW(c))
+            br.Append(l & vbCrLf)
             tb_minv.Text = l
             c = strm.Read()
             Application.DoEvents()
@@ -116,6 +116,8 @@ Partial Public Class frmKT3D
             Application.DoEvents()
         End While
         MsgBox("done")
+        strm.Close()
+        myProcess.Dispose()
     End Sub
 
     ''' <summary>
@@ -131,7 +133,7 @@ Partial Public Class frmKT3D
         Dim idrif11_save As Integer
 
         Try
-            ' If the default folder cannot be set, the run stops quietly before progress is shown.
+            ' If the default folder cannot be set, the run stops with a message before progress is shown.
             Directory.SetCurrentDirectory(defaultpath)
             If xparfile = "noparfile" Then 'If parfile isn't left as the original default (ImportParfile) then finish processing, 
                 MsgBox("No active parfile", MsgBoxStyle.Exclamation, "Warning")
@@ -139,6 +141,7 @@ Partial Public Class frmKT3D
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Warning")
             Exit Sub
         End Try
         Call ReportProgress("", 1, "")
@@ -151,7 +154,8 @@ Partial Public Class frmKT3D
         er = 0
 
         If parfile = "" Then
-
+            busy = False
+            TSPBar1.Visible = False
             Exit Sub
 
         End If
@@ -203,6 +207,7 @@ Partial Public Class frmKT3D
                 Call ReportProgress("", 100, "")
                 busy = False
                 TSPBar1.Visible = False
+                Call finish_kt3d_run(idrif10_save, idrif11_save)
                 Exit Sub
             End If
 
@@ -211,6 +216,7 @@ Partial Public Class frmKT3D
             '********************** well driff section ****************************
             'if a well is in the parfile then create a welldriff file for kt3d to use
             If WriteASCII_datafile_VB(datafl, Data_array_st) = False Then
+                Call finish_kt3d_run(idrif10_save, idrif11_save)
                 Exit Sub
             End If
 
@@ -221,7 +227,10 @@ Partial Public Class frmKT3D
             If idrif10_save > 0 Then
                 k = find_event_wells(selected_events(i), weldriftdata, selected_wells, sewells, False)
                 If k > 0 Then
-                    If write_welldrift(q2dfile, selected_wells) = False Then Exit Sub
+                    If write_welldrift(q2dfile, selected_wells) = False Then
+                        Call finish_kt3d_run(idrif10_save, idrif11_save)
+                        Exit Sub
+                    End If
                     idrif10 = sewells
                 Else
                     idrif10 = 0
@@ -232,7 +241,10 @@ Partial Public Class frmKT3D
                 Dim swells As Integer
                 k = find_event_line(selected_events(i), Linedriftdata, selected_lines, swells)
                 If k > 0 Then
-                    If write_LineDriftN(ls2dfile, selected_lines) = False Then Exit Sub
+                    If write_LineDriftN(ls2dfile, selected_lines) = False Then
+                        Call finish_kt3d_run(idrif10_save, idrif11_save)
+                        Exit Sub
+                    End If
                     idrif11 = swells
                 Else
                     idrif11 = 0
@@ -246,6 +258,7 @@ Partial Public Class frmKT3D
             ' event.
             If do_save_PAR(save_type) = False Then
                 busy = False
+                Call finish_kt3d_run(idrif10_save, idrif11_save)
                 Exit Sub
             End If
 
@@ -261,32 +274,18 @@ Partial Public Class frmKT3D
                 If nz = 1 Then
                     gridfile = defaultpath & bname & "_" & selected_events(i) & ".asc"
                 Else
-                    gridfile = defaultpath & bname & "L-" & j & ".asc"
+                    gridfile = defaultpath & bname & "_" & selected_events(i) & "L-" & j & ".asc"
                 End If
 
                 'Set the Dialog filter
                 Filter = "ASCII grid (*.asc)|*.asc"
-
-                'get a name for the gridfile output from kt3d
-                grdfile = Path.ChangeExtension(gridfile, "grd")
-
-                'write an SRF grid first, if requested
-                If cb_srf.Checked = True Then
-                    ' msg is pre-filled to a fixed width and passed with its length. Anything
-                    ' other than the unchanged padded OK is treated as an error.
-                    msg = "OK                                                                "
-                    UTL_WRITESRFGRD(msg, grdfile, nx, ny, nz, catin(0, 0, 0), xmn, ymn, xsiz, ysiz, j, Len(msg), Len(grdfile))
-                    If msg <> "OK                                                                " Then
-                        MsgBox(Trim(msg))
-                        Exit Sub
-                    End If
-                End If
 
                 'does the user want to overwrite, or set new name?
                 If cb_overwrite.Checked = True Then
                     ' With overwrite checked, a refused overwrite ends the run. Otherwise the user
                     ' picks a name, and cancelling sets er and stops the run.
                     If fileoverwrite(gridfile) = False Then
+                        Call finish_kt3d_run(idrif10_save, idrif11_save)
                         Exit Sub
                     End If
                 Else
@@ -295,7 +294,24 @@ Partial Public Class frmKT3D
                         busy = False
                         TSPBar1.Visible = False
                         Call do_stsbrtxt("Kriging Canceled")
+                        Call finish_kt3d_run(idrif10_save, idrif11_save)
                         Exit Sub 'break out of loop
+                    End If
+                End If
+
+                'get a name for the gridfile output from kt3d
+                grdfile = Path.ChangeExtension(gridfile, "grd")
+
+                'write an SRF grid, if requested
+                If cb_srf.Checked = True Then
+                    ' msg is pre-filled to a fixed width and passed with its length. Anything
+                    ' other than the unchanged padded OK is treated as an error.
+                    msg = "OK                                                                "
+                    UTL_WRITESRFGRD(msg, grdfile, nx, ny, nz, catin(0, 0, 0), xmn, ymn, xsiz, ysiz, j, Len(msg), Len(grdfile))
+                    If msg <> "OK                                                                " Then
+                        MsgBox(Trim(msg))
+                        Call finish_kt3d_run(idrif10_save, idrif11_save)
+                        Exit Sub
                     End If
                 End If
                 'now write out the grid file
@@ -311,6 +327,7 @@ Partial Public Class frmKT3D
                 If msg <> "OK                                                                " Then
                     MsgBox(msg)
                     busy = False
+                    Call finish_kt3d_run(idrif10_save, idrif11_save)
                     Exit Sub
                 End If
 
@@ -341,6 +358,13 @@ Partial Public Class frmKT3D
         TSPBar1.Visible = False
         Application.DoEvents()
 
+    End Sub
+
+    Private Sub finish_kt3d_run(ByVal idrif10_save As Integer, ByVal idrif11_save As Integer)
+        idrif10 = idrif10_save
+        idrif11 = idrif11_save
+        busy = False
+        TSPBar1.Visible = False
     End Sub
 
 
