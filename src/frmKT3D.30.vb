@@ -210,9 +210,11 @@ Partial Public Class frmKT3D
 
             End If
         Else
+            F_EvOpt.Dispose()
             Return False
         End If
 
+        F_EvOpt.Dispose()
         Return True
     End Function
 
@@ -267,10 +269,10 @@ Partial Public Class frmKT3D
             selected_points = k
             ReDim Preserve Data_array_st(num_sp_var, k)
         Else
-            ReDim Data_array_st(num_sp_var, lrow)
+            ReDim Data_array_st(num_sp_var, lrow + 1)
             k = 0
-            ' Without a header, columns 0 to lrow - 1 are scanned.
-            For j = 0 To lrow - 1
+            ' Without a header, columns 0 to lrow are scanned.
+            For j = 0 To lrow
                 If marray(0, j) = True Then
                     If marray(iextv, j) = selected_events(i) Then
                         k = k + 1
@@ -295,9 +297,9 @@ Partial Public Class frmKT3D
             Next j
             selected_points = k
             ReDim Preserve Data_array_st(num_sp_var, k)
-            For i = 0 To Data_array_st.GetUpperBound(1)
+            For i = 1 To Data_array_st.GetUpperBound(1)
                 For j = i + 1 To Data_array_st.GetUpperBound(1)
-                    If Data_array_st(0, i) = Data_array_st(0, j) And Data_array_st(1, i) = Data_array_st(1, j) Then
+                    If Data_array_st(2, i) = Data_array_st(2, j) And Data_array_st(1, i) = Data_array_st(1, j) Then
                         MsgBox("There are duplicates in data in row " & i + 1 & " and row " & j + 1, MsgBoxStyle.Critical)
                         Return False
                     End If
