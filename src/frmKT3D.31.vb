@@ -253,6 +253,8 @@ Partial Public Class frmKT3D
         m_event_type = event_type.Capturezones
         'Using the stored event data, select specific events for the analysis:
         If Not event_selector(selected_events, tot_num_event, m_events, num_selected_events, breaktimes, maxtime, True) Then
+            busy = False
+            TSPBar1.Visible = False
             Exit Sub
         End If
 
@@ -296,6 +298,7 @@ Partial Public Class frmKT3D
             tempfile = gridfiles(1) 'We just need the file header to get the array size
             If File.Exists(tempfile) Then
                 FileOpen(1, tempfile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+                Try
                 ' The header lines are read in ASCII grid order: column count, row count, x
                 ' origin, y origin, cell size.
                 line = LineInput(1)
@@ -314,13 +317,17 @@ Partial Public Class frmKT3D
                 line = LineInput(1)
                 temp_file = mTools.wordparse(line, 0)
                 dr = mTools.wordparse(line, 0)
-                FileClose(1)
+                Finally
+                    FileClose(1)
+                End Try
 
                 ReDim gridfreq(NCXGRID1 - 1, NCYGRID1 - 1, 0) ' now ready to redimension
                 ReDim gridmap(NCXGRID1 - 1, NCYGRID1 - 1, 0)
 
             Else
                 MsgBox("File '" & tempfile & "' doesn't exist", MsgBoxStyle.Critical)
+                busy = False
+                TSPBar1.Visible = False
                 Exit Sub
             End If
 
@@ -340,6 +347,8 @@ Partial Public Class frmKT3D
                                   msg, data_file, Len(msg), Len(data_file))
                     If msg <> "OK                                                                                            " Then
                         MsgBox(Trim(msg))
+                        busy = False
+                        TSPBar1.Visible = False
                         Exit Sub
                     End If
 
@@ -357,6 +366,8 @@ Partial Public Class frmKT3D
                     End Try
                 Else
                     MsgBox("File '" & data_file & "' doesn't exist", MsgBoxStyle.Critical)
+                    busy = False
+                    TSPBar1.Visible = False
                     Exit Sub
                 End If
             Next idx
