@@ -59,6 +59,8 @@ Partial Public Class frmKT3D
 
 		Dim f_Wells As New dlgSelectWells
 		If f_Wells.ShowDialog = Windows.Forms.DialogResult.Cancel Then
+			busy = False
+			TSPBar1.Visible = False
 			Exit Sub
 		End If
 		Dim CombineWells As Boolean = f_Wells.cb_CombWels.Checked
@@ -80,6 +82,8 @@ Partial Public Class frmKT3D
 							  breaktimes,
 							  maxtime,
 							  True) Then
+			busy = False
+			TSPBar1.Visible = False
 			Exit Sub
 		End If
 
@@ -150,6 +154,7 @@ Partial Public Class frmKT3D
 				' value. The order is ncols, nrows, xllcorner, yllcorner, cellsize, as in an ESRI
 				' ASCII grid.
 				FileOpen(1, filein, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+				Try
 				headerfile = LineInput(1)
 				selectedWell = wordparse(headerfile, 0, 0)
 				igrid = wordparse(headerfile, 0, 0)
@@ -170,7 +175,9 @@ Partial Public Class frmKT3D
 				selectedWell = wordparse(headerfile, 0, 0)
 				dr = wordparse(headerfile, 0, 0)
 
-				FileClose(1)
+				Finally
+					FileClose(1)
+				End Try
 
 				ReDim xtemp(igrid - 1, n2 - 1, 0)
 				ReDim XTemp2(igrid - 1, n2 - 1, 0)
