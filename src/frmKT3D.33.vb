@@ -82,6 +82,7 @@ Partial Public Class frmKT3D
         End If
         FileOpen(1, output_file, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
         Dim aline1, temp As String, nx, ny As Integer
+        Try
         aline1 = LineInput(1)
         temp = wordparse(aline1, 0, 0)
         nx = CInt(wordparse(aline1, 1, 0))
@@ -100,7 +101,9 @@ Partial Public Class frmKT3D
         aline1 = LineInput(1)
         temp = wordparse(aline1, 0, 0)
         dc = CDbl(wordparse(aline1, 1, 0))
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         ' The first six header lines are read as keyword and value pairs, and only the second word
         ' of each is kept.
@@ -184,7 +187,13 @@ Partial Public Class frmKT3D
             gridfiles(k1) = xparfilenopath + "_" & m_events(k1 - 1) & "_capture.asc"
         Next
         m_event_type = event_type.Capturezones
-        If event_selector(selected_events, tot_num_event, m_events, num_selected_events, breaktimes, maxtime, True) = False Then Exit Sub 'get list of selected events
+        If event_selector(selected_events, tot_num_event, m_events, num_selected_events, breaktimes, maxtime, True) = False Then 'get list of selected events
+            do_stsbrtxt("Ploting Canceled")
+            busy = False
+            TSPBar1.Visible = False
+            Application.DoEvents()
+            Exit Sub
+        End If
 
         ' Placeholder sizes so both arrays exist before either branch resizes them.
         ReDim cc1(1, 1, 1), cc2(1, 1, 1)
@@ -227,9 +236,11 @@ Partial Public Class frmKT3D
             superdatafile = gridfiles(1)
             If File.Exists(superdatafile) = False Then
                 MsgBox("File '" + superdatafile + "' doesn't exist", MsgBoxStyle.Critical)
+                busy = False : TSPBar1.Visible = False
                 Exit Sub
             End If
             FileOpen(1, superdatafile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+            Try
             aline1 = LineInput(1)
             temp = wordparse(aline1, 0, 0)
             nx = CInt(wordparse(aline1, 1, 0))
@@ -245,7 +256,9 @@ Partial Public Class frmKT3D
             aline1 = LineInput(1)
             temp = wordparse(aline1, 0, 0)
             dr = CDbl(wordparse(aline1, 1, 0))
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
 
             ReDim cc1(nx - 1, ny - 1, 0) 'filled with the superimposed event data
             ReDim cc2(nx - 1, ny - 1, 0) 'one event (one data set)
@@ -253,6 +266,7 @@ Partial Public Class frmKT3D
                 superdatafile = gridfiles(ev)
                 If File.Exists(superdatafile) = False Then
                     MsgBox("File '" + superdatafile + "' doesn't exist", MsgBoxStyle.Critical)
+                    busy = False : TSPBar1.Visible = False
                     Exit Sub
                 End If
                 ' Reset on every event because the reader may overwrite these copies.
@@ -261,6 +275,7 @@ Partial Public Class frmKT3D
                 UTL_READASCIIGRD(testval, nxx, nyy, cc2(0, 0, 0), xmin, ymin, dx, dy, msg, superdatafile, Len(msg), Len(superdatafile))
                 If msg <> "OK                                                                                            " Then
                     MsgBox(Trim(msg))
+                    busy = False : TSPBar1.Visible = False
                     Exit Sub
                 End If
                 ' An error in one event is reported and the loop moves on, so that event may be
