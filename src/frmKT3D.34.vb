@@ -185,12 +185,16 @@ Partial Public Class frmKT3D
                         ' the dialog is not shown. A value that will not parse ends up in the
                         ' Catch below.
                         Dim retval As Boolean = tst.GenerateContour(gridfiles(n), gridfile_name, 0, Double.Parse(con_dia.txtNoData.Text), False, cntArray, Nothing)
-                        If cb_add2Map.Checked = True Then
-                            AddMap(gridfile_name)
-                        End If
-                        Call CreateXMLPar(g_MW.Project.FileName, parfile, gridfile_name, gridfile, fltype.KT3D_contour_shape)
-                        If stochastic = False Then
-                            MsgBox("Done! The contour shapefile has been generated.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Done")
+                        If retval Then
+                            If cb_add2Map.Checked = True Then
+                                AddMap(gridfile_name)
+                            End If
+                            Call CreateXMLPar(g_MW.Project.FileName, parfile, gridfile_name, defaultpath & gridfiles(n), fltype.KT3D_contour_shape)
+                            If stochastic = False Then
+                                MsgBox("Done! The contour shapefile has been generated.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Done")
+                            End If
+                        Else
+                            MsgBox("An error occurred generating the contour.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Failure")
                         End If
                     Catch ex As Exception
                         MsgBox("An error occurred generating the contour.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Failure")
