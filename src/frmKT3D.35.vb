@@ -245,13 +245,17 @@ Partial Public Class frmKT3D
         busy = True
         m_event_type = event_type.CompositeTarget
 
-        If grid_selector(selected_grids, num_selected_grids, True) = False Then Exit Sub
+        If grid_selector(selected_grids, num_selected_grids, True) = False Then
+            busy = False
+            TSPBar1.Visible = False
+            Exit Sub
+        End If
 
         Dim gridfile1, gridfile2 As String
         ' The header of the first selected grid sets the size, origin and cell size that every
         ' selected grid must match.
         gridfile2 = selected_grids(1, 2) 'first selected grid
-        If File.Exists(gridfile2) = False Then MsgBox("File '" & gridfile2 & "' doesn't exist", MsgBoxStyle.Critical) : Exit Sub
+        If File.Exists(gridfile2) = False Then MsgBox("File '" & gridfile2 & "' doesn't exist", MsgBoxStyle.Critical) : busy = False : TSPBar1.Visible = False : Exit Sub
 
         FileOpen(1, gridfile2, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
 
@@ -292,23 +296,27 @@ Partial Public Class frmKT3D
             gridfile1 = selected_grids(dum1, 2)
             If File.Exists(gridfile1) = False Then
                 MsgBox("File '" & gridfile1 & "' doesn't exist", MsgBoxStyle.Critical)
+                busy = False
+                TSPBar1.Visible = False
                 Exit Sub
             End If
 
             dum2 = columns
             Dim dum3 As Integer = rows
 
-            msg = "OK"
+            msg = "OK                                                                                            "
             ' reading the last file
             UTL_READASCIIGRD(ndum, dum2, dum3, grid2(0, 0, 0), gxmn, gymn, gxsiz, gysiz, msg, gridfile1, Len(msg), Len(gridfile1))
             ' stop at the first problem
-            If msg <> "OK" Then MsgBox(Trim(msg)) : Exit Sub
+            If Trim(msg) <> "OK" Then MsgBox(Trim(msg)) : Exit Sub
 
             ' Cells must be square: the single cell size dr is compared with both the x and the y
             ' cell size of each grid.
             If dum2 <> columns Or dum3 <> rows Or rxmn <> gxmn Or rymn <> gymn Or dr <> gxsiz Or dr <> gysiz Then
 
                 MsgBox("File '" & gridfile1 & vbCrLf & "' is different thant file '" & gridfile2, MsgBoxStyle.Critical, "ERROR!!")
+                busy = False
+                TSPBar1.Visible = False
                 Exit Sub
             End If
 
@@ -344,9 +352,9 @@ Partial Public Class frmKT3D
             Exit Sub
         End If
 
-        msg = "OK"
+        msg = "OK                                                                                            "
         UTL_writeASCIIASC(blank, columns, rows, 1, grid1(0, 0, 0), rxmn, rymn, dr, dr, 0, msg, gridfile1, Len(msg), Len(gridfile1))
-        If msg <> "OK" Then
+        If Trim(msg) <> "OK" Then
             MsgBox(Trim(msg))
             Exit Sub
         End If
