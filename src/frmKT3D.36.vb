@@ -194,6 +194,8 @@ gridprep:
                 'make sure the files exist
                 If Not File.Exists(pgname) Then
                     VB.MsgBox("File '" & pgname & "' doesn't exist", MsgBoxStyle.Critical)
+                    busy = False
+                    TSPBar1.Visible = False
                     Exit Sub
                 End If
 
@@ -202,6 +204,8 @@ gridprep:
                 aline = gridfiles(I)
                 If Not File.Exists(aline) Then
                     VB.MsgBox("File '" & aline & "' doesn't exist", MsgBoxStyle.Critical)
+                    busy = False
+                    TSPBar1.Visible = False
                     Exit Sub
                 End If
 
@@ -293,7 +297,11 @@ gridprep:
                          xsize, ysize, 1, _
                          Len(msg), Len(outfile))
                 If msg <> "OK                                                                " Then VB.MsgBox(Trim(msg))
-                If msg <> "OK                                                                " Then Exit Sub
+                If msg <> "OK                                                                " Then
+                    busy = False
+                    TSPBar1.Visible = False
+                    Exit Sub
+                End If
 
                 ' writearray is allocated again at the start of each event, so clearing it here
                 ' only releases the finished grid.
@@ -363,6 +371,8 @@ gridprep:
             'make sure the files exist
             If Not File.Exists(pgname) Then
                 VB.MsgBox("File '" & pgname & "' doesn't exist", MsgBoxStyle.Critical)
+                busy = False
+                TSPBar1.Visible = False
                 Exit Sub
             End If
 
@@ -405,6 +415,8 @@ gridprep:
                 'make sure the files exist
                 If Not File.Exists(pgname) Then
                     VB.MsgBox("File '" & pgname & "' doesn't exist", MsgBoxStyle.Critical)
+                    busy = False
+                    TSPBar1.Visible = False
                     Exit Sub
                 End If
                 'use the end of the transient sequence to dictate the time.
@@ -462,6 +474,8 @@ gridprep:
                 End If
                 If msg <> "OK                                                                                            " Then
                     VB.MsgBox(Trim(msg))
+                    busy = False
+                    TSPBar1.Visible = False
                     Exit Sub
                 End If
 
@@ -473,6 +487,8 @@ gridprep:
             ' catin being Nothing means no kriging has been run, so there is nothing to save.
             If catin Is Nothing Then
                 MsgBox("You don't have any kriged results to save ?!?", vbInformation)
+                busy = False
+                TSPBar1.Visible = False
                 Exit Sub
             End If
             ' The kriging grid has uniform spacing. There are nx - 1 x gaps of xsiz and ny - 1 y
@@ -499,6 +515,8 @@ gridprep:
                        Len(msg), Len(outfile), 49, Len("N"))
             If msg <> "OK                                                                                            " Then
                 VB.MsgBox(Trim(msg))
+                busy = False
+                TSPBar1.Visible = False
                 Exit Sub
             End If
         End If
