@@ -51,7 +51,7 @@ Partial Public Class frmKT3D
         Dim i As Integer
         Dim handle As Integer
         'loop through checking for path
-        For i = 0 To g_MW.Layers.NumLayers - 1
+        For i = g_MW.Layers.NumLayers - 1 To 0 Step -1
             handle = g_MW.Layers.GetHandle(i)
             ' The path comparison ignores case.
             If LCase(g_MW.Layers.Item(handle).FileName) = LCase(fname) Then
@@ -94,6 +94,7 @@ Partial Public Class frmKT3D
         Dim shp As MapWinGIS.Point
         Dim capt_read As IO.StreamReader
         Dim shape1 As MapWinGIS.Shape
+        Dim k As Integer
 
 
         ' An empty path opens a file dialog; because the argument is ByRef, the chosen path goes
@@ -109,6 +110,7 @@ Partial Public Class frmKT3D
         End If
 
         capt_read = New IO.StreamReader(capture_ascii_file)
+        Try
         j = 0
         str = capt_read.ReadLine()
         Do While Not str Is Nothing
@@ -120,7 +122,9 @@ Partial Public Class frmKT3D
             Next i
             str = capt_read.ReadLine()
         Loop
-        capt_read.Close()
+        Finally
+            capt_read.Close()
+        End Try
 
         ' Trims the array to the j lines actually read. Only the last dimension can be resized
         ' with Preserve, which is why rows are the second index.
@@ -181,7 +185,7 @@ Partial Public Class frmKT3D
             fld = New MapWinGIS.Field
             fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
             fld.Name = "Y start"
-            fld.Precision = 3
+            fld.Precision = 6
             Result = sf.EditInsertField(fld, 2, Nothing)
             If Result = False Then
                 GoTo Out
@@ -277,59 +281,60 @@ Partial Public Class frmKT3D
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditInsertShape(shape1, j)
+                    k = sf.NumShapes
+                    Result = sf.EditInsertShape(shape1, k)
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(0, j, all_capt(0, j))
+                    Result = sf.EditCellValue(0, k, all_capt(0, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(1, j, all_capt(1, j))
+                    Result = sf.EditCellValue(1, k, all_capt(1, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(2, j, all_capt(2, j))
+                    Result = sf.EditCellValue(2, k, all_capt(2, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(3, j, all_capt(3, j))
+                    Result = sf.EditCellValue(3, k, all_capt(3, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(4, j, all_capt(4, j))
+                    Result = sf.EditCellValue(4, k, all_capt(4, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(5, j, all_capt(5, j))
+                    Result = sf.EditCellValue(5, k, all_capt(5, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(6, j, all_capt(6, j))
+                    Result = sf.EditCellValue(6, k, all_capt(6, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(7, j, all_capt(7, j))
+                    Result = sf.EditCellValue(7, k, all_capt(7, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(8, j, all_capt(8, j))
+                    Result = sf.EditCellValue(8, k, all_capt(8, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(9, j, all_capt(9, j))
+                    Result = sf.EditCellValue(9, k, all_capt(9, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(10, j, all_capt(10, j))
+                    Result = sf.EditCellValue(10, k, all_capt(10, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(11, j, all_capt(11, j))
+                    Result = sf.EditCellValue(11, k, all_capt(11, j))
                     If Result = False Then
                         GoTo Out
                     End If
-                    Result = sf.EditCellValue(12, j, all_capt(12, j))
+                    Result = sf.EditCellValue(12, k, all_capt(12, j))
                     If Result = False Then
                         GoTo Out
                     End If
@@ -353,6 +358,8 @@ Out:
         ' Any of the four objects may hold the failure, so all their last errors are shown
         ' together.
         MsgBox("Shapefile Error: " & sf.ErrorMsg(sf.LastErrorCode) & vbCrLf & "Shape Error: " & shape1.ErrorMsg(shape1.LastErrorCode) & vbCrLf & "Point Error: " & shp.ErrorMsg(shp.LastErrorCode) & vbCrLf & "Field Error: " & fld.ErrorMsg(fld.LastErrorCode))
+        sf.StopEditingShapes(False)
+        sf.Close()
         er = 1
 i_out:
 
