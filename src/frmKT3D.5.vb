@@ -143,6 +143,7 @@ Partial Public Class frmKT3D
 
                 Next j
             Catch ex As Exception
+                MsgBox(ex.Message)
 
             End Try
 
