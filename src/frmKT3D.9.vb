@@ -144,6 +144,11 @@ Partial Public Class frmKT3D
                     End If
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    If m_tread.IsAlive Then
+                        m_tread.Abort()
+                    End If
+                    busy = False
+                    TSPBar1.Visible = False
                     do_cursor("e")
                     Return False
                 End Try
@@ -234,6 +239,11 @@ Partial Public Class frmKT3D
                     End If
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    If m_tread.IsAlive Then
+                        m_tread.Abort()
+                    End If
+                    busy = False
+                    TSPBar1.Visible = False
                     do_cursor("e")
                     mPublics.xP = Nothing
                     mPublics.yP = Nothing
@@ -276,6 +286,9 @@ Partial Public Class frmKT3D
                     ' overwrite and throws if expfil already exists.
                     If cb_overwrite.Checked = True Then
                         If fileoverwrite(expfil) = False Then
+                            busy = False
+                            TSPBar1.Visible = False
+                            do_cursor("e")
                             m_summary = m_summary & "Error Overwriting Existing Capture Grid File" & vbCrLf
                             Return False
                         End If
@@ -285,7 +298,7 @@ Partial Public Class frmKT3D
                             busy = False
                             TSPBar1.Visible = False
                             do_stsbrtxt("Particle Tracking Canceled")
-
+                            do_cursor("e")
                             Return False
                         End If
                     End If
