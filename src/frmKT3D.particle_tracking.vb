@@ -209,12 +209,16 @@ Partial Public Class frmKT3D
             ReDim yp(totpart - 1, nptp)
             ReDim tp(totpart - 1, nptp)
             ReDim pirem(nry - 1, nrx - 1)
-            ' On an exception the message is shown and the method returns before the progress bar,
-            ' cursor and busy flag are reset.
+            ' On an exception the message is shown, the progress bar, cursor and busy flag are
+            ' reset, and the method returns.
             Try
                 track_tread()
             Catch ex As Exception
                 MsgBox(ex.Message)
+                TSPBar1.Visible = False
+                Call ReportProgress("", 0, "")
+                do_cursor("e")
+                busy = False
                 Exit Sub
             End Try
             Call create_shp_screen(gridfile, xp, yp, tp, ip, totpart)
@@ -354,6 +358,7 @@ Partial Public Class frmKT3D
             ' Closing here releases file number 11 after a failure, but whatever lines were
             ' already written stay in the file.
             FileClose(11)
+            MsgBox("Error writing tracking input file < " & filein & " >" & vbCrLf & e.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
