@@ -447,6 +447,7 @@ Public Class frmVar
 
         Dim fh1 As Integer = FreeFile()
         FileOpen(fh1, filen, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+        Try
 
         line = LineInput(fh1)
 
@@ -461,7 +462,9 @@ Public Class frmVar
         Next
 
 
-        FileClose(fh1)
+        Finally
+            FileClose(fh1)
+        End Try
     End Sub
 
     ''' <summary>
@@ -696,13 +699,21 @@ Public Class frmVar
     ''' from the button's DialogResult.
     ''' </summary>
     Private Sub btn_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_OK.Click
-        update_model_parameters()
+        If Not update_model_parameters() Then
+            MsgBox("Please enter numeric values for the model parameters.")
+            ' The button's DialogResult would still close the dialog with OK.
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Exit Sub
+        End If
         Me.Close()
     End Sub
 
     Private Sub tb_maxdist_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tb_maxdist.TextChanged
         ' This always derives the spacing from the max distance, whatever the Auto box says.
-        tb_xlag.Text = CDbl(tb_maxdist.Text) / nUD_nlag.Value
+        Try
+            tb_xlag.Text = CDbl(tb_maxdist.Text) / nUD_nlag.Value
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub cb_ivtype_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_ivtype.SelectedIndexChanged
@@ -712,6 +723,8 @@ Public Class frmVar
 #End Region
 
 #Region "Semivar Model Functions"
+
+    Private hmax_before_power As String = Nothing
 
     ''' <summary>
     ''' The Focused test keeps programmatic changes, such as the one in Load, from starting a model
@@ -723,8 +736,12 @@ Public Class frmVar
         If it_combo.Focused = True Then
             If it_combo.SelectedIndex = 3 Then
                 If tb_aa.Text > 2 Then
+                    hmax_before_power = tb_aa.Text
                     tb_aa.Text = 2
                 End If
+            ElseIf hmax_before_power IsNot Nothing Then
+                tb_aa.Text = hmax_before_power
+                hmax_before_power = Nothing
             Else
                 tb_aa.Text = mPublics.m_a_hmax
             End If
@@ -864,6 +881,7 @@ Public Class frmVar
             xy_coord.Dispose()
             sbNeeded.Dispose() : myBrush.Dispose()
         End Try
+        txtFont.Dispose() : sf.Dispose()
 
 
         ell_pen.Dispose()
@@ -934,6 +952,7 @@ Public Class frmVar
             xz_coord.Dispose()
             sbNeeded.Dispose() : myBrush.Dispose()
         End Try
+        txtFont.Dispose() : sf.Dispose()
 
 
         ell_pen.Dispose()
@@ -1004,6 +1023,7 @@ Public Class frmVar
             xz_coord.Dispose()
             sbNeeded.Dispose() : myBrush.Dispose()
         End Try
+        txtFont.Dispose() : sf.Dispose()
 
 
         ell_pen.Dispose()
@@ -1022,16 +1042,22 @@ Public Class frmVar
 
     Private Sub tb_aa1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_aa1.TextChanged
         If tb_aa1.Focused = True Then
-            mPublics.m_a_hmin = tb_aa1.Text
-            ' Setting nUD_HA here does not recompute hmin, because nUD_HA is not focused.
-            nUD_HA.Value = tb_aa.Text / mPublics.m_a_hmin
+            Try
+                mPublics.m_a_hmin = tb_aa1.Text
+                ' Setting nUD_HA here does not recompute hmin, because nUD_HA is not focused.
+                nUD_HA.Value = tb_aa.Text / mPublics.m_a_hmin
+            Catch ex As Exception
+            End Try
         End If
     End Sub
 
     Private Sub tb_aa2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_aa2.TextChanged
         If tb_aa2.Focused = True Then
-            mPublics.m_a_vert = tb_aa2.Text
-            nUD_VA.Value = (tb_aa.Text / mPublics.m_a_vert)
+            Try
+                mPublics.m_a_vert = tb_aa2.Text
+                nUD_VA.Value = (tb_aa.Text / mPublics.m_a_vert)
+            Catch ex As Exception
+            End Try
         End If
     End Sub
 
@@ -1291,6 +1317,7 @@ Public Class frmVar
 
         pRed.Dispose()
         pBlue.Dispose()
+        myBrush.Dispose()
 
         g.Dispose()
         Application.DoEvents()
