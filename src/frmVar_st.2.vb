@@ -314,11 +314,11 @@ Partial Public Class frmVar_st
         Dim list1 As PointPairList = New PointPairList
         Dim list2 As PointPairList = New PointPairList
 
-        ' Earlier model curves are emptied so stale points vanish. Experimental curves are left
+        ' Earlier model curves are removed so stale points vanish. Experimental curves are left
         ' alone.
-        For i = 0 To mpane.CurveList.Count - 1
+        For i = mpane.CurveList.Count - 1 To 0 Step -1
             If mpane.CurveList.Item(i).Label.Text = "Modeled Variogram" Then
-                mpane.CurveList.Item(i).Clear()
+                mpane.CurveList.RemoveAt(i)
             End If
         Next
         For i = 0 To mdis.GetUpperBound(1)
