@@ -76,6 +76,7 @@ Partial Class frmVar_st
         Dim line As String
         iunit = FreeFile()
         FileOpen(iunit, filen, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+        Try
 
         ' The first line is a header and is skipped; npoints data lines must follow or LineInput
         ' runs past the end of the file.
@@ -91,7 +92,9 @@ Partial Class frmVar_st
             parseIndex = 0
             arr2(m_event, j) = wordparse(line, 0, parseIndex)
         Next
-        FileClose(iunit)
+        Finally
+            FileClose(iunit)
+        End Try
 
     End Sub
 
@@ -315,28 +318,42 @@ Partial Class frmVar_st
     End Sub
 
     Private Sub btn_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_OK.Click
-        update_model_parameters()
+        If Not update_model_parameters() Then
+            MsgBox("Please enter numeric values for the model parameters.")
+            ' The button's DialogResult would still close the dialog with OK.
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Exit Sub
+        End If
         Me.Close()
     End Sub
 
     Private Sub tb_maxdist_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tb_maxdist.TextChanged
-        tb_xlag.Text = tb_maxdist.Text / Convert.ToDouble(nUD_nlag.Value)
+        If IsNumeric(tb_maxdist.Text) Then
+            tb_xlag.Text = tb_maxdist.Text / Convert.ToDouble(nUD_nlag.Value)
+        End If
     End Sub
 
     Private Sub cb_ivtype_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cb_ivtype.SelectedIndexChanged
         run_var()
     End Sub
 
+    Private hmax_before_power As String = Nothing
+
     Private Sub it_combo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles it_combo.SelectedIndexChanged
 
         ' Programmatic changes to the selection are ignored, so loading values does not rerun the
         ' model.
         If it_combo.Focused = True Then
-            ' Index 3 caps the major range at 2; any other type restores the last stored m_a_hmax.
+            ' Index 3 caps the major range at 2; any other type restores the range that Power
+            ' capped, or else the last stored m_a_hmax.
             If it_combo.SelectedIndex = 3 Then 'kernel variogram
                 If tb_aa.Text > 2 Then 'if h = 2
+                    hmax_before_power = tb_aa.Text
                     tb_aa.Text = 2
                 End If
+            ElseIf hmax_before_power IsNot Nothing Then
+                tb_aa.Text = hmax_before_power
+                hmax_before_power = Nothing
             Else
                 tb_aa.Text = m_a_hmax
             End If
@@ -482,6 +499,8 @@ Partial Class frmVar_st
 
         ellipseBRUSH.Dispose()
         clear.Dispose()
+        rectF1.Dispose()
+        sf.Dispose()
     End Sub
 
 End Class
