@@ -69,6 +69,8 @@ Partial Public Class frmVar_st
             gr.Dispose()
             fbg.Dispose()
             fb.Dispose()
+            font.Dispose()
+            sf.Dispose()
         End With
     End Sub
 
@@ -126,6 +128,8 @@ Partial Public Class frmVar_st
             gr.Dispose()
             fbg.Dispose()
             fb.Dispose()
+            font.Dispose()
+            sf.Dispose()
         End With
 
     End Sub
@@ -139,18 +143,24 @@ Partial Public Class frmVar_st
     End Sub
 
     Private Sub tb_aa1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tb_aa1.TextChanged
-        ' Only typing by the user updates the ratio. CDbl throws on empty or non-numeric text. A
-        ' result outside the NumericUpDown range also throws. Example: 300 / 100 gives nUD_HA = 3.
+        ' Only typing by the user updates the ratio. Empty or non-numeric text, or a result
+        ' outside the NumericUpDown range, leaves it as it was. Example: 300 / 100 gives nUD_HA = 3.
         If tb_aa1.Focused = True Then
-            m_a_hmin = CDbl(tb_aa1.Text)
-            nUD_HA.Value = CDbl(tb_aa.Text) / m_a_hmin
+            Try
+                m_a_hmin = CDbl(tb_aa1.Text)
+                nUD_HA.Value = CDbl(tb_aa.Text) / m_a_hmin
+            Catch ex As Exception
+            End Try
         End If
     End Sub
 
     Private Sub tb_aa2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tb_aa2.TextChanged
         If tb_aa2.Focused = True Then
-            m_a_vert = CDbl(tb_aa2.Text)
-            nUD_VA.Value = CDbl(tb_aa.Text) / m_a_vert
+            Try
+                m_a_vert = CDbl(tb_aa2.Text)
+                nUD_VA.Value = CDbl(tb_aa.Text) / m_a_vert
+            Catch ex As Exception
+            End Try
         End If
     End Sub
 
@@ -324,6 +334,7 @@ Partial Public Class frmVar_st
         _3D.Drawx(_3D.xDraw, _3D.xMR, g)
         gp.Dispose()
         gp2.Dispose()
+        emptyBrush.Dispose()
         g.Dispose()
         Application.DoEvents()
     End Sub
@@ -396,12 +407,12 @@ Partial Public Class frmVar_st
         ' Define the formatting to right align the text.
         Dim x As Integer
         ' The offset grows with the digit count so the right-aligned number clears the header
-        ' edge. From 1000 rows on, x stays 0.
+        ' edge. From 100 rows on, x stays 35.
         If DGV_grdfiles.Rows.Count < 11 Then
             x = 25
         ElseIf DGV_grdfiles.Rows.Count < 100 Then
             x = 30
-        ElseIf DGV_grdfiles.Rows.Count < 1000 Then
+        Else
             x = 35
         End If
 
