@@ -48,15 +48,13 @@ Module mBoundLines
             MeasuringDrawing = g_MW.View.Draw.NewDrawing(MapWinGIS.tkDrawReferenceList.dlSpatiallyReferencedList)
         End If
         With g_MW.View
-            ' CDbl uses the current culture and throws if a box is empty or not numeric.
-            x = CDbl(mBL.tb_XS.Text)
-            y = CDbl(mBL.tb_YS.Text)
+            ' Parses with the current culture and stops if a box is empty or not numeric.
+            If Not Double.TryParse(mBL.tb_XS.Text, x) OrElse Not Double.TryParse(mBL.tb_YS.Text, y) Then Exit Sub
             .ProjToPixel(x, y, xs, ys)
         End With
 
         With g_MW.View
-            x = CDbl(mBL.tb_XE.Text)
-            y = CDbl(mBL.tb_YE.Text)
+            If Not Double.TryParse(mBL.tb_XE.Text, x) OrElse Not Double.TryParse(mBL.tb_YE.Text, y) Then Exit Sub
             .ProjToPixel(x, y, xe, ye)
         End With
 
