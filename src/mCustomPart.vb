@@ -442,7 +442,7 @@ Module mCustomPart
 
             PolyX.Add(endx)
             PolyY.Add(endy)
-            g_MW.View.PixelToProj(endx, endy, m_polyline(0, 0), m_polyline(0, 1))
+            g_MW.View.PixelToProj(endx, endy, m_polyline(1, 0), m_polyline(1, 1))
 
             'rotate the third coordinate within the triangle
             RotAngle = PI / 3 - AngleOrient
@@ -455,7 +455,7 @@ Module mCustomPart
 
             PolyX.Add(endx)
             PolyY.Add(endy)
-            g_MW.View.PixelToProj(endx, endy, m_polyline(0, 0), m_polyline(0, 1))
+            g_MW.View.PixelToProj(endx, endy, m_polyline(2, 0), m_polyline(2, 1))
 
         ElseIf sides = 4 Then
             PolyX.Add(X)
@@ -469,21 +469,21 @@ Module mCustomPart
 
             PolyX.Add(endx)
             PolyY.Add(endy)
-            g_MW.View.PixelToProj(endx, endy, m_polyline(0, 0), m_polyline(0, 1))
+            g_MW.View.PixelToProj(endx, endy, m_polyline(1, 0), m_polyline(1, 1))
 
             endx = centroidX - (X - centroidX)
             endy = centroidY - (Y - centroidY)
 
             PolyX.Add(endx)
             PolyY.Add(endy)
-            g_MW.View.PixelToProj(endx, endy, m_polyline(0, 0), m_polyline(0, 1))
+            g_MW.View.PixelToProj(endx, endy, m_polyline(2, 0), m_polyline(2, 1))
 
             endx = centroidX + (Y - centroidY)
             endy = centroidY - (X - centroidX)
 
             PolyX.Add(endx)
             PolyY.Add(endy)
-            g_MW.View.PixelToProj(endx, endy, m_polyline(0, 0), m_polyline(0, 1))
+            g_MW.View.PixelToProj(endx, endy, m_polyline(3, 0), m_polyline(3, 1))
 
         Else
             Dim sideInc As Single
@@ -505,7 +505,7 @@ Module mCustomPart
                     PolyY.Add(endy)
 
                     i = i + sideInc
-                    g_MW.View.PixelToProj(endx, endy, m_polyline(i, 0), m_polyline(i, 1))
+                    g_MW.View.PixelToProj(endx, endy, m_polyline(PolyY.Count - 1, 0), m_polyline(PolyY.Count - 1, 1))
 
                     'only draw this once
                     If PolyY.Count = sides Then Exit Sub
@@ -538,7 +538,7 @@ Module mCustomPart
         If (Control.ModifierKeys And (Keys.Control)) <> 0 Then
             PolyX.Add(centroidX)
             PolyY.Add(centroidY)
-            g_MW.View.PixelToProj(X, Y, m_polyline(0, 0), m_polyline(0, 1))
+            g_MW.View.PixelToProj(centroidX, centroidY, m_polyline(0, 0), m_polyline(0, 1))
 
             x1 = centroidX + (X - centroidX)
             y1 = centroidY
@@ -567,7 +567,7 @@ Module mCustomPart
             ' (40,25) give (10,10), (40,10), (40,25) and (10,25).
             PolyX.Add(centroidX)
             PolyY.Add(centroidY)
-            g_MW.View.PixelToProj(X, Y, m_polyline(0, 0), m_polyline(0, 1))
+            g_MW.View.PixelToProj(centroidX, centroidY, m_polyline(0, 0), m_polyline(0, 1))
 
             x1 = (centroidX + (X - centroidX))
             y1 = centroidY
