@@ -18,6 +18,23 @@ Partial Module mTools
         Dim ds As DataSet = New DataSet()
         ' Fill opens the closed connection itself and closes it again afterwards.
         da.Fill(ds, "WL_data")
+        ' Row 0 of marray holds the column names and rows 1 to lrow hold the data rows.
+        ' Column 0 holds a flag set True for each row, as in read_excelfile_old.
+        Dim tbl As DataTable = ds.Tables("WL_data")
+        lcol = tbl.Columns.Count
+        lrow = tbl.Rows.Count
+        ReDim marray(lcol, lrow)
+        For i As Integer = 1 To lcol
+            marray(i, 0) = tbl.Columns(i - 1).ColumnName
+        Next i
+        marray(0, 0) = True
+        For j As Integer = 1 To lrow
+            For i As Integer = 1 To lcol
+                marray(i, j) = tbl.Rows(j - 1)(i - 1)
+            Next i
+            marray(0, j) = True
+        Next j
+        Return True
 
     End Function
 
@@ -80,6 +97,7 @@ Partial Module mTools
         ymax = 0
         iunit = FreeFile()
         FileOpen(iunit, gridfile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+        Try
         line = LineInput(iunit)
         word = wordparse(line, 0, 0)
         If word = "DSAA" Then
@@ -112,7 +130,9 @@ Partial Module mTools
         ElseIf word <> "DSBB" Then
             MsgBox("File Type Error (UTL_READSRFGRD)")
         End If
-        FileClose(iunit)
+        Finally
+            FileClose(iunit)
+        End Try
         ' Surfer header limits are node positions, so spacing divides by nx - 1. Example: xmin 0,
         ' xmax 100, nx 11 gives dx 10.
         dx = (xmax - xmin) / (nx - 1)
@@ -170,9 +190,13 @@ Partial Module mTools
                 NAR(x)
                 Return True
             End If
-        Else
-            Return False
         End If    ' get pumping data from xls file
+        wbk.Close(False)
+        NAR(wbk)
+        NAR(wbx)
+        x.Quit()
+        NAR(x)
+        Return False
 
 
     End Function
@@ -231,9 +255,13 @@ Partial Module mTools
                 NAR(x)
                 Return True
             End If
-        Else
-            Return False
         End If    ' get pumping data from xls file
+        wbk.Close(False)
+        NAR(wbk)
+        NAR(shtx)
+        x.Quit()
+        NAR(x)
+        Return False
 
     End Function
 
