@@ -216,11 +216,12 @@ Partial Module mTools
     End Function
 
     ''' <summary>
-    ''' There is no Try here, so a read error reaches the caller with file 1 still open.
+    ''' A read error reaches the caller after file 1 is closed.
     ''' </summary>
     Public Sub read_well_drift(ByRef q2dfile As String, ByRef numdata As Integer, ByRef weldriftdata As Object, ByRef maxdrift_w As Integer)
         Dim n As Integer
         FileOpen(1, q2dfile, OpenMode.Input)
+        Try
         'get the number of data in the file
         Input(1, numdata)
 
@@ -246,7 +247,9 @@ Partial Module mTools
             weldriftdata(6, n) = wordparse(line, 0, 0)
         Next n
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
     End Sub
 
