@@ -15,9 +15,9 @@ Partial Module mTools
         Dim ytemp As Double
         Dim uid As Integer
         uid = 1
-        ' Channel 1 stays open until the end of the sub; an exception before FileClose leaves it
-        ' open.
+        ' Channel 1 stays open until the end of the sub and is closed in the Finally block.
         FileOpen(1, ls2dfile, OpenMode.Input)
+        Try
         Input(1, numdata)
 
         ' Upper bound numdata * 2 leaves room for each loop pass to fill two columns, e.g. numdata
@@ -59,9 +59,9 @@ Partial Module mTools
                 ytemp = wordparse(line, 0)
 
 
-                ' Both x and y must differ from the previous point. A point sharing either
-                ' coordinate is dropped and does not advance uid.
-                If xtemp <> linedriftdata(0, counter) And ytemp <> linedriftdata(1, counter) Then
+                ' The point must differ from the previous point in x or y. A point equal to the
+                ' previous one is dropped and does not advance uid.
+                If xtemp <> linedriftdata(0, counter) Or ytemp <> linedriftdata(1, counter) Then
                     uid = uid + 1
                     counter = counter + 1
                     linedriftdata(0, counter) = xtemp
@@ -78,7 +78,9 @@ Partial Module mTools
             End Try
         End While
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         ' numdata now holds the last filled column index, not a count, because column 0 also holds
         ' data.
@@ -91,6 +93,7 @@ Partial Module mTools
         Dim uid As Integer
         uid = 1
         FileOpen(1, ls2dfile, OpenMode.Input)
+        Try
         Input(1, numdata)
 
         ' Same layout as read_line_drift, with an extra value in row 4 and the segment id moved to
@@ -131,7 +134,7 @@ Partial Module mTools
                 ytemp = wordparse(line, 0)
 
 
-                If xtemp <> linedriftdata(0, counter) And ytemp <> linedriftdata(1, counter) Then
+                If xtemp <> linedriftdata(0, counter) Or ytemp <> linedriftdata(1, counter) Then
                     uid = uid + 1
                     counter = counter + 1
                     linedriftdata(0, counter) = xtemp
@@ -149,7 +152,9 @@ Partial Module mTools
             End Try
         End While
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         numdata = counter
     End Sub
@@ -186,6 +191,7 @@ Partial Module mTools
             FileClose(2)
 
         Catch e As Exception
+            FileClose(2)
             MsgBox(e.Message)
             Return False
         End Try
@@ -223,6 +229,7 @@ Partial Module mTools
             FileClose(2)
 
         Catch e As Exception
+            FileClose(2)
             MsgBox(e.Message)
             Return False
         End Try
@@ -271,7 +278,7 @@ Partial Module mTools
             ' Sums points minus one per drift, i.e. segments, e.g. 4 points give 3. Drift id 0 is
             ' left out.
             For i = 1 To maxdrift
-                totalnum = totalnum + numperline(i) - 1
+                totalnum = totalnum + Math.Max(numperline(i) - 1, 0)
             Next
 
             FileOpen(2, linef, OpenMode.Output)
@@ -293,6 +300,7 @@ Partial Module mTools
             FileClose(2)
 
         Catch e As Exception
+            FileClose(2)
             MsgBox(e.Message)
             Return False
         End Try
