@@ -86,7 +86,7 @@ Partial Module mTools
         unique_count = New Integer(tot_num - 1) {}
         For j = 0 To (tot_num - 1)
             unique_count(j) = 1
-            For i = temp To bc - 1
+            For i = temp To unique_sort.GetUpperBound(0)
                 If unique_sort(i - 1) = unique_sort(i) Then
                     unique_count(j) = unique_count(j) + 1
                 Else
@@ -95,8 +95,6 @@ Partial Module mTools
                 End If
             Next
         Next
-        ' After the For loop j equals tot_num, so j - 1 is the last distinct value.
-        unique_count(j - 1) = unique_count(j - 1) + 1
 
     End Sub
 
@@ -166,9 +164,10 @@ Partial Module mTools
                 Find_unique(uniqueWellCount, small, count_wells, theiswelldata, checkcol, False)
                 small_found = small.GetUpperBound(0)
                 temp_count = WellsNames.GetUpperBound(1)
+                If weldriftdata Is Nothing Then temp_count = -1
                 ' Theis names from column 4 are appended after the existing names. Example: upper
-                ' bounds 4 and 2 give a new upper bound of 7. With no drift data the two empty
-                ' starting columns come first.
+                ' bounds 4 and 2 give a new upper bound of 7. With no drift data the theis names
+                ' start at column 0.
                 ReDim Preserve WellsNames(1, temp_count + small_found + 1)
                 For i = 0 To small_found
                     WellsNames(0, temp_count + i + 1) = False
@@ -230,7 +229,7 @@ LL:
         tot_num = 1
         ' This is the same as Find_unique but for a one-dimensional array, with no Integer
         ' conversion.
-        If header_exists = header Then
+        If header_exists And header Then
             unique_sort = New Object(bb - 1) {}
 
             For i = 1 To bb
@@ -270,7 +269,7 @@ LL:
         unique_count = New Integer(tot_num - 1) {}
         For j = 0 To (tot_num - 1)
             unique_count(j) = 1
-            For i = temp To bb - 1
+            For i = temp To unique_sort.GetUpperBound(0)
                 If unique_sort(i - 1) = unique_sort(i) Then
                     unique_count(j) = unique_count(j) + 1
                 Else
@@ -279,7 +278,6 @@ LL:
                 End If
             Next
         Next
-        unique_count(j - 1) = unique_count(j - 1) + 1
 
     End Sub
 

@@ -173,7 +173,7 @@ Public Class TrackingTests
     ' to the map; the particles released at and 100 m upgradient of the well are captured by it
     ' (code 11), one released 200 m aside leaves the grid (code 1). The capture zones menu adds the
     ' chosen capture grid to the map; the capture statistics give W1's area as its cells times
-    ' the cell area.
+    ' the cell area, also when the data have no header row.
     <Fact>
     Public Sub SingleEventRegularGridCapturesAtWell()
         Dim f = NewProject("pt1")
@@ -203,19 +203,28 @@ Public Class TrackingTests
         Dim n11 As Integer = Enumerable.Range(0, 5).Sum(Function(i) Enumerable.Range(0, 5).Count(Function(j) c(300 + 100 * i, 300 + 100 * j) = 11))
         Dim rows As New Dictionary(Of String, String)
         Dim total As String = ""
-        UI.Answer("Select ASCII Grid File", ChooseFile(cap))
-        UI.Answer("dlg_CaptureStat", Sub(d)
-                                         Dim st = CType(d, dlg_CaptureStat)
-                                         For Each r As DataGridViewRow In st.DGV_excel.Rows
-                                             If r.Cells(0).Value IsNot Nothing Then rows(CStr(r.Cells(0).Value)) = CStr(r.Cells(1).Value)
-                                         Next
-                                         total = st.tb_tot_capArea.Text
-                                         st.DialogResult = DialogResult.Cancel
-                                     End Sub)
-        UI.Run(Sub() f.CapToolStripMenuItem.PerformClick())
+        Dim stats = Sub()
+                        UI.Answer("Select ASCII Grid File", ChooseFile(cap))
+                        UI.Answer("dlg_CaptureStat", Sub(d)
+                                                         Dim st = CType(d, dlg_CaptureStat)
+                                                         For Each r As DataGridViewRow In st.DGV_excel.Rows
+                                                             If r.Cells(0).Value IsNot Nothing Then rows(CStr(r.Cells(0).Value)) = CStr(r.Cells(1).Value)
+                                                         Next
+                                                         total = st.tb_tot_capArea.Text
+                                                         st.DialogResult = DialogResult.Cancel
+                                                     End Sub)
+                        UI.Run(Sub() f.CapToolStripMenuItem.PerformClick())
+                    End Sub
+        stats()
         Assert.Equal(CStr(n11 * 10000), rows("W1"))
         Assert.Equal(CStr(n11 * 10000), total)
         Assert.True(rows.ContainsKey("Boundary"))
+        UI.Run(Sub()
+                   f.tsm_grid.PerformClick()
+                   f.rb_noheader.PerformClick()
+               End Sub)
+        stats()
+        Assert.Equal(CStr(n11 * 10000), rows("W1"))
     End Sub
 
     ' J26 and the v t check: start locations from a point layer on the map (adding it lists it in
