@@ -98,7 +98,7 @@ Partial Module mTools
                 ' (-3,4).
                 If lX1_s < lX1_e Then
                     angle = -(Math.Atan((lY1_e - lY1_s) / (lX1_s - lX1_e)))
-                ElseIf lY1_s < lY1_e Then
+                ElseIf lY1_s <= lY1_e Then
                     angle = Math.Atan(1 / (((lY1_e - lY1_s) / (lX1_s - lX1_e)))) + (Math.Acos(0))
                 Else
                     angle = Math.Atan(1 / (((lY1_e - lY1_s) / (lX1_s - lX1_e)))) - (Math.Acos(0))
@@ -151,7 +151,7 @@ Partial Module mTools
 
                 If lX2_s < lX2_e Then
                     angle = -(Math.Atan((lY2_e - lY2_s) / (lX2_s - lX2_e)))
-                ElseIf lY2_s < lY2_e Then
+                ElseIf lY2_s <= lY2_e Then
                     angle = Math.Atan(1 / (((lY2_e - lY2_s) / (lX2_s - lX2_e)))) + (Math.Acos(0))
                 Else
                     angle = Math.Atan(1 / (((lY2_e - lY2_s) / (lX2_s - lX2_e)))) - (Math.Acos(0))
