@@ -241,8 +241,9 @@ Partial Module mTools
 			MsgBox("File '" & firstgridfile & "' doesn't exist", MsgBoxStyle.Critical)
 		Else
 
-			' Always reads six header lines, so a file with a single CELLSIZE line fails here.
+			' A CELLSIZE keyword means square cells; otherwise a sixth header line gives dy.
 			FileOpen(1, firstgridfile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+			Try
 			line = LineInput(1)
 			Dim label As String
 			label = wordparse(line, 0, 0)
@@ -259,11 +260,17 @@ Partial Module mTools
 			line = LineInput(1)
 			label = wordparse(line, 0, 0)
 			dx = wordparse(line, 0, 0)
-			line = LineInput(1)
-			label = wordparse(line, 0, 0)
-			dy = wordparse(line, 0, 0)
+			If UCase(label) = "CELLSIZE" Then
+				dy = dx
+			Else
+				line = LineInput(1)
+				label = wordparse(line, 0, 0)
+				dy = wordparse(line, 0, 0)
+			End If
 
-			FileClose(1)
+			Finally
+				FileClose(1)
+			End Try
 
 		End If
 	End Sub
