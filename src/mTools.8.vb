@@ -59,6 +59,7 @@ Partial Module mTools
             If m_event_type = event_type.TT_parttrack Then
                 Dim temp(1000) As Date
                 ReDim selected_events(mEvOpt.DGV_grdfiles.Rows.Count)
+                ReDim Preserve gridfiles(mEvOpt.DGV_grdfiles.Rows.Count)
                 num_selected_events = 0
                 For i = 0 To mEvOpt.DGV_grdfiles.Rows.Count - 2
                     If mEvOpt.DGV_grdfiles.Rows(i).Selected Then
@@ -160,6 +161,10 @@ Partial Module mTools
         Dim nx, ny As Integer
         Dim xmin, ymin, xsize, ysize As Double
         For i = 1 To num_selected_events
+            xmin = Double.NaN
+            ymin = Double.NaN
+            xsize = Double.NaN
+            ysize = Double.NaN
             read_asc(gridfiles(i), nx, ny, xmin, ymin, xsize, ysize)
             ' Only the integer part of each origin and cell size is compared, so 100.2 and 100.9
             ' match. Int rounds down, so -0.5 becomes -1.
@@ -175,9 +180,9 @@ Partial Module mTools
         FileOpen(1, grdf, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
         Dim at_ncol, at_nrow, at_cellsize, at_xulcorner, at_yulcorner, at_BadValue As String
         Try
-            ' Six header lines are read in fixed order. Any read or conversion error is ignored,
-            ' which leaves the remaining ByRef values unchanged. A count above 32767 fails CShort
-            ' the same way.
+            ' The header lines are read in fixed order; a CELLSIZE line gives dx and dy, otherwise a
+            ' sixth line gives dy. Any read or conversion error is ignored, which leaves the
+            ' remaining ByRef values unchanged. A count above 32767 fails CShort the same way.
             line = LineInput(1)
             at_ncol = wordparse(line, 0, 0)
             nx = CShort(wordparse(line, 0, 0))
@@ -193,9 +198,13 @@ Partial Module mTools
             line = LineInput(1)
             at_cellsize = wordparse(line, 0, 0)
             dx = wordparse(line, 0, 0)
-            line = LineInput(1)
-            at_BadValue = wordparse(line, 0, 0)
-            dy = wordparse(line, 0, 0)
+            If UCase(at_cellsize) = "CELLSIZE" Then
+                dy = dx
+            Else
+                line = LineInput(1)
+                at_BadValue = wordparse(line, 0, 0)
+                dy = wordparse(line, 0, 0)
+            End If
         Catch ex As Exception
 
         End Try
