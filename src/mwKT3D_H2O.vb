@@ -410,9 +410,8 @@ Public Class mwKT3D_H2O
     Public Sub Populatestartlocfl_box(ByVal Handle As Integer)
         If LayerIsShapefile(Handle) = True Then
 
-            ' Uses the file name of the current layer. Handle only decides whether anything is
-            ' added.
-            mKT3D.startlocfl_box.Items.Add(g_MW.Layers(g_MW.Layers.CurrentLayer).FileName)
+            ' Uses the file name of the layer identified by Handle.
+            mKT3D.startlocfl_box.Items.Add(g_MW.Layers(Handle).FileName)
         End If
     End Sub
     <CLSCompliant(False)> _
