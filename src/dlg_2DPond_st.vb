@@ -120,6 +120,10 @@ Public Class dlg_2DPond_st
             ' The grid keeps a blank new-row placeholder last, so Count - 2 is the upper index of
             ' the data rows. For example, 5 data rows give Count 6 and nwell 4.
             nwell = dgv_well.Rows.Count - 2
+            ' Every row is checked before Ponddriftdata is replaced, so a failed check keeps it.
+            For i = 0 To nwell
+                If Not (check_numeric(1, i) AndAlso check_numeric(2, i) AndAlso check_numeric(4, i) AndAlso check_Integer(4, i) AndAlso check_numeric(5, i) AndAlso check_numeric(6, i)) Then Return False
+            Next
             ' Fields per row: 0 selected flag, 1 X, 2 Y, 3 pond ID, 4 drift term, 5 strength, 6
             ' radius, 7 event. Rows run along the second dimension because ReDim Preserve can only
             ' grow the last one.
@@ -680,6 +684,7 @@ Public Class dlg_2DPond_st
             GroupBox7.Enabled = True
             ' A failed read leaves the grid without rows and the combos unchanged.
             If Not read_excel2007file(fnam, warray, lcol, lrow) Then
+                er = 1
                 Exit Sub
             End If
             DGV_excel.ColumnCount = lcol + 1
@@ -688,12 +693,14 @@ Public Class dlg_2DPond_st
             header_exists = True
             GroupBox7.Enabled = True
             If Not read_access(fnam, warray, lcol, lrow) Then
+                er = 1
                 Exit Sub
             End If
             popul_dgv_w_header(warray, lcol, lrow)
-        ElseIf System.IO.Path.GetExtension(fnam) = ".shp" Then
+        ElseIf LCase(System.IO.Path.GetExtension(fnam)) = ".shp" Then
             header_exists = True
             If Not read_point_shp(fnam, warray, lcol, lrow) Then
+                er = 1
                 Exit Sub
             End If
             popul_dgv_w_header(warray, lcol, lrow)
@@ -893,10 +900,10 @@ Public Class dlg_2DPond_st
             If cb_drift.SelectedIndex > 0 Then
                 populate_dgw_well(cb_drift.SelectedIndex, lrow, warray, 4)
             Else
-                ' lay(0, 1..lrow) holds 1 and is read as column 0, the selected index. With a
+                ' lay(0, 0..lrow) holds 1 and is read as column 0, the selected index. With a
                 ' header, grid rows 0 to lrow - 1 read it.
                 Dim lay(1, lrow) As Integer
-                For i = 1 To lrow
+                For i = 0 To lrow
                     lay(0, i) = 1
                 Next
                 populate_dgw_well(cb_drift.SelectedIndex, lrow, lay, 4)
@@ -917,7 +924,7 @@ Public Class dlg_2DPond_st
                 populate_dgw_well(cb_radius.SelectedIndex, lrow, warray, 6)
             Else
                 Dim lay(1, lrow) As Integer
-                For i = 1 To lrow
+                For i = 0 To lrow
                     lay(0, i) = 1
                 Next
                 populate_dgw_well(cb_radius.SelectedIndex, lrow, lay, 6)
@@ -1010,6 +1017,7 @@ Public Class dlg_2DPond_st
             e.Graphics.DrawString(CDbl(e.RowIndex.ToString(System.Globalization.CultureInfo.CurrentUICulture)) + 1, dgv_well.DefaultCellStyle.Font, brush, e.RowBounds.Location.X + 42, e.RowBounds.Location.Y + 4, stringFormat)
 
         End Using
+        stringFormat.Dispose()
     End Sub
     ''' <summary>
     ''' The form has no border, so this panel serves as the title bar for dragging.
