@@ -508,6 +508,7 @@ Partial Public Class frmKT3D
         _3D.Drawx(_3D.xDraw, _3D.xMR, gfx)
         penRed.Dispose()
         penBlue.Dispose()
+        bgBrush.Dispose()
         gfx.Dispose()
         Application.DoEvents()
     End Sub

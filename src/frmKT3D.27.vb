@@ -418,6 +418,7 @@ Partial Public Class frmKT3D
             ' alignment right-aligns the text at 7 px per digit plus 20; 150 rows put it 41 px in.
             e.Graphics.DrawString((e.RowIndex.ToString(CultureInfo.CurrentUICulture) + 1), DGV_excel_PT.DefaultCellStyle.Font, headerBrush, e.RowBounds.Location.X + txt * 7 + 20, e.RowBounds.Location.Y + 4, centerFormat)
         End Using
+        centerFormat.Dispose()
     End Sub
 
     Private Sub DGV_excel_PT_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DGV_excel_PT.RowsAdded
