@@ -981,8 +981,7 @@ Public Class dlg_2DPond_st
         excel_file.FileName = dataFileName
         ' Cancelling here closes the whole dialog with Cancel, not just the file choice.
         If excel_file.ShowDialog = System.Windows.Forms.DialogResult.Cancel Then
-            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-            Me.Close()
+            Exit Sub
         Else
             dataFileName = excel_file.FileName
             ' Removes every data row, leaving only the placeholder.
