@@ -116,6 +116,8 @@ label_error:
 		 "Shape Error: " & shape.ErrorMsg(shape.LastErrorCode) & vbCrLf & _
 		 "Point Error: " & shp.ErrorMsg(shp.LastErrorCode) & vbCrLf & _
 		 "Field Error: " & field.ErrorMsg(field.LastErrorCode))
+		sf.StopEditingShapes(False)
+		sf.Close()
 		Exit Sub
 
 	End Sub
@@ -224,6 +226,8 @@ label_error:
 		 "Shape Error: " & shape.ErrorMsg(shape.LastErrorCode) & vbCrLf & _
 		 "Point Error: " & shp.ErrorMsg(shp.LastErrorCode) & vbCrLf & _
 		 "Field Error: " & field.ErrorMsg(field.LastErrorCode))
+		sf.StopEditingShapes(False)
+		sf.Close()
 		Exit Sub
 
 	End Sub
@@ -408,6 +412,8 @@ label_error:
 		 "Shape Error: " & shape.ErrorMsg(shape.LastErrorCode) & vbCrLf & _
 		 "Point Error: " & shp.ErrorMsg(shp.LastErrorCode) & vbCrLf & _
 		 "Field Error: " & field.ErrorMsg(field.LastErrorCode))
+		sf.StopEditingShapes(False)
+		sf.Close()
 		Exit Sub
 
 	End Sub

@@ -276,6 +276,8 @@ Partial Public Class frmKT3D
 ' may hold the cause.
 Err:
             MsgBox("Shapefile Error: " & sf.ErrorMsg(sf.LastErrorCode) & vbCrLf & "Shape Error: " & shape.ErrorMsg(shape.LastErrorCode) & vbCrLf & "Point Error: " & pt.ErrorMsg(pt.LastErrorCode) & vbCrLf & "Field Error: " & fld.ErrorMsg(fld.LastErrorCode))
+            sf.StopEditingShapes(False)
+            sf.Close()
             er = 1
         End If
     End Sub
