@@ -192,6 +192,9 @@ Partial Public Class frmKT3D
                         End If
                     Next
                 Next
+                _region.ReleaseHrgn(hrgn)
+                _region.Dispose()
+                g.Dispose()
             Next
             fnum = FreeFile()
             FileOpen(fnum, defaultpath & "clipgrid.txt", OpenMode.Output, OpenAccess.Write, OpenShare.LockWrite)
