@@ -81,9 +81,10 @@ Public Class frmContour
                                                             0, _
                                                             Double.Parse(txtNoData.Text), False, cntArray, Nothing)
             ' Adding to the map and writing the project entry share the Try with generation, so an
-            ' exception from either shows the failure message.
+            ' exception from either, or a failed generation, shows the failure message.
+            If Not result Then MsgBox("An error occurred generating the contour.", vbInformation, "Failure") : Exit Try
             mPublics.AddMap(outshape)
-            CreateXMLPar(g_MW.Project.FileName, parfile, outshape, gridfile, fltype.KT3D_contour_shape)
+            CreateXMLPar(g_MW.Project.FileName, parfile, outshape, inputGridFile, fltype.KT3D_contour_shape)
             If Not stochastic Then
                 MsgBox("Done! The contour shapefile has been generated.", vbInformation, "Done")
             End If
