@@ -10,13 +10,14 @@ Partial Public Class frmKT3D
 
         Try
             ' Relative file names used later, including the log, resolve against defaultpath. If
-            ' it cannot be set, the run stops without a message.
+            ' it cannot be set, the run stops with a message.
             System.IO.Directory.SetCurrentDirectory(defaultpath)
             If xparfile = "noparfile" Then
                 MsgBox("No active parfile", MsgBoxStyle.Exclamation, "Warning")
                 Exit Sub
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Warning")
             Exit Sub
         End Try
 
@@ -80,7 +81,7 @@ Partial Public Class frmKT3D
         If idrif10 <> 0 Then
             m_summary = m_summary & "2D Well Drift is selected." & vbCrLf
             ' If the well check fails, the run stops before any event is processed.
-            If check_event_wells(selected_events, weldriftdata) = False Then Exit Sub
+            If check_event_wells(selected_events, weldriftdata) = False Then end_run_st() : Exit Sub
         End If
 
         If idrif11 <> 0 Then
@@ -103,6 +104,7 @@ Partial Public Class frmKT3D
                 Call ReportProgress("", 100, "")
                 busy = False
                 TSPBar1.Visible = False
+                end_run_st()
                 Exit Sub
             End If
             ' An upper bound of 1 in the second dimension means a single data row. That event is
@@ -113,11 +115,13 @@ Partial Public Class frmKT3D
             Else
                 If check_duplicates_st(Data_array_st, True) = False Then
                     m_summary = m_summary & "Kriging Canceled" & vbCrLf
+                    end_run_st()
                     Exit Sub
                 End If
                 m_summary = m_summary & "Checking for colocated data: <Passed>." & vbCrLf
                 If WriteASCII_datafile_VB(datafl, Data_array_st) = False Then
                     m_summary = m_summary & "Error during creating datafile < " & datafl & " >" & vbCrLf
+                    end_run_st()
                     Exit Sub
                 Else
                     m_summary = m_summary & "Kriging Input file created successfully." & vbCrLf
@@ -131,12 +135,14 @@ Partial Public Class frmKT3D
                     If iwellnum > 0 Then
                         If check_colocat_st(Data_array_st, selected_wells) = False Then
                             m_summary = m_summary & "Kriging Canceled" & vbCrLf
+                            end_run_st()
                             Exit Sub
                         End If
                         m_summary = m_summary & "Checking for colocated monitoring and drift data: <Passed>." & vbCrLf
                         check_welldrift_inout(selected_wells)
                         If write_welldrift(q2dfile, selected_wells) = False Then
                             m_summary = m_summary & "Error during creating  WellDrift file < " & q2dfile & " >" & vbCrLf
+                            end_run_st()
                             Exit Sub
                         End If
                         m_summary = m_summary & "Well Drift file created successfully." & vbCrLf
@@ -156,6 +162,7 @@ Partial Public Class frmKT3D
                     If iLinenum > 0 Then
                         If write_LineDriftN(ls2dfile, selected_lines) = False Then
                             m_summary = m_summary & "Error during creating Line Sink Drift < " & ls2dfile & " > " & vbCrLf
+                            end_run_st()
                             Exit Sub
                         End If
                         m_summary = m_summary & "Line Sink Drift file created successfully." & vbCrLf
@@ -173,6 +180,7 @@ Partial Public Class frmKT3D
                     If write_ponddrift(p2dfile, selected_Ponds) = False Then
                         temparray = Nothing
                         m_summary = m_summary & "Error during creating Pond Drift < " & p2dfile & " > " & vbCrLf
+                        end_run_st()
                         Exit Sub
                     End If
                     m_summary = m_summary & "Pond Drift file created successfully." & vbCrLf
@@ -191,6 +199,7 @@ Partial Public Class frmKT3D
                     If iIRRPondnum > 0 Then
                         If write_IRRponddrift(IRRpfile, selected_IRRPonds) = False Then
                             m_summary = m_summary & "Error during creating  PondDrift file < " & IRRpfile & " >" & vbCrLf
+                            end_run_st()
                             Exit Sub
                         End If
                         m_summary = m_summary & "Irregular Pond Drift file created successfully." & vbCrLf
@@ -205,6 +214,7 @@ Partial Public Class frmKT3D
                     If temp_idrif13 < 0 Then
                         If write_IRRponddrift(IRRpfile, selected_IRRPonds) = False Then
                             m_summary = m_summary & "Error during creating  PondDrift file < " & IRRpfile & " >" & vbCrLf
+                            end_run_st()
                             Exit Sub
                         End If
                         m_summary = m_summary & "Irregular Pond Drift file created successfully." & vbCrLf
@@ -252,6 +262,7 @@ Partial Public Class frmKT3D
                     m_summary = m_summary & "Kriging Canceled" & vbCrLf
                     busy = False
                     TSPBar1.Visible = False
+                    end_run_st()
                     Exit Sub
                 End If
                 If test = 2 Then
@@ -260,6 +271,7 @@ Partial Public Class frmKT3D
                     m_summary = m_summary & "Kriging Canceled" & vbCrLf
                     busy = False
                     TSPBar1.Visible = False
+                    end_run_st()
                     Exit Sub
                 End If
                 If koption = 0 Then    'ordinary kriging
@@ -282,6 +294,23 @@ Partial Public Class frmKT3D
                             gridfile = defaultpath & tempn & "_" & selected_events(ievent) & "L-" & j & ".asc"
                         End If
                         Filter = "ASCII grid (*.asc)|*.asc"
+                        If cb_overwrite.Checked Then
+                            If fileoverwrite(gridfile) = False Then
+                                end_run_st()
+                                Exit Sub
+                            End If
+                        Else
+                            ' Without overwrite, the user picks the output file, and canceling the
+                            ' dialog cancels the whole run.
+                            If filehandle(gridfile, Filter, "Select the output File") = False Then
+                                busy = False
+                                TSPBar1.Visible = False
+                                Call do_stsbrtxt("Kriging Canceled")
+                                m_summary = m_summary & "Kriging Canceled" & vbCrLf
+                                end_run_st()
+                                Exit Sub
+                            End If
+                        End If
                         Dim grid As String
                         ' The Surfer grid uses the same base name with a .grd extension.
                         grid = System.IO.Path.ChangeExtension(gridfile, "grd")
@@ -294,22 +323,7 @@ Partial Public Class frmKT3D
                             ' Passing catin(0, 0, 0) hands over the whole estimate array starting
                             ' at its first element.
                             UTL_WRITESRFGRD(msg, grid, nx, ny, nz, catin(0, 0, 0), xmn, ymn, xsiz, ysiz, j, Len(msg), Len(grid))
-                            If msg <> "OK                                                                " Then MsgBox(Trim(msg)) : Exit Sub
-                        End If
-                        If cb_overwrite.Checked Then
-                            If fileoverwrite(gridfile) = False Then
-                                Exit Sub
-                            End If
-                        Else
-                            ' Without overwrite, the user picks the output file, and canceling the
-                            ' dialog cancels the whole run.
-                            If filehandle(gridfile, Filter, "Select the output File") = False Then
-                                busy = False
-                                TSPBar1.Visible = False
-                                Call do_stsbrtxt("Kriging Canceled")
-                                m_summary = m_summary & "Kriging Canceled" & vbCrLf
-                                Exit Sub
-                            End If
+                            If msg <> "OK                                                                " Then MsgBox(Trim(msg)) : end_run_st() : Exit Sub
                         End If
                         msg = "OK                                                                "
                         Call do_stsbrtxt("Writing ASCII grid File")
@@ -319,6 +333,7 @@ Partial Public Class frmKT3D
                             MsgBox(msg)
                             busy = False
                             m_summary = m_summary & "Error during creating ASCII grid file" & vbCrLf
+                            end_run_st()
                             Exit Sub
                         End If
                         m_summary = m_summary & System.IO.Path.GetFileName(gridfile) & " created successfully" & vbCrLf
@@ -390,6 +405,18 @@ Partial Public Class frmKT3D
             MsgBox(ex.Message)
             FileClose(2)
         End Try
+    End Sub
+    ''' <summary>
+    ''' Ends a multi-event run early: the saved drift settings come back and the form is no longer
+    ''' busy.
+    ''' </summary>
+    Private Sub end_run_st()
+        idrif10 = temp_idrif10
+        idrif11 = temp_idrif11
+        idrif12 = temp_idrif12
+        idrif13 = temp_idrif13
+        busy = False
+        TSPBar1.Visible = False
     End Sub
     ''' <summary>
     ''' Merges cross-validation results for one event into array_m. Row 0 holds the headers, and
