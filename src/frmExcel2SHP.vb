@@ -59,9 +59,8 @@ Public Class frmExcel2SHP
         Next
 
         Dim trial As New dlgWorksheet
-        If trial.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If trial.ShowDialog = Windows.Forms.DialogResult.OK AndAlso selected_sheet >= 1 Then
 
-            If selected_sheet < 1 Then Exit Sub
             oSheet = oBook.Worksheets.Item(selected_sheet)
             oSheet.Unprotect()
             ExcelApp.Visible = False
@@ -107,6 +106,13 @@ Public Class frmExcel2SHP
             NAR(ExcelApp)
             popul_dgv_w_header()
             GroupBox1.Enabled = True
+        Else
+            ' Nothing is read, so the workbook is closed and Excel quits here too.
+            oBook.Close(False)
+            NAR(oBook)
+            NAR(oBooks)
+            ExcelApp.Quit()
+            NAR(ExcelApp)
         End If
 
     End Sub
