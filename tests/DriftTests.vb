@@ -1,5 +1,5 @@
 Public Class DriftTests
-    ' J14: well drift from a text file: table filled, weldriftdata set, <project>_WD.txt written.
+    ' Well drift from a text file: table filled, weldriftdata set, <project>_WD.txt written.
     <Fact>
     Public Sub WellDriftWritesWD()
         Dim f = FileNew("j14")
@@ -14,7 +14,7 @@ Public Class DriftTests
         Assert.StartsWith("300", lines(2).Trim())
     End Sub
 
-    ' J14 (append entry): "new well drift data" with no wells yet shows the dialog once.
+    ' Well drift, append entry: "new well drift data" with no wells yet shows the dialog once.
     <Fact>
     Public Sub NewWellDriftSetAsksOnce()
         Dim f = FileNew("j14b")
@@ -24,7 +24,7 @@ Public Class DriftTests
         Assert.True(File.Exists("j14b_WD.txt"))
     End Sub
 
-    ' J15: line-sink drift: two points of one line; the run writes <project>_LD.txt from the table.
+    ' Line-sink drift: two points of one line; the run writes <project>_LD.txt from the table.
     <Fact>
     Public Sub LineDriftFillsTable()
         Dim f = FileNew("j15")
@@ -36,7 +36,7 @@ Public Class DriftTests
         Assert.Equal("1", File.ReadAllLines(KT3D_H2O.ls2dfile)(0).Trim())
     End Sub
 
-    ' J16: circular pond drift: table filled, p2dfile named <project>_PD.txt and written by the run's writer.
+    ' Circular pond drift: table filled, p2dfile named <project>_PD.txt and written by the run's writer.
     <Fact>
     Public Sub PondDriftFillsTable()
         Dim f = FileNew("j16")
@@ -48,7 +48,7 @@ Public Class DriftTests
         Assert.Equal("2", File.ReadAllLines(KT3D_H2O.p2dfile)(0).Trim())
     End Sub
 
-    ' J17: irregular pond drift: one pond outline of three points, <project>_IRRP.txt.
+    ' Irregular pond drift: one pond outline of three points, <project>_IRRP.txt.
     <Fact>
     Public Sub IrregularPondDriftFillsTable()
         Dim f = FileNew("j17")
@@ -60,7 +60,7 @@ Public Class DriftTests
         Assert.Equal("1", File.ReadAllLines(KT3D_H2O.IRRpfile)(0).Trim())
     End Sub
 
-    ' J18: Theis "ADD" wells: the table fills theiswelldata, a negative rate is an extraction well.
+    ' Theis "ADD" wells: the table fills theiswelldata, a negative rate is an extraction well.
     <Fact>
     Public Sub TheisWellsFillData()
         Dim f = FileNew("j18")

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports KT3D_H2O
 
 ''' <summary>
-''' The plotting jobs (J39-J42) and the grid tools (J43-J48), each run from the main window on
+''' The plotting jobs and the grid tools, each run from the main window on
 ''' small input files made here; the files written are read back and looked for in the host's
 ''' layer list.
 ''' </summary>
@@ -75,10 +75,10 @@ Public Class GridToolTests
     End Function
 #End Region
 
-    ' J39: Plot > Contours on a grid whose value is its x coordinate: the 25 line is x = 25; levels
+    ' Plot > Contours on a grid whose value is its x coordinate: the 25 line is x = 25; levels
     ' from 20 to 100 by 40 on a grid of -10 to 110 give those three lines and no other.
     <Fact>
-    Public Sub J39_ContoursOfAGrid()
+    Public Sub ContoursOfAGrid()
         Dim dir As String = Nothing
         Dim f = NewProject("j39", dir)
         Dim grd = Path.Combine(dir, "h.asc"), shp = Path.Combine(dir, "h_contour.shp")
@@ -122,10 +122,10 @@ Public Class GridToolTests
         sf.Close()
     End Sub
 
-    ' J40: Plot > Well Drift, ADD Wells, Line Drift, Pond Drift, Irregular Ponds, Kriged Nodes and
+    ' Plot > Well Drift, ADD Wells, Line Drift, Pond Drift, Irregular Ponds, Kriged Nodes and
     ' Color Flood.
     <Fact>
-    Public Sub J40_DriftFeaturesNodesAndFlood()
+    Public Sub DriftFeaturesNodesAndFlood()
         Dim dir As String = Nothing
         Dim f = NewProject("j40", dir)
         Dim p = Path.Combine(dir, "j40")
@@ -193,10 +193,10 @@ Public Class GridToolTests
         Assert.True(HasLayer(Path.Combine(dir, "h.asc")))
     End Sub
 
-    ' J40 (data points) and J41: data loaded from a text file, plotted, and the residuals
+    ' Plot > Data points: data loaded from a text file, plotted, and the residuals
     ' against a grid sampled at each point.
     <Fact>
-    Public Sub J41_DataPointsAndResiduals()
+    Public Sub DataPointsAndResiduals()
         Dim dir As String = Nothing
         Dim f = NewProject("j41", dir)
         Dim data = Path.Combine(dir, "data.txt"), grd = Path.Combine(dir, "k.asc")
@@ -227,9 +227,9 @@ Public Class GridToolTests
         Assert.True(HasLayer(res))
     End Sub
 
-    ' J42: Theis drawdown of one ADD well; 10 m away u = r²S/(4Tt) = 0.01, W(u) = 4.03793.
+    ' Theis drawdown of one ADD well; 10 m away u = r²S/(4Tt) = 0.01, W(u) = 4.03793.
     <Fact>
-    Public Sub J42_AddWellDrawdownGrid()
+    Public Sub AddWellDrawdownGrid()
         Dim dir As String = Nothing
         Dim f = NewProject("j42", dir)
         UI.Run(Sub()
@@ -252,10 +252,10 @@ Public Class GridToolTests
         Assert.True(HasLayer(dd))
     End Sub
 
-    ' J43: Surfer .grd to .asc from the menu (in a three-layer project), and the batch button on
+    ' Surfer .grd to .asc from the menu (in a three-layer project), and the batch button on
     ' a list of grids.
     <Fact>
-    Public Sub J43_SurferGridToAscii()
+    Public Sub SurferGridToAscii()
         Dim dir As String = Nothing
         Dim f = NewProject("j43", dir)
         Dim grd = Path.Combine(dir, "a.grd"), asc = Path.Combine(dir, "a.asc")
@@ -283,9 +283,9 @@ Public Class GridToolTests
         Assert.Equal(9.0, ReadGrid(Path.Combine(dir, "c.asc")).Value(2, 0))
     End Sub
 
-    ' J44: the current .asc layer to a Surfer .grd beside it.
+    ' The current .asc layer to a Surfer .grd beside it.
     <Fact>
-    Public Sub J44_AsciiGridToSurfer()
+    Public Sub AsciiGridToSurfer()
         Dim dir As String = Nothing
         Dim f = NewProject("j44", dir)
         Dim asc = Path.Combine(dir, "g.asc")
@@ -299,9 +299,9 @@ Public Class GridToolTests
         Assert.Equal({"DSAA", "3", "2", "0", "20", "0", "10", "1", "6", "1", "2", "3", "4", "5", "6"}, tok)
     End Sub
 
-    ' J45: File > Export of the kriged grid as .kbf, .cbf, .tif and .grd.
+    ' File > Export of the kriged grid as .kbf, .cbf, .tif and .grd.
     <Fact>
-    Public Sub J45_ExportKrigedGrid()
+    Public Sub ExportKrigedGrid()
         Dim dir As String = Nothing
         Dim f = NewProject("j45", dir)
         UI.Run(Sub()
@@ -329,10 +329,10 @@ Public Class GridToolTests
         Next
     End Sub
 
-    ' J45, multi-event: File > Export .kbf of an .xpars project writes each selected event's grid
+    ' Multi-event: File > Export .kbf of an .xpars project writes each selected event's grid
     ' north row first, as the single-event export does.
     <Fact>
-    Public Sub J45_ExportEventGrids()
+    Public Sub ExportEventGrids()
         Dim f = NewProjectFromData("j45m", ".xpars", {"X,Y,Head,Well,Date", "0,0,1,A,2020-01-15", "20,10,2,A,2020-06-15"})
         Dim out = Path.Combine(Host.Folder, "ev.kbf")
         WriteGrid("j45m_15-Jan-2020.asc", Function(x, y) x + 10 * y, 3, 2, 10)
@@ -352,9 +352,9 @@ Public Class GridToolTests
         Assert.Equal({100.0, 20.0, 140.0, 0.0}, {v(0, 0, 0), v(2, 1, 0), v(2, 0, 1), v(0, 1, 1)})   ' NW, SE of the first; NE, SW of the second
     End Sub
 
-    ' J46: two one-slice .kbf files combined into a new two-slice file.
+    ' Two one-slice .kbf files combined into a new two-slice file.
     <Fact>
-    Public Sub J46_CombineBinaryFiles()
+    Public Sub CombineBinaryFiles()
         Dim dir As String = Nothing
         Dim f = NewProject("j46", dir)
         Dim k1 = Path.Combine(dir, "k1.kbf"), k2 = Path.Combine(dir, "k2.kbf"), out = Path.Combine(dir, "k12.kbf")
@@ -381,10 +381,10 @@ Public Class GridToolTests
         Assert.Equal(300.0, v(2, 1, 1))
     End Sub
 
-    ' J47: Grid math sums two .asc grids; a grid of another size gives the code's own message,
+    ' Grid math sums two .asc grids; a grid of another size gives the code's own message,
     ' and answered OK, the sum over the cells both grids share.
     <Fact>
-    Public Sub J47_GridMath()
+    Public Sub GridMath()
         Dim dir As String = Nothing
         Dim f = NewProject("j47", dir)
         Dim ga = Path.Combine(dir, "a.asc"), gb = Path.Combine(dir, "b.asc"), gc = Path.Combine(dir, "c.asc"), out = Path.Combine(dir, "sum.asc")
@@ -427,9 +427,9 @@ Public Class GridToolTests
         Assert.Equal(6.0, g.Value(2, 0))
     End Sub
 
-    ' J48: Excel to point shapefile, from the table its (Jet OLE DB) reader would fill.
+    ' Excel to point shapefile, from the table its (Jet OLE DB) reader would fill.
     <Fact>
-    Public Sub J48_TableToPointShapefile()
+    Public Sub TableToPointShapefile()
         Dim dir As String = Nothing
         Dim f = NewProject("j48", dir)
         Dim shp = Path.Combine(dir, "pts.shp")

@@ -1,7 +1,7 @@
 Imports KT3D_H2O
 
 ''' <summary>
-''' The kriging jobs J20-J23, run as a new user does: open a data file (which starts a new
+''' The kriging jobs, run as a new user does: open a data file (which starts a new
 ''' project), set the grid and variogram boxes, press btn_krig, answer the dialogs.
 ''' </summary>
 Public Class KrigingTests
@@ -68,7 +68,7 @@ Public Class KrigingTests
         UI.Run(Sub() f.btn_krig.PerformClick())
     End Sub
 
-    ' J20: ordinary kriging of 15 wells writes <name>.asc, adds it to the map, and honours every datum.
+    ' Ordinary kriging of 15 wells writes <name>.asc, adds it to the map, and honours every datum.
     <Fact>
     Public Sub OrdinaryKrigingWritesGridThatHonoursTheData()
         Dim h = Function(k As Integer) 100 + 3 * Math.Sin(k * 1.7) + 0.001 * X(k)
@@ -85,7 +85,7 @@ Public Class KrigingTests
         Assert.Contains(asc, LayerFiles())
     End Sub
 
-    ' J20: universal kriging with linear drift in X and Y reproduces a linear trend at every node.
+    ' Universal kriging with linear drift in X and Y reproduces a linear trend at every node.
     <Fact>
     Public Sub UniversalKrigingReproducesLinearTrend()
         Dim h = Function(xx As Double, yy As Double) 10 + 0.02 * xx - 0.01 * yy
@@ -104,7 +104,7 @@ Public Class KrigingTests
         Next
     End Sub
 
-    ' J20 + J14: a pumping well entered in the well-drift dialog (idrif10) bends the surface down to
+    ' A pumping well entered in the well-drift dialog (idrif10) bends the surface down to
     ' the well; ordinary kriging without it stays at the level of the surrounding wells. The run
     ' gives the same after the project is saved and opened again (the table then read back as text).
     <Fact>
@@ -131,7 +131,7 @@ Public Class KrigingTests
         Next
     End Sub
 
-    ' J20 + J15-J17: a line sink, a circular pond and an irregular pond entered in their dialogs
+    ' A line sink, a circular pond and an irregular pond entered in their dialogs
     ' reach the run: it writes <project>_LD.txt, _PD.txt and _IRP.txt and a grid that honours the
     ' data; the same after the project is saved and opened again. A new project made next has none.
     <Fact>
@@ -159,7 +159,7 @@ Public Class KrigingTests
         Assert.Equal(105.0, Nodes(Path.Combine(dir, "ld2.asc"))(Lat(5, 0), Lat(5, 1)), 6)
     End Sub
 
-    ' J22: cross-validation (koption 1) opens dlg_cross with an estimate and error per datum; under
+    ' Cross-validation (koption 1) opens dlg_cross with an estimate and error per datum; under
     ' a linear drift the leave-one-out estimate of a linear field is exact. OK loads them into the sheet,
     ' each on its own datum also after the grid is sorted, and keeps the column picks, so the next
     ' run kriges the grid.
@@ -196,7 +196,7 @@ Public Class KrigingTests
         Assert.Equal(h(1000, 2000), Nodes(Path.Combine(dir, "cv1.asc"))(0, 0), 6)
     End Sub
 
-    ' J21 + J23: a multi-event (.xpars) project with two events writes one grid per event (each
+    ' A multi-event (.xpars) project with two events writes one grid per event (each
     ' honouring its own data) and the kriging log; the run summary shows in pnl_info and saves.
     <Fact>
     Public Sub MultiEventRunWritesGridPerEventAndSummary()
@@ -231,7 +231,7 @@ Public Class KrigingTests
         Next
         Assert.Contains("Kriging Ended Successfully", File.ReadAllText(Path.Combine(dir, "st1_kriginglog.txt")))
 
-        ' J23
+        ' run summary
         Dim log As String = Path.Combine(dir, "summary.txt")
         UI.Run(Sub()
                    f.KrigingSuToolStripMenuItem.PerformClick()

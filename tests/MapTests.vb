@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports KT3D_H2O
 
 ''' <summary>
-''' The map jobs: grid extent J12, X/Y pick J13, boundary lines J19, gradient J29, clip to
-''' a polygon J30, capture colours J37 and averaging grids J38, run as a user does: a new project,
+''' The map jobs: grid extent, X/Y pick, boundary lines, gradient, clip to a polygon, capture
+''' colours and averaging grids, run as a user does: a new project,
 ''' a grid on the map, the menu or button, clicks on the host's map (its MapMouseDown/Up), the
 ''' dialogs answered; then the boxes, globals and files written are read back.
 ''' </summary>
@@ -50,7 +50,7 @@ Public Class MapTests
         Next
     End Sub
 
-    ' J12: the grid extent button hides the main window and shows frmGridExtent with the current
+    ' The grid extent button hides the main window and shows frmGridExtent with the current
     ' extent outlined on the map and in its boxes; on the map a left click starts a rectangle, the
     ' moves draw it and put its corners in the boxes, a right-click ends it (later moves leave the
     ' boxes); OK writes the extent to the main window, with the cell sizes for its nodes.
@@ -79,7 +79,7 @@ Public Class MapTests
                End Sub)
     End Sub
 
-    ' J27: custom start locations drawn on the map (frmCustomPL): a left click starts a shape, a
+    ' Custom start locations drawn on the map (frmCustomPL): a left click starts a shape, a
     ' right-click ends it. Polyline: three left clicks and a right-click give 3 segments, and with
     ' 1 particle per segment Add keeps the 4 vertices and the 3 midpoints. Polygon: the same clicks
     ' give its 4 vertices; random starts in one that covers no map pixel end with the code's
@@ -145,7 +145,7 @@ Public Class MapTests
                End Sub)
     End Sub
 
-    ' J13: the point clicked on the map fills frmXY's boxes; asked for by the Theis wells dialog, OK
+    ' The point clicked on the map fills frmXY's boxes; asked for by the Theis wells dialog, OK
     ' adds it as a new well row there and shows that dialog again. Picked from the menu Get XY,
     ' no dialog waits for it: the Theis table stays as it was and stays hidden.
     <Fact>
@@ -181,7 +181,7 @@ Public Class MapTests
                End Sub)
     End Sub
 
-    ' J19: line 1's "get" button shows frmBoundLine with the line's ends; a press and release on
+    ' Line 1's "get" button shows frmBoundLine with the line's ends; a press and release on
     ' the map draws the new line and fills the boxes with its map ends; OK puts them into line 1's
     ' boxes. The plot menu writes <project>_BL.shp with that line and adds it to the map.
     <Fact>
@@ -216,7 +216,7 @@ Public Class MapTests
         Assert.Contains(shp, LayerFiles())
     End Sub
 
-    ' J29: with the gradient tool open, a right-click on a head grid falling 0.001 to the
+    ' With the gradient tool open, a right-click on a head grid falling 0.001 to the
     ' north-east (3:4) tracks a particle down the gradient from the clicked point and gives the
     ' start and end points, their heads, the gradient 0.001 and the azimuth 36.9 degrees, and
     ' plots the heads along the path. On a grid falling due east the azimuth is 90.
@@ -251,7 +251,7 @@ Public Class MapTests
                End Sub)
     End Sub
 
-    ' J30: a polygon layer (the triangle x > 50, y > 50, x + y < 1050) chosen in cb_clip2 clips the
+    ' A polygon layer (the triangle x > 50, y > 50, x + y < 1050) chosen in cb_clip2 clips the
     ' kriging to the nodes inside it (the others blank, the mask in clipgrid.txt); chosen in
     ' cb_clip it clips the tracking release grid (100 m) into parttrack.asc, whose extent goes
     ' back into the release grid boxes.
@@ -311,7 +311,7 @@ Public Class MapTests
                End Sub)
     End Sub
 
-    ' J37: Edit capture colours lists the wells, then the capture categories, each with its
+    ' Edit capture colours lists the wells, then the capture categories, each with its
     ' colour; a right-click on a colour opens dlgColorP, whose Choose picks a new colour; OK keeps
     ' it for that well in WellsColors.
     <Fact>
@@ -339,7 +339,7 @@ Public Class MapTests
                End Sub)
     End Sub
 
-    ' J38: on a multi-event project, Averaging grids averages the selected events' grids
+    ' On a multi-event project, Averaging grids averages the selected events' grids
     ' <par>_<event>.asc node by node into the chosen file and adds it to the map; grids of
     ' different sizes give the event selector's own message, and nothing is written.
     <Fact>

@@ -55,7 +55,7 @@ Friend Module ProjSteps
 End Module
 
 Public Class ProjectTests
-    ' J03: File > New writes the single-event project file and names its data and output files; a
+    ' File > New writes the single-event project file and names its data and output files; a
     ' second New with a refused name (oops.txt) leaves the open project's names as they were.
     <Fact>
     Public Sub NewProjectWritesXpar()
@@ -74,7 +74,7 @@ Public Class ProjectTests
         Assert.Equal({Path.GetFullPath("j03.xpar"), Path.GetFullPath("j03.par")}, {KT3D_H2O.xparfile, KT3D_H2O.parfile})
     End Sub
 
-    ' J04: File > Open reads a project back into the globals and the form; Min and Max data as
+    ' File > Open reads a project back into the globals and the form; Min and Max data as
     ' saved (3 and 6), not the number of data rows (7). A multi-event project whose data have no
     ' header row keeps all its points.
     <Fact>
@@ -103,7 +103,7 @@ Public Class ProjectTests
         Assert.Equal(4, KT3D_H2O.marray.GetUpperBound(1))
     End Sub
 
-    ' J05: File > Save as .xpars switches to the multi-event mode and writes the edited boxes.
+    ' File > Save as .xpars switches to the multi-event mode and writes the edited boxes.
     <Fact>
     Public Sub SaveAsXparsWritesBoxes()
         Dim f = FileNew("j05")
@@ -114,7 +114,7 @@ Public Class ProjectTests
         Assert.Equal("40", XmlAttr("j05b.xpars", "//X_Grid_Def", "nx"))
     End Sub
 
-    ' J06: closing asks to save; Cancel keeps the window open, Exit with No asks once and closes it.
+    ' Closing asks to save; Cancel keeps the window open, Exit with No asks once and closes it.
     <Fact>
     Public Sub CloseAsksToSave()
         Dim f = FileNew("j06")
@@ -130,7 +130,7 @@ Public Class ProjectTests
         UI.Run(Sub() MsgBox("spent"))   ' takes the second answer that was not needed
     End Sub
 
-    ' J07: import settings from a grid's .xasc sidecar (written by the code's own writer).
+    ' Import settings from a grid's .xasc sidecar (written by the code's own writer).
     <Fact>
     Public Sub ImportXascSidecar()
         Dim f = FileNew("j07")
@@ -143,7 +143,7 @@ Public Class ProjectTests
         UI.Run(Sub() Assert.Equal("27", f.nx_box.Text))
     End Sub
 
-    ' J08: with "refresh" ticked, a click on a grid layer in the legend refills the form from its .xasc.
+    ' With "refresh" ticked, a click on a grid layer in the legend refills the form from its .xasc.
     <Fact>
     Public Sub LegendClickRefreshesFromGridLayer()
         Dim f = FileNew("j08")
@@ -161,7 +161,7 @@ Public Class ProjectTests
                End Sub)
     End Sub
 
-    ' J09: .in, .txt and point .shp data files each fill the data array and the data sheet.
+    ' .in, .txt and point .shp data files each fill the data array and the data sheet.
     <Fact>
     Public Sub LoadDataFiles()
         Dim f = FileNew("j09")
@@ -191,7 +191,7 @@ Public Class ProjectTests
         UI.Run(Sub() Assert.Equal("201", CStr(f.DGV_excel.Rows(1).Cells(2).Value)))
     End Sub
 
-    ' J10: a non-numeric grid box gets the code's message; the grid boxes keep each other consistent;
+    ' A non-numeric grid box gets the code's message; the grid boxes keep each other consistent;
     ' "Update grid" with no data leaves them as they are.
     <Fact>
     Public Sub GridBoxesValidateAndAgree()
@@ -215,7 +215,7 @@ Public Class ProjectTests
                End Sub)
     End Sub
 
-    ' J11: multi-event project: new variable data from a text file are appended to the data array.
+    ' Multi-event project: new variable data from a text file are appended to the data array.
     <Fact>
     Public Sub AppendVariableData()
         Dim f = FileNew("j11.xpars")
@@ -228,7 +228,7 @@ Public Class ProjectTests
         Assert.Equal(#2/15/2020#, CDate(KT3D_H2O.marray(5, 3)))
     End Sub
 
-    ' J49: the event selector returns the events picked in its list.
+    ' The event selector returns the events picked in its list.
     <Fact>
     Public Sub EventSelectorReturnsSelection()
         Dim f = FileNew("j49.xpars")
@@ -253,7 +253,7 @@ Public Class ProjectTests
         Assert.Equal(#2/15/2020#, CDate(KT3D_H2O.selected_events(1)))
     End Sub
 
-    ' J50: Help > About opens frmIntro with the version.
+    ' Help > About opens frmIntro with the version.
     <Fact>
     Public Sub AboutShowsVersion()
         Dim f = Host.Open()
@@ -265,7 +265,7 @@ Public Class ProjectTests
                End Sub)
     End Sub
 
-    ' J51: "Variogram Analysis..." opens frmVar: experimental variogram from gamvdll, model from
+    ' "Variogram Analysis..." opens frmVar: experimental variogram from gamvdll, model from
     ' vmodel; OK brings the edited model back to the variogram panel.
     <Fact>
     Public Sub VariogramFormRunsAndAppliesModel()

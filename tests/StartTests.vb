@@ -1,5 +1,5 @@
 Public Class StartTests
-    ' J01, J02: the host loads the plug-in, its menu opens the main window, and every panel can be selected.
+    ' The host loads the plug-in, its menu opens the main window, and every panel can be selected.
     <Fact>
     Public Sub MenuOpensMainWindowWithEveryPanel()
         Dim f As KT3D_H2O.frmKT3D = Host.Open()
@@ -30,7 +30,7 @@ Public Class StartTests
 End Class
 
 Public Class StartLayerTests
-    ' J03 start: a shapefile added to the host is listed, reaches LayersAdded and lands in the start-location list.
+    ' A shapefile added to the host is listed, reaches LayersAdded and lands in the start-location list.
     <Fact>
     Public Sub AddedShapefileReachesThePlugin()
         Dim f As KT3D_H2O.frmKT3D = Host.Open()

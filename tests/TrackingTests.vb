@@ -1,7 +1,7 @@
 Imports KT3D_H2O
 
 ''' <summary>
-''' The particle-tracking and capture-zone jobs J24-J36, run as a user does: a new project,
+''' The particle-tracking and capture-zone jobs, run as a user does: a new project,
 ''' a head grid on the map (51 x 51 nodes, 20 m, from (0, 0)), the tracking boxes, btn_track (or the
 ''' menu item, the map click), the dialogs answered; then the files written are read back.
 ''' K 100 and porosity 0.2 throughout, so a gradient of 0.001 gives a seepage velocity of 0.5.
@@ -168,7 +168,7 @@ Public Class TrackingTests
         Next
     End Sub
 
-    ' J24, J31, J35: single-event tracking from a regular release grid (300..700, 100 m) on a head
+    ' Single-event tracking from a regular release grid (300..700, 100 m) on a head
     ' grid with a recovery well: btn_track writes <grid>_PT.shp and <grid>_capture.asc and adds both
     ' to the map; the particles released at and 100 m upgradient of the well are captured by it
     ' (code 11), one released 200 m aside leaves the grid (code 1). The capture zones menu adds the
@@ -194,12 +194,12 @@ Public Class TrackingTests
         Dim layers = LayerFiles()
         Assert.Contains(shp, layers) : Assert.Contains(cap, layers)
 
-        ' J31
+        ' capture zones menu
         UI.Answer("Select ASCII Grid File", ChooseFile(cap))
         UI.Run(Sub() f.tsm_CaptureZones.PerformClick())
         Assert.Equal(layers.Where(Function(l) l = cap).Count() + 1, LayerFiles().Where(Function(l) l = cap).Count())
 
-        ' J35
+        ' capture statistics
         Dim n11 As Integer = Enumerable.Range(0, 5).Sum(Function(i) Enumerable.Range(0, 5).Count(Function(j) c(300 + 100 * i, 300 + 100 * j) = 11))
         Dim rows As New Dictionary(Of String, String)
         Dim total As String = ""
@@ -227,7 +227,7 @@ Public Class TrackingTests
         Assert.Equal(CStr(n11 * 10000), rows("W1"))
     End Sub
 
-    ' J26 and the v t check: start locations from a point layer on the map (adding it lists it in
+    ' Start locations from a point layer on the map (adding it lists it in
     ' startlocfl_box, choosing it there reads its points); on the uniform gradient a particle tracked
     ' forward for t = 100 moves v t = 50 down the gradient, tracked backward 50 up it.
     <Fact>
@@ -259,7 +259,7 @@ Public Class TrackingTests
         Next
     End Sub
 
-    ' J28: Shift+right-click on the map tracks one particle from the clicked point into
+    ' Shift+right-click on the map tracks one particle from the clicked point into
     ' <grid>_screen_pt.shp; on the uniform gradient it moves 50 down the gradient in t = 100.
     <Fact>
     Public Sub ShiftRightClickTracksFromClickedPoint()
@@ -279,7 +279,7 @@ Public Class TrackingTests
         Assert.Equal(p(0).x + 50, p(p.Length - 1).x, 3) : Assert.Equal(p(0).y, p(p.Length - 1).y, 3)
     End Sub
 
-    ' J27: custom start locations digitised on the map: choosing "Custom" hides the main window and
+    ' Custom start locations digitised on the map: choosing "Custom" hides the main window and
     ' opens frmCustomPL; each right-click with its polyline tool marks a point that Add keeps;
     ' Create shape writes PL_points.shp and adds it to the map; OK hands the points to the main
     ' window's start-location table (parray) and shows it again.
@@ -319,7 +319,7 @@ Public Class TrackingTests
                End Sub)
     End Sub
 
-    ' J25 multi-event: on an .xpars project with two events (the recovery well W1 pumps in the
+    ' Multi-event: on an .xpars project with two events (the recovery well W1 pumps in the
     ' first only) the multi-event tracker tracks the release grid on each event's head grid into
     ' <par>_<event>_capture.asc, maps the share of events that capture each release cell into
     ' <par>_frequency.asc and writes the capture log.
@@ -353,7 +353,7 @@ Public Class TrackingTests
         Assert.Contains("Total Number of Events selected: 2", File.ReadAllText(Path.Combine(dir, "me1_capturelog.txt")))
     End Sub
 
-    ' J25 transient: the transient tracker carries a particle through both events' head grids in
+    ' Transient: the transient tracker carries a particle through both events' head grids in
     ' turn: gradient 0.001 (v 0.5) until the second event 152 days later, then 0.002 (v 1.0) until
     ' the end time 30 days after that, so it moves 76 + 30 = 106 down the gradient (<par>_PT.shp).
     <Fact>
@@ -387,7 +387,7 @@ Public Class TrackingTests
         TransientTrackerCrossesStressPeriods()
     End Sub
 
-    ' J32, J33, J34, J36 on two events' capture grids (3 x 3 cells of 100 m; W1 captures give 11, W2
+    ' On two events' capture grids (3 x 3 cells of 100 m; W1 captures give 11, W2
     ' 12): the frequency map gives each cell's share of events captured by any well; the per-well
     ' map for W2 alone (combined) the share captured by W2; the composite target the cells at or
     ' above each grid's cutoff; the frequency-area table the area of each frequency class.
@@ -408,14 +408,14 @@ Public Class TrackingTests
                    mPublics.weldriftdata = w
                End Sub)
         Dim a As Dictionary(Of String, Double) = Nothing
-        ' J32
+        ' frequency map
         SelectEvents()
         UI.Answer("Select the output File", ChooseFile(Path.Combine(dir, "fq1_frequency.asc")))
         UI.Run(Sub() f.TSM_FreqMap.PerformClick())
         Dim fr = ReadAsc(Path.Combine(dir, "fq1_frequency.asc"), a)
         Assert.Equal({1, 0.5, 0, 1, 0.5, 0, 0, 0, 0}, {fr(0, 200), fr(100, 200), fr(200, 200), fr(0, 100), fr(100, 100), fr(200, 100), fr(0, 0), fr(100, 0), fr(200, 0)})
         Assert.Contains(Path.Combine(dir, "fq1_frequency.asc"), LayerFiles())
-        ' J33
+        ' per-well frequency map
         UI.Answer("dlgSelectWells", Sub(d)
                                         Dim s = CType(d, dlgSelectWells)
                                         For i As Integer = 0 To s.clb_wells.Items.Count - 1
@@ -429,7 +429,7 @@ Public Class TrackingTests
         UI.Run(Sub() f.FrequencyMapperWellToolStripMenuItem.PerformClick())
         Dim w2 = ReadAsc(Path.Combine(dir, "fq1_combined_frequency.asc"), a)
         Assert.Equal({0, 0, 1, 0.5}, {w2(0, 200), w2(100, 200), w2(0, 100), w2(100, 100)})
-        ' J34: the composite target marks the cells where the first grid reaches 11 or the second 12
+        ' The composite target marks the cells where the first grid reaches 11 or the second 12
         UI.Answer("frmEvOpt", Sub(ev)
                                   Dim e = CType(ev, frmEvOpt)
                                   WhenReady(Function() e.DGV_grdfiles.Columns(1).HeaderText = "CutOff Value",
@@ -450,7 +450,7 @@ Public Class TrackingTests
         UI.Run(Sub() f.tsm_CompositeTZ.PerformClick())
         Dim ct = ReadAsc(Path.Combine(dir, "fq1_target.asc"), a)
         Assert.Equal({1, 1, 0, 1, 1, 0, 0, 0, 0}, {ct(0, 200), ct(100, 200), ct(200, 200), ct(0, 100), ct(100, 100), ct(200, 100), ct(0, 0), ct(100, 0), ct(200, 0)})
-        ' J36: in classes of 10 %, (40 %, 50 %] holds 2 cells of 10000, (90 %, 100 %] 2 cells
+        ' In classes of 10 %, (40 %, 50 %] holds 2 cells of 10000, (90 %, 100 %] 2 cells
         Dim areas As New List(Of String)
         SelectEvents()
         ' the dialog picks the events in its Load, so its table is read once that has filled it
@@ -470,7 +470,7 @@ Public Class TrackingTests
         Assert.Equal("40,000", areas.Last())
     End Sub
 
-    ' J24 + J14: the recovery well entered in the well-drift dialog captures the particle released at
+    ' The recovery well entered in the well-drift dialog captures the particle released at
     ' it (code 11), before and after the project is saved and opened again.
     <Fact>
     Public Sub WellFromDialogCapturesAfterReopen()
