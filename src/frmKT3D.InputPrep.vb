@@ -96,6 +96,9 @@ Partial Public Class frmKT3D
                 count = 0
                 For j = 1 To lrow
                     If marray(0, j) = True Then
+                        If Not check_numeric(X_col, j, marray) Then
+                            Return False
+                        End If
                         count = count + 1
                         Data_array(4, count) = marray(X_col, j)
                         Data_array(5, count) = marray(variable_col, j)
@@ -146,8 +149,7 @@ Partial Public Class frmKT3D
             If cb_wname.SelectedIndex > 0 And cb_iextv.SelectedIndex = 0 Then
                 '   Populate name as secondary name
                 count = 0
-                '   The extra 1 is for time or other aux column
-                variable_col = cb_wname.SelectedIndex - 1
+                variable_col = cb_wname.SelectedIndex
                 For j = 0 To lrow
                     If marray(0, j) = True Then
                         count = count + 1
@@ -156,7 +158,7 @@ Partial Public Class frmKT3D
                 Next
             ElseIf cb_wname.SelectedIndex = 0 And cb_iextv.SelectedIndex > 0 Then
                 '   Populate extra variable - make sure it is numeric
-                variable_col = cb_iextv.SelectedIndex - 1
+                variable_col = cb_iextv.SelectedIndex
                 count = 0
                 For j = 0 To lrow
                     If marray(0, j) = True Then
@@ -170,7 +172,7 @@ Partial Public Class frmKT3D
             ElseIf cb_wname.SelectedIndex > 0 And cb_iextv.SelectedIndex > 0 Then
                 'Populate name as secondary name and extra variable - make sure it is numeric
                 variable_col = cb_wname.SelectedIndex
-                X_col = cb_iextv.SelectedIndex - 1
+                X_col = cb_iextv.SelectedIndex
                 count = 0
                 For j = 0 To lrow
                     If marray(0, j) = True Then

@@ -253,13 +253,13 @@ Partial Public Class frmKT3D
         If koption = 0 Then  'output an asc file
             For i = 1 To nz
                 If cb_addWell.Checked = True Then ' add well array
-                    ' The well array is recalculated and subtracted from catin on every layer
-                    ' pass.
+                    ' The well array is recalculated and subtracted from layer i of catin on
+                    ' every layer pass.
                     ReDim dadd3D(nx - 1, ny - 1, 0)
                     calc_dd(dadd3D, False)
                     For i3 = 0 To nx - 1
                         For j3 = 0 To ny - 1
-                            catin(i3, j3, 0) = catin(i3, j3, 0) - dadd3D(i3, j3, 0)
+                            catin(i3, j3, i - 1) = catin(i3, j3, i - 1) - dadd3D(i3, j3, 0)
                         Next
                     Next
                 End If

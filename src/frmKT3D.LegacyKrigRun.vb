@@ -266,6 +266,16 @@ Partial Public Class frmKT3D
 
             Application.DoEvents()
 
+            ' Each event is kriged from its own par and data files before its grids are written.
+            write_parf(parfile, datafl, outfl)
+            ReDim catin(nx - 1, ny - 1, 0)
+            Kriging()
+            If test <> 3 Then
+                If test = 2 Then MsgBox(msg & vbCrLf & "Kriging Canceled", MsgBoxStyle.Critical, "ERROR")
+                Call finish_kt3d_run(idrif10_save, idrif11_save)
+                Exit Sub
+            End If
+
 
             ' j is a form field and also serves as the slice index for the grid writers.
             For j = 1 To nz                     'for every Z slice

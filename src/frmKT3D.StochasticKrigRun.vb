@@ -277,12 +277,14 @@ Partial Public Class frmKT3D
                 If koption = 0 Then    'ordinary kriging
                     If cb_addWell.Checked = True Then
                         ' When the well option is checked, the dmat values are subtracted from
-                        ' every estimate node, and only for ordinary kriging.
+                        ' every estimate node of every layer, and only for ordinary kriging.
                         Dim dmat(nx - 1, ny - 1, 0) As Double
                         Call calc_dd_st(selected_events(ievent), dmat, False)
                         For ix As Integer = 0 To nx - 1
                             For iy As Integer = 0 To ny - 1
-                                catin(ix, iy, 0) = catin(ix, iy, 0) - dmat(ix, iy, 0)
+                                For iz As Integer = 0 To nz - 1
+                                    catin(ix, iy, iz) = catin(ix, iy, iz) - dmat(ix, iy, 0)
+                                Next
                             Next
                         Next
                     End If

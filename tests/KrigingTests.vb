@@ -83,6 +83,11 @@ Public Class KrigingTests
         ' between the data the surface is smooth, not flat or blank
         Assert.InRange(g(0, 0), 95.0, 110.0)
         Assert.Contains(asc, LayerFiles())
+        ' without a header row the data file gets the well names too
+        f = NewHeadProject("ok2", ".xpar", {"100,100,100.2,A", "900,100,99.4,B", "100,900,100.1,C"}, False)
+        UI.Run(Sub() f.cb_wname.SelectedIndex = 4)
+        Krige(f, Path.Combine(Host.Folder, "ok2.asc"))
+        Assert.Equal({"A", "B", "C"}, File.ReadAllLines(Path.Combine(Host.Folder, "ok2.in")).Skip(5).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries).Last()))
     End Sub
 
     ' Universal kriging with linear drift in X and Y reproduces a linear trend at every node.
@@ -101,6 +106,30 @@ Public Class KrigingTests
             For iy As Integer = 0 To 20
                 Assert.Equal(h(1000 + 50 * ix, 2000 + 50 * iy), g(ix, iy), 6)
             Next
+        Next
+    End Sub
+
+    ' "Add wells" subtracts the Theis drawdown of the ADD wells from the kriged grid, from every
+    ' layer of a two-layer run: 10 m from the well u = r²S/(4Tt) = 0.01, W(u) = 4.03793.
+    <Fact>
+    Public Sub AddWellsLowerEveryLayer()
+        Dim f = NewProject("aw1", ".xpar", Enumerable.Range(0, 15).Select(Function(k) Row(k, 100 + 0.001 * X(k))))
+        UI.Run(Sub()
+                   f.zmn_box.Text = "0" : f.nz_box.Text = "2" : f.zsiz_box.Text = "1"
+                   f.radius2_box.Text = "5000" : f.tb_aa2.Text = "800"
+                   f.tb_trans.Text = "100" : f.tb_storage.Text = "0.04" : f.tb_Time.Text = "1"
+                   theiswelldata = New Object(,) {{True}, {1510.0}, {2500.0}, {-100.0}, {"A1"}, {"R"}, {"Extraction"}}
+               End Sub)
+        Dim node = Function(name As String) Nodes(Path.Combine(dir, name))(10, 10)
+        For Each run As String In {"p", "q"}
+            UI.Run(Sub() f.cb_addWell.Checked = run = "q")
+            AnswerInTurn(Tuple.Create(Of String, Action(Of Form))("Select the output File", ChooseFile(Path.Combine(dir, run & "1.asc"))),
+                         Tuple.Create(Of String, Action(Of Form))("Select the output File", ChooseFile(Path.Combine(dir, run & "2.asc"))))
+            UI.Run(Sub() f.btn_krig.PerformClick())
+        Next
+        For Each l As String In {"1.asc", "2.asc"}
+            Assert.InRange(node("p" & l), 101.0, 102.0)
+            Assert.Equal(node("p" & l) - 100 * 4.037929 / (4 * Math.PI * 100), node("q" & l), 4)
         Next
     End Sub
 
