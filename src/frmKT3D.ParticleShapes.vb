@@ -141,7 +141,7 @@ Partial Public Class frmKT3D
     ''' xp, yp and tp are indexed (particle, step), and ip(j) is the number of steps on particle j's
     ''' track.
     ''' </summary>
-    Public Sub create_shp(ByRef pt_shapefile As String, ByVal er As Integer, ByRef xp(,) As Double, ByRef yp(,) As Double, ByVal tp(,) As Double, ByRef ip() As Integer, ByRef np As Integer)
+    Public Sub create_shp(ByRef pt_shapefile As String, ByRef er As Integer, ByRef xp(,) As Double, ByRef yp(,) As Double, ByVal tp(,) As Double, ByRef ip() As Integer, ByRef np As Integer)
         Dim fld As MapWinGIS.Field = New MapWinGIS.Field
         Dim j As Integer, i As Integer
         Dim pt As MapWinGIS.Point = New MapWinGIS.Point

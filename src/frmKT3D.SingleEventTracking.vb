@@ -53,12 +53,16 @@ Partial Public Class frmKT3D
             ' Capture layers are results, not kriged grids, so they are rejected as input.
             If g_MW.Layers.Item(ii).Tag = "Capture" Then
                 MsgBox("To run Single Event Particle Tracking please select layer with kriged grid", MsgBoxStyle.Information)
+                busy = False
+                TSPBar1.Visible = False
                 Exit Sub
             End If
             gridfile = CType(g_MW.Layers.Item(ii).GetGridObject, MapWinGIS.IGrid).Filename
 
         ElseIf gridfile = "" Then
             MsgBox("To run Single Event Particle Tracking please select layer with kriged grid", MsgBoxStyle.Information)
+            busy = False
+            TSPBar1.Visible = False
             Exit Sub
         End If
 
@@ -234,9 +238,12 @@ Partial Public Class frmKT3D
         End If
 
         Try
-            ' If the tracking run reports failure, only the cursor is restored before leaving.
+            ' If the tracking run reports failure, the cursor, busy and the progress bar are
+            ' restored before leaving.
             If Not run_track_file(gridfile, "", 1) Then
                 do_cursor("e")
+                busy = False
+                TSPBar1.Visible = False
                 Exit Sub
             End If
 

@@ -9,7 +9,7 @@ Partial Public Class frmKT3D
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Errors are swallowed with no result, so a caller cannot tell that the write failed.
+    ''' An error is shown in a message, and the lines already written stay in the file.
     ''' </summary>
     Public Sub CreatePT_IN(ByVal filein As String, ByVal np As Integer, ByVal pcoord As Object(,), _
                            ByRef xc As Integer, ByRef yc As Integer, ByVal inputGridFile As String)
@@ -92,6 +92,7 @@ Partial Public Class frmKT3D
             FileClose(11)
 
         Catch ex As Exception
+            MsgBox(ex.Message)
             FileClose(11)
         End Try
 

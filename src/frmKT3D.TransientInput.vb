@@ -281,8 +281,9 @@ Partial Public Class frmKT3D
             '***End of writing of the parameter file
             FileClose(11)
         Catch ex As Exception
-            ' Any error ends writing without a message; closing file 11 frees that number for the
+            ' Any error ends writing with a message; closing file 11 frees that number for the
             ' next FileOpen, and lines already written stay in the file.
+            MsgBox(ex.Message)
             FileClose(11)
         End Try
     End Sub

@@ -194,6 +194,19 @@ Public Class TrackingTests
         Dim layers = LayerFiles()
         Assert.Contains(shp, layers) : Assert.Contains(cap, layers)
 
+        ' with the capture grid the current layer, tracking is refused and leaves the window idle:
+        ' a move over the map shows the position in its status bar again
+        Dim refused = UI.AnswerText()
+        UI.Run(Sub()
+                   f.btn_track.PerformClick()
+                   f.stsbar.Items(0).Text = ""
+                   Dim px, py As Double
+                   Host.Main.View.ProjToPixel(500, 300, px, py)
+                   Host.Main.Plugin.MapMouseMove(CInt(px), CInt(py), False)
+                   Assert.StartsWith("X: ", f.stsbar.Items(0).Text)
+               End Sub)
+        Assert.Contains("kriged grid", refused.Single())
+
         ' capture zones menu
         UI.Answer("Select ASCII Grid File", ChooseFile(cap))
         UI.Run(Sub() f.tsm_CaptureZones.PerformClick())
