@@ -211,6 +211,12 @@ Public Class dlg_2DPond_st
         Else
             Dim nwell As Integer
             nwell = dgv_well.Rows.Count - 2
+            ' Every row is checked before anything is appended, and a duplicate puts the stored
+            ' rows back, so a failed OK leaves Ponddriftdata as it was.
+            For i = 0 To nwell
+                If Not (check_numeric(1, i) AndAlso check_numeric(2, i) AndAlso check_numeric(4, i) AndAlso check_Integer(4, i) AndAlso check_numeric(5, i) AndAlso check_numeric(6, i)) Then Return False
+            Next
+            Dim stored = Ponddriftdata
             ' With no stored data, NB = -1 makes the new rows start at index 0. Otherwise they
             ' start right after the last stored row.
             If Ponddriftdata Is Nothing Then
@@ -257,15 +263,16 @@ Public Class dlg_2DPond_st
             Next
 
             ' The check covers stored and appended rows together, so the row numbers reported
-            ' count from the start of the combined array.
+            ' count from the start of the combined array. The later row is grid row j - NB - 1.
             For i = 0 To Ponddriftdata.GetUpperBound(1)
                 For j = i + 1 To Ponddriftdata.GetUpperBound(1)
                     If Ponddriftdata(1, i) = Ponddriftdata(1, j) And Ponddriftdata(2, i) = Ponddriftdata(2, j) _
                     And Ponddriftdata(7, i) = Ponddriftdata(7, j) Then
                         MsgBox("There are duplicates in data in row " & i + 1 & " and row " & j + 1, MsgBoxStyle.Critical)
-                        dgv_well.FirstDisplayedScrollingRowIndex = j
+                        Ponddriftdata = stored
+                        dgv_well.FirstDisplayedScrollingRowIndex = j - NB - 1
                         dgv_well.FirstDisplayedScrollingColumnIndex = 1
-                        dgv_well.Rows(j).Cells(1).Selected = True
+                        dgv_well.Rows(j - NB - 1).Cells(1).Selected = True
                         Return False
                     End If
 
@@ -297,10 +304,10 @@ Public Class dlg_2DPond_st
                 Return False
             End If
             Ponddriftdata(2, i) = dgv_well.Rows(i).Cells(2).Value
-            If Not check_Integer(3, i) Then
+            If Not check_numeric(3, i) Then
                 Return False
             End If
-            If Not check_numeric(3, i) Then
+            If Not check_Integer(3, i) Then
                 Return False
             End If
 

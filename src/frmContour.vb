@@ -56,10 +56,11 @@ Public Class frmContour
 
         Me.Cursor = Cursors.WaitCursor
         Dim inputGridFileTif As String = inputGridFile
-        ' ASCII and binary grids are written as a GeoTIFF beside the input before contouring. If
-        ' the conversion throws but a .tif of that name already exists, that file is used.
+        ' ASCII and binary grids are written as a GeoTIFF in the temp folder before contouring,
+        ' so a user's .tif beside the input is left alone. If the conversion throws but a .tif of
+        ' that name already exists there, that file is used.
         If inputGridFile.ToLower.EndsWith("arc") Or inputGridFile.ToLower.EndsWith("bgd") Then
-            inputGridFileTif = Path.GetDirectoryName(inputGridFile) & "\" & Path.GetFileNameWithoutExtension(inputGridFile) & ".tif"
+            inputGridFileTif = Path.Combine(Path.GetTempPath(), Path.GetFileNameWithoutExtension(inputGridFile) & ".tif")
             Try
                 Dim g As New MapWinGIS.Grid
                 g.Open(inputGridFile, MapWinGIS.GridDataType.UnknownDataType, True, MapWinGIS.GridFileType.UseExtension, Nothing)

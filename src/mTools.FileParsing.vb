@@ -86,7 +86,7 @@ Partial Module mTools
         Return (True)
     End Function
 
-    Public Sub read_surfer_grd(ByVal gridfile, ByVal ncol, ByVal nrow, ByVal array, ByVal dx, ByVal dy)
+    Public Sub read_surfer_grd(ByVal gridfile, ByVal ncol, ByVal nrow, ByRef array, ByRef dx, ByRef dy)
         'read surfer grid file from file res3d.out
         Dim nx, ny, ii, jj, iunit As Integer
         Dim xmin As Double = 0

@@ -352,11 +352,13 @@ Partial Module mTools
                     marray(comp + 1, 0) = ds.Tables(sheet).Columns.Item(comp).ColumnName
                 Next
                 For j As Integer = 0 To ds.Tables(sheet).Rows.Count - 1
-                    ' Rows are compacted here. Only a row with a value in its second column
-                    ' advances the output row index, and copying of a row stops at its first null
-                    ' cell. This needs at least two columns.
+                    ' Rows are compacted here. Only a row with a value in its second column is
+                    ' copied, and copying of a row stops at its first null cell. This needs at
+                    ' least two columns.
                     If Not ds.Tables(sheet).Rows.Item(j).Item(1).GetType.ToString = "System.DBNull" Then
                         iActuallRows = iActuallRows + 1
+                    Else
+                        Continue For
                     End If
                     For comp = 0 To ds.Tables(sheet).Columns.Count - 1
                         If ds.Tables(sheet).Rows.Item(j).Item(comp).GetType.ToString = "System.DBNull" Then
