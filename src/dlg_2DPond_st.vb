@@ -115,15 +115,16 @@ Public Class dlg_2DPond_st
             End If
         End If
 
+        ' Every row is checked before Ponddriftdata is replaced or appended to, so a failed check
+        ' keeps it.
+        For i = 0 To dgv_well.Rows.Count - 2
+            If Not (check_numeric(1, i) AndAlso check_numeric(2, i) AndAlso check_numeric(4, i) AndAlso check_Integer(4, i) AndAlso check_numeric(5, i) AndAlso check_numeric(6, i)) Then Return False
+        Next
         If Not append Then
             Dim nwell As Integer
             ' The grid keeps a blank new-row placeholder last, so Count - 2 is the upper index of
             ' the data rows. For example, 5 data rows give Count 6 and nwell 4.
             nwell = dgv_well.Rows.Count - 2
-            ' Every row is checked before Ponddriftdata is replaced, so a failed check keeps it.
-            For i = 0 To nwell
-                If Not (check_numeric(1, i) AndAlso check_numeric(2, i) AndAlso check_numeric(4, i) AndAlso check_Integer(4, i) AndAlso check_numeric(5, i) AndAlso check_numeric(6, i)) Then Return False
-            Next
             ' Fields per row: 0 selected flag, 1 X, 2 Y, 3 pond ID, 4 drift term, 5 strength, 6
             ' radius, 7 event. Rows run along the second dimension because ReDim Preserve can only
             ' grow the last one.
@@ -211,11 +212,7 @@ Public Class dlg_2DPond_st
         Else
             Dim nwell As Integer
             nwell = dgv_well.Rows.Count - 2
-            ' Every row is checked before anything is appended, and a duplicate puts the stored
-            ' rows back, so a failed OK leaves Ponddriftdata as it was.
-            For i = 0 To nwell
-                If Not (check_numeric(1, i) AndAlso check_numeric(2, i) AndAlso check_numeric(4, i) AndAlso check_Integer(4, i) AndAlso check_numeric(5, i) AndAlso check_numeric(6, i)) Then Return False
-            Next
+            ' A duplicate puts the stored rows back, so a failed OK leaves Ponddriftdata as it was.
             Dim stored = Ponddriftdata
             ' With no stored data, NB = -1 makes the new rows start at index 0. Otherwise they
             ' start right after the last stored row.
