@@ -302,10 +302,10 @@ Partial Public Class frmKT3D
     Public Sub create_startloc_from_array(ByVal asciifilename As Object)
         ' File number 2 is fixed; FileOpen throws if that number is already open.
         FileOpen(2, CStr(asciifilename), OpenMode.Output)
-        ' The count line is always prow. With a header the rows written are 1 to prow (prow
+        ' The count line is the number of rows written. With a header they are 1 to prow (prow
         ' lines); without one they are 0 to prow (prow + 1 lines). Example: prow = 10 gives 10 or
         ' 11 rows.
-        Print(2, mPublics.prow)
+        Print(2, mPublics.prow + If(mPublics.pheader_exists, 0, 1))
         PrintLine(2)
         For i = If(mPublics.pheader_exists, 1, 0) To mPublics.prow
             ' Columns are offset by one from the combo index. With no selection SelectedIndex is

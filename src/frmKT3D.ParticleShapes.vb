@@ -217,11 +217,13 @@ Partial Public Class frmKT3D
                             Application.DoEvents()
 
 
-                            Result = sf.EditInsertShape(shape, j)
+                            ' Particles with no steps get no shape, so the next shape goes after the
+                            ' last one written.
+                            Result = sf.EditInsertShape(shape, sf.NumShapes)
                             If Result = False Then GoTo Err
 
                             'Fill in the Particle column
-                            Result = sf.EditCellValue(0, j, (j + 1))
+                            Result = sf.EditCellValue(0, sf.NumShapes - 1, (j + 1))
                             If Result = False Then GoTo Err
                         End If
                     Next

@@ -78,7 +78,7 @@ Partial Public Class frmKT3D
             line = "# Particle Locations "
             PrintLine(11, line)
 
-            line = "nparticles " & np
+            line = "nparticles " & (np + If(pcoord Is parray, 1 - Abs(pheader_exists), 0))
             PrintLine(11, line)
 
             For i = Abs(pheader_exists) To np
@@ -259,8 +259,10 @@ Partial Public Class frmKT3D
                     nry = mPublics.ny 'If random points is selected we don't need this
                 End Try
 
-                ' The count comes from nrow, not from the bounds of pcoord.
-                line = "nparticles " & nrow
+                ' The count comes from nrow, not from the bounds of pcoord; without a header row,
+                ' row 0 of the particle sheet (parray) is a particle too, while the start
+                ' locations built in code keep row 0 empty.
+                line = "nparticles " & (nrow + If(pcoord Is parray, 1 - Abs(pheader_exists), 0))
                 PrintLine(11, line)
 
                 ' With no header the rows start at index 0; otherwise they start at
@@ -279,10 +281,9 @@ Partial Public Class frmKT3D
                     Next
                 End If
 
-                ' np becomes the last index, not the row count; with an upper bound of 50, a
-                ' header at index 0 leaves 50 rows written, but with no header 51 rows are written
-                ' and np is still 50.
-                np = pcoord.GetUpperBound(1)
+                ' np becomes the number of particles written: with an upper bound of 50, a
+                ' header at index 0 leaves 50, and the particle sheet with no header 51.
+                np = pcoord.GetUpperBound(1) + If(pcoord Is parray, 1 - Abs(pheader_exists), 0)
 
                 line = "parttrack.asc"
                 PrintLine(11, line)

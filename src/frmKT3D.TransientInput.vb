@@ -252,7 +252,9 @@ Partial Public Class frmKT3D
 
                 nrx = nx
                 nry = ny
-                Str = "nparticles " & nrow
+                ' Without a header row, row 0 of the particle sheet (parray) is a particle too;
+                ' the start locations built in code keep row 0 empty.
+                Str = "nparticles " & (nrow + If(pcoord Is parray, 1 - Abs(pheader_exists), 0))
                 PrintLine(11, Str)
 
                 If pheader_exists = 0 Then
@@ -270,8 +272,8 @@ Partial Public Class frmKT3D
                 Str = "parttrack.asc"
                 PrintLine(11, Str)
 
-                ' The particle count reported to the caller is nrow.
-                np = nrow
+                ' The particle count reported to the caller is the number of rows written.
+                np = nrow + If(pcoord Is parray, 1 - temp_dr, 0)
                 'End of secion that writes particle locations
                 '********************************************************************************************
 

@@ -309,6 +309,19 @@ Public Class MapTests
                    Assert.Equal(hd("XLLCENTER"), CDbl(f.tb_rxmn.Text)) : Assert.Equal(hd("XLLCENTER") + 100 * (hd("NCOLS") - 1), CDbl(f.tb_rxmx.Text))
                    Assert.Equal(hd("YLLCENTER"), CDbl(f.tb_rymn.Text)) : Assert.Equal(hd("YLLCENTER") + 100 * (hd("NROWS") - 1), CDbl(f.tb_rymx.Text))
                End Sub)
+
+        ' tracked as polylines, the particles released inside give one track each, numbered by
+        ' their place in the release grid (those outside have no steps and no track)
+        WriteGrid("head.asc", Function(x, y) 100 - 0.001 * x)
+        UI.Run(Sub()
+                   Host.Main.Layers.Add(Path.Combine(dir, "head.asc"))
+                   f.cb_partloc_type.SelectedIndex = 3 : f.cb_generateshapes.Checked = True
+                   f.btn_track.PerformClick()
+               End Sub)
+        Assert.True(sf.Open(Path.Combine(dir, "head_PT.shp")))
+        Assert.Equal(45, sf.NumShapes)
+        Assert.Equal(45, Enumerable.Range(0, 45).Select(Function(k) CInt(sf.CellValue(0, k))).Distinct().Count())
+        sf.Close()
     End Sub
 
     ' Edit capture colours lists the wells, then the capture categories, each with its

@@ -270,6 +270,10 @@ Public Class TrackingTests
             p = t(1)
             Assert.Equal(400 + sign * 50, p(p.Length - 1).x, 3) : Assert.Equal(300, p(p.Length - 1).y, 3)
         Next
+
+        StartsWithoutHeader(f)
+        UI.Run(Sub() f.btn_track.PerformClick())
+        Assert.Equal({100.0, 300.0}, Tracks(shp).Select(Function(q) q(0).x))
     End Sub
 
     ' Shift+right-click on the map tracks one particle from the clicked point into
@@ -388,6 +392,27 @@ Public Class TrackingTests
         Dim p = t(0)
         Assert.Equal(100, p(0).x, 6)
         Assert.Equal(206, p(p.Length - 1).x, 3) : Assert.Equal(500, p(p.Length - 1).y, 3)
+
+        ' start locations from a text file without a header row: each of its lines is a particle
+        StartsWithoutHeader(f)
+        SelectEvents(New Date(2020, 7, 15))
+        UI.Run(Sub() f.btn_track.PerformClick())
+        Assert.Equal({100.0, 300.0}, Tracks(Path.Combine(dir, "tt1_PT.shp")).Select(Function(q) q(0).x))
+    End Sub
+
+    ' Chooses starts.txt, two start locations (100, 500) and (300, 500) with no header row, on
+    ' the particle sheet and marks it "No header".
+    Private Sub StartsWithoutHeader(ByVal f As frmKT3D)
+        Dim txt As String = Path.Combine(dir, "starts.txt")
+        File.WriteAllText(txt, "100,500" & vbCrLf & "300,500" & vbCrLf)
+        UI.Run(Sub()
+                   f.cb_partloc_type.SelectedIndex = 0
+                   f.startlocfl_box.Items.Add(txt)
+                   f.startlocfl_box.SelectedItem = txt
+                   f.click_tab("pnl_partrack")
+                   f.rb_noheader.Checked = True
+                   f.rb_noheader.PerformClick()
+               End Sub)
     End Sub
 
     ' A single-event track counts one event and chooses none; in a session that has chosen no
