@@ -35,10 +35,14 @@ Public Class frmContour
         Dim shapefilename As String = System.IO.Path.GetFileNameWithoutExtension(txtOutputSF)
 
         If Me.rdCI.Checked Then
-            ' Only the interval is checked here; GetArr divides by it and converts min and max
-            ' with CDbl.
-            If Not IsNumeric(Interval_box.Text) Then
-                MsgBox("Please specify only numbers for the interval.", MsgBoxStyle.Exclamation, "Only Numbers in Interval")
+            ' GetArr divides by the interval and converts min and max with CDbl, so all three
+            ' are checked here, and the interval must be above zero.
+            If Not IsNumeric(Interval_box.Text) OrElse CDbl(Interval_box.Text) <= 0 Then
+                MsgBox("Please specify only numbers above zero for the interval.", MsgBoxStyle.Exclamation, "Only Numbers in Interval")
+                Exit Sub
+            End If
+            If Not IsNumeric(tb_min.Text) Or Not IsNumeric(tb_max.Text) Then
+                MsgBox("Please specify only numbers for the minimum and maximum.", MsgBoxStyle.Exclamation, "Only Numbers in Range")
                 Exit Sub
             End If
             If Not GetArr(cntArray) Then
@@ -114,9 +118,9 @@ Public Class frmContour
         Dim Response_cnt As MsgBoxResult
 
         If Me.rdCI.Checked Then
-            ' Assigning the Double to an Integer rounds to nearest, so 0 to 10 by 3 gives 10/3 + 1
-            ' ≈ 4.33, which becomes 4 levels: 0, 3, 6, 9.
-            n = (CDbl(tb_max.Text) - CDbl(tb_min.Text)) / CDbl(Interval_box.Text) + 1
+            ' Int drops the fraction, so no level goes past the maximum: 0 to 10 by 3 gives 10/3 +
+            ' 1 ≈ 4.33, which becomes 4 levels: 0, 3, 6, 9, and 0 to 10 by 4 gives 0, 4, 8.
+            n = Int((CDbl(tb_max.Text) - CDbl(tb_min.Text)) / CDbl(Interval_box.Text)) + 1
             ' Above 1000 levels, Yes builds exactly 1000 levels from the minimum and No cancels
             ' generation.
             If n > 1000 Then
@@ -246,11 +250,18 @@ Public Class frmContour
         ' While the shared interval setting is on, toggling the log option leaves the fixed-level
         ' text untouched.
         If use_contInterval = False Then
+            ' Log levels need a numeric range with a minimum above zero; otherwise the option
+            ' goes back off and the fixed-level text is cleared.
+            If Not IsNumeric(tb_min.Text) OrElse Not IsNumeric(tb_max.Text) OrElse CDbl(tb_min.Text) <= 0 Then
+                If Me.cb_log.Checked Then MsgBox("Log levels need a minimum above zero.", MsgBoxStyle.Exclamation, "Log Levels")
+                cb_log.Checked = False
+                tb_FLInterval.Text = ""
+                Exit Sub
+            End If
             Dim grdMin = CDbl(tb_min.Text)
             Dim grdMax = CDbl(tb_max.Text)
             ' Log10 is rounded to the nearest whole order, so min 0.03 (−1.52) and max 450 (2.65)
-            ' give orders −2 to 3, listing 0.01 0.1 1 10 100 1000. A minimum of zero or less makes
-            ' Log10 −Infinity or NaN, and the Integer conversion then throws.
+            ' give orders −2 to 3, listing 0.01 0.1 1 10 100 1000.
             Dim minOrder As Integer = Math.Log10(grdMin)
             Dim maxOrder As Integer = Math.Log10(grdMax)
             Dim i As Integer

@@ -203,10 +203,9 @@ Partial Public Class frmKT3D
 
     Public Function create_IK_Data() As Boolean
         Dim j As Double
-        ' The text converts implicitly to Double before the Try, so non-numeric text is not
-        ' handled by the Catch.
-        j = skmean_box.Text
         Try
+            ' An empty or non-numeric threshold fails the conversion, and the Catch returns False.
+            j = skmean_box.Text
             For i = 1 To Data_array.GetUpperBound(1)
                 ' Values at or above the threshold become 1 and others 0. For example, with a
                 ' threshold of 5, a value of 5 gives 1 and 4.9 gives 0.

@@ -87,11 +87,15 @@ Public Class GridToolTests
                         Dlg("frmContour", Sub(c)
                                               Dim fc = DirectCast(c, frmContour)
                                               fc.rdFl.Checked = True
+                                              ' log levels on a grid whose minimum is 0: refused
+                                              fc.cb_log.Checked = True
+                                              Assert.False(fc.cb_log.Checked)
                                               fc.tb_FLInterval.Text = "25"
                                               fc.Button2.PerformClick()
                                           End Sub),
-                        Box(DialogResult.OK))
+                        Box(DialogResult.OK), Box(DialogResult.OK))
         UI.Run(Sub() f.TSM_Contours.PerformClick())
+        Assert.Contains("Log levels need a minimum above zero.", a(3))
         Assert.Contains("Done! The contour shapefile has been generated.", a.Last())
 
         Dim sf = ReadShp(shp, MapWinGIS.ShpfileType.SHP_POLYLINE)
@@ -119,6 +123,24 @@ Public Class GridToolTests
         UI.Run(Sub() f.TSM_Contours.PerformClick())
         sf = ReadShp(shp2, MapWinGIS.ShpfileType.SHP_POLYLINE)
         Assert.Equal({20.0, 60.0, 100.0}, Enumerable.Range(0, sf.NumShapes).Select(Function(k) CDbl(sf.CellValue(FieldIndex(sf, "ELEV"), k))).OrderBy(Function(v) v))
+        sf.Close()
+
+        ' an interval of 0 is refused; 20 to 90 by 40 gives no level past 90
+        File.Delete(shp2)
+        a = AnswerInTurn(FileAns(grd2), FileAns(shp2),
+                    Dlg("frmContour", Sub(c)
+                                          Dim fc = DirectCast(c, frmContour)
+                                          fc.rdCI.Checked = True
+                                          fc.tb_min.Text = "20" : fc.tb_max.Text = "90" : fc.Interval_box.Text = "0"
+                                          fc.doCreateContour(fc.txtOutputSF, False)
+                                          fc.Interval_box.Text = "40"
+                                          fc.Button2.PerformClick()
+                                      End Sub),
+                    Box(DialogResult.OK), Box(DialogResult.OK))
+        UI.Run(Sub() f.TSM_Contours.PerformClick())
+        Assert.Contains("numbers above zero for the interval", a(3))
+        sf = ReadShp(shp2, MapWinGIS.ShpfileType.SHP_POLYLINE)
+        Assert.Equal({20.0, 60.0}, Enumerable.Range(0, sf.NumShapes).Select(Function(k) CDbl(sf.CellValue(FieldIndex(sf, "ELEV"), k))).OrderBy(Function(v) v))
         sf.Close()
     End Sub
 
@@ -204,6 +226,15 @@ Public Class GridToolTests
         WriteGrid(grd, Function(x, y) 4 + (x - 5) / 10 - 3 * (y - 5) / 10, 3, 2, 10, 5, 5)
         Dim a = AnswerInTurn(FileAns(data))
         UI.Run(Sub() f.NewDataSetToolStripMenuItem.PerformClick())
+
+        ' indicator kriging with its cut off value left empty: no data file, and the window goes on
+        UI.Run(Sub()
+                   Dim k As Integer = f.cb_ktype.SelectedIndex
+                   f.cb_ktype.SelectedIndex = 5 : f.skmean_box.Text = ""
+                   f.TSM_DataPoints.PerformClick()
+                   Assert.Equal("Error Creating Input file", f.stsbar.Items(0).Text)
+                   f.cb_ktype.SelectedIndex = k : f.skmean_box.Text = "0"
+               End Sub)
 
         a = AnswerInTurn(FileAns(Path.Combine(dir, "j41.shp")))
         UI.Run(Sub() f.TSM_DataPoints.PerformClick())
