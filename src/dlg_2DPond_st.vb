@@ -775,9 +775,9 @@ Public Class dlg_2DPond_st
                 For iic = 0 To npart - 1
                     array(iic + 4, 0) = sf.Field(iic).Name
                 Next
-                For i = 0 To npoints
+                For i = 0 To npoints - 1
                     pnt = sf.Shape(i).Center
-                    For iic = 0 To npart
+                    For iic = 0 To npart - 1
                         array(iic + 4, i + 1) = (sf.CellValue(iic, i))
                     Next
                     array(0, i + 1) = True

@@ -195,6 +195,7 @@ Partial Public Class frmKT3D
                 _region.ReleaseHrgn(hrgn)
                 _region.Dispose()
                 g.Dispose()
+                myPath.Dispose()
             Next
             fnum = FreeFile()
             FileOpen(fnum, defaultpath & "clipgrid.txt", OpenMode.Output, OpenAccess.Write, OpenShare.LockWrite)
@@ -312,7 +313,7 @@ Partial Public Class frmKT3D
                     Try
                         ' A fresh buffer is used for each grid so no values carry over from the
                         ' previous read.
-                        Dim tmpfix_PP(minc - 1, minr - 1, 0) As Double
+                        Dim tmpfix_PP(minc2 - 1, minr2 - 1, 0) As Double
                         msg = "OK                                                                "
                         Call UTL_READASCIIGRD(nodata, minc2, minr2, tmpfix_PP(0, 0, 0), xll2,
                                               yll2, dx2, dy2, msg, gridfiles(j), Len(msg), Len(gridfiles(j)))
@@ -323,9 +324,10 @@ Partial Public Class frmKT3D
 
                         ' ri walks columns and ci walks rows, and rows are stored flipped (minr -
                         ' ci - 1). Each grid adds value / num_selected_events, so the total is the
-                        ' mean: 4 runs with 2, 4, 6 and 8 give 0.5 + 1 + 1.5 + 2 = 5.
-                        For ri = 0 To minc - 1
-                            For ci = 0 To minr - 1
+                        ' mean: 4 runs with 2, 4, 6 and 8 give 0.5 + 1 + 1.5 + 2 = 5. A grid of
+                        ' another size adds only the cells both grids share.
+                        For ri = 0 To Math.Min(minc, minc2) - 1
+                            For ci = 0 To Math.Min(minr, minr2) - 1
                                 fix_PP(ri, minr - ci - 1, 0) = fix_PP(ri, minr - ci - 1, 0) + tmpfix_PP(ri, ci, 0) / num_selected_events
                             Next
                         Next

@@ -386,6 +386,7 @@ Partial Module mTools
                 da.Dispose()
                 cn.Close()
                 cn.Dispose()
+                Return False
             Finally
                 cn.Close()
                 cn.Dispose()
