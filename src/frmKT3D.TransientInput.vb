@@ -272,7 +272,7 @@ Partial Public Class frmKT3D
                 Str = "parttrack.asc"
                 PrintLine(11, Str)
 
-                ' The particle count reported to the caller is the number of rows written.
+                ' The particle count reported to the caller is the number of particles written.
                 np = nrow + If(pcoord Is parray, 1 - temp_dr, 0)
                 'End of secion that writes particle locations
                 '********************************************************************************************
