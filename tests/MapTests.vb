@@ -360,14 +360,18 @@ Public Class MapTests
         Dim f = NewProject("av", ".xpars")
         WriteGrid("av_15-Jan-2020.asc", Function(x, y) x + 2 * y)
         WriteGrid("av_15-Jun-2020.asc", Function(x, y) 3 * x)
-        ' the event selector with every event chosen: OK (then Cancel when OK leaves it open)
+        ' the event selector, once its Load has filled it, with every event chosen: OK (then Cancel
+        ' when OK leaves it open)
         Dim sel = Sub(cancel As Boolean) UI.Answer("frmEvOpt", Sub(ev)
                                                                    Dim e = CType(ev, frmEvOpt)
-                                                                   For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
-                                                                       r.Selected = True
-                                                                   Next
-                                                                   e.btn_OK.PerformClick()
-                                                                   If cancel Then e.DialogResult = DialogResult.Cancel
+                                                                   WhenReady(Function() Not e.DGV_grdfiles.AllowUserToAddRows,
+                                                                             Sub()
+                                                                                 For Each r As DataGridViewRow In e.DGV_grdfiles.Rows
+                                                                                     r.Selected = True
+                                                                                 Next
+                                                                                 e.btn_OK.PerformClick()
+                                                                                 If cancel Then e.DialogResult = DialogResult.Cancel
+                                                                             End Sub)
                                                                End Sub)
         Dim mean As String = Path.Combine(dir, "av_mean.asc")
         sel(False)
